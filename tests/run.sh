@@ -1,8 +1,8 @@
 #!/usr/bin/env bash
-# Compila il programma e i test, poi esegue tutti i test sotto Mono e Xvfb.
+# Compila il programma e i test, poi esegue tutti i test sotto Mono e Xvfb (argomenti: filtri di xunit).
 set -eu
 cd "$(dirname "$0")/.."
 dotnet build tests -v q -nologo
-export MONO_IOMAP=all
-runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
-xvfb-run -a -s "-screen 0 1600x1000x24" mono "$runner" tests/bin/Debug/Galrira.Tests.dll -parallel none "$@"
+export MONO_IOMAP=all XUNIT_ARGS="$*"
+export XUNIT_CONSOLE=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+xvfb-run -a -s "-screen 0 1600x1000x24" mono tests/bin/Debug/Galrira.Tests.exe "1,1"
