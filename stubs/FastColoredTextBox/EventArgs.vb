@@ -1,0 +1,49 @@
+' Sostituisce FastColoredTextBoxNS.TextChangedEventArgs, LineInsertedEventArgs e LineRemovedEventArgs
+' della libreria FastColoredTextBox.
+
+Namespace FastColoredTextBoxNS
+
+    ''' <summary>
+    ''' ChangedRange copre le righe intere toccate dalla modifica.
+    ''' </summary>
+    Public Class TextChangedEventArgs
+        Inherits EventArgs
+
+        Public Property ChangedRange As Range
+
+        Public Sub New(changedRange As Range)
+            Me.ChangedRange = changedRange
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Index è la prima riga nuova (base 0), Count quante ne sono nate.
+    ''' </summary>
+    Public Class LineInsertedEventArgs
+        Inherits EventArgs
+
+        Public ReadOnly Property Index As Integer
+        Public ReadOnly Property Count As Integer
+
+        Public Sub New(index As Integer, count As Integer)
+            Me.Index = index
+            Me.Count = count
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Index è la prima riga tolta (base 0, com'era prima), Count quante ne sono sparite.
+    ''' </summary>
+    Public Class LineRemovedEventArgs
+        Inherits EventArgs
+
+        Public ReadOnly Property Index As Integer
+        Public ReadOnly Property Count As Integer
+
+        Public Sub New(index As Integer, count As Integer)
+            Me.Index = index
+            Me.Count = count
+        End Sub
+    End Class
+
+End Namespace
