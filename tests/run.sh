@@ -2,6 +2,7 @@
 # Compila il programma e i test, poi esegue tutti i test sotto Mono e Xvfb (argomenti: filtri di xunit).
 set -eu
 cd "$(dirname "$0")/.."
+dotnet build stubs/SqlServer -v q -nologo
 dotnet build tests -v q -nologo
 export MONO_IOMAP=all XUNIT_ARGS="$*"
 export XUNIT_CONSOLE=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)

@@ -1,0 +1,44 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+
+''' <summary>
+''' Un solo server sostitutivo di SQL Server (stubs/SqlServer) per tutta l'esecuzione, su una porta
+''' libera di 127.0.0.1, con lo schema e i dati d'esempio in una cartella nuova. L'impostazione
+''' ALAPAGPLUS\Settings\Server punta a lui (run.sh dà ai test una HOME propria) e la connessione si
+''' apre con Operation.startConnection come all'avvio del programma.
+''' </summary>
+Module Ambiente
+    Public Radice As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Public Server As String
+    Private processo As Process
+
+    Public Sub Prepara()
+        If processo IsNot Nothing Then Return
+        Dim ascolto As New TcpListener(IPAddress.Loopback, 0)
+        ascolto.Start()
+        Dim porta As Integer = CType(ascolto.LocalEndpoint, IPEndPoint).Port
+        ascolto.Stop()
+        Dim dati As String = Path.Combine(Path.GetTempPath(), "galrira-test-" & porta)
+        Directory.CreateDirectory(dati)
+        Dim database As String = Path.Combine(Radice, "src", "Database")
+        processo = Process.Start(New ProcessStartInfo("dotnet", String.Format("""{0}"" {1} ""{2}"" ""{3}"" ""{4}""",
+            Path.Combine(Radice, "stubs", "SqlServer", "bin", "Debug", "net10.0", "SqlServer.dll"), porta, dati, database, Path.Combine(database, "Esempio"))) With {.UseShellExecute = False})
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() processo.Kill()
+        For i = 1 To 100
+            Try
+                Using c As New TcpClient("127.0.0.1", porta)
+                End Using
+                Exit For
+            Catch ex As SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        ' Enlist=false: SqlClient di Mono chiude male le TransactionScope (../shared/notes/host.md).
+        Server = "127.0.0.1," & porta & ";Enlist=false"
+        SaveSetting("ALAPAGPLUS", "Settings", "Server", Server)
+        SistemaElaborazioneStart.GlobU.IDUtente = 1
+        SistemaElaborazioneStart.CodE = 1
+        Operation.startConnection()
+    End Sub
+End Module
