@@ -129,6 +129,7 @@ Partial Public Class SistemaElaborazione
         Dim buttonSelected As String
 
         If rbnGFeliminaV.Text = "Elimina Voce" Then
+            ritornoEliminaDialog = "Ok"
             messaggio.ShowDialog()
             ' frmEliminaVoce returns the user's choice through the shared module variable
             ' ritornoEliminaDialog, not through a DialogResult.
@@ -469,13 +470,13 @@ Partial Public Class SistemaElaborazione
     End Sub
 
     Private Sub rbnSMSoffice2010_Click(sender As Object, e As EventArgs) Handles rbnSMSoffice2010.Click
-        C1Ribbon1.VisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2010Black
-        C1StatusBar1.VisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2010Black
+        C1Ribbon1.VisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2010Blue
+        C1StatusBar1.VisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2010Blue
     End Sub
 
     Private Sub rbnSMSoffice2010b_Click(sender As Object, e As EventArgs) Handles rbnSMSoffice2010b.Click
-        C1Ribbon1.VisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2010Blue
-        C1StatusBar1.VisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2010Blue
+        C1Ribbon1.VisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2010Black
+        C1StatusBar1.VisualStyle = C1.Win.C1Ribbon.VisualStyle.Office2010Black
     End Sub
 
     ''' <summary>
