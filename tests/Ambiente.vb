@@ -41,4 +41,16 @@ Module Ambiente
         SistemaElaborazioneStart.CodE = 1
         Operation.startConnection()
     End Sub
+
+    ''' <summary>
+    ''' La finestra principale come la crea il programma (l'istanza predefinita di My.Forms),
+    ''' mostrata: il Load passa per init, che legge "1,1" dalla riga di comando dei test.
+    ''' </summary>
+    Public Function Principale() As SistemaElaborazione
+        Prepara()
+        Dim f As SistemaElaborazione = Galrira.My.MyProject.Forms.SistemaElaborazione
+        If Not f.Visible Then f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
 End Module
