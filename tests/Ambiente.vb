@@ -53,4 +53,29 @@ Module Ambiente
         Application.DoEvents()
         Return f
     End Function
+
+    ''' <summary>
+    ''' Risponde alla prossima finestra di messaggio (MsgBox, InputBox) che ha questo titolo, come
+    ''' farebbe l'utente: xdotool la cerca nel display dei test, scrive il testo e preme i tasti.
+    ''' </summary>
+    Public Sub Rispondi(titolo As String, Optional testo As String = Nothing, Optional tasti As String = "Return")
+        Dim comando = "timeout 30 xdotool search --sync --onlyvisible --name '^" & titolo & "$' windowfocus --sync"
+        If testo IsNot Nothing Then comando &= " key ctrl+a BackSpace && xdotool type '" & testo & "'"
+        Process.Start(New ProcessStartInfo("bash", "-c """ & comando & " && xdotool key " & tasti & """") With {.UseShellExecute = False})
+    End Sub
+
+    ''' <summary>
+    ''' Quando si apre un form di tipo T (un dialogo modale), esegue azione su di esso dal ciclo
+    ''' dei messaggi del dialogo, come l'utente che lo compila.
+    ''' </summary>
+    Public Sub QuandoSiApre(Of T As Form)(azione As Action(Of T))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If f Is Nothing OrElse Not f.Visible Then Return
+                                   timer.Stop()
+                                   azione(f)
+                               End Sub
+        timer.Start()
+    End Sub
 End Module
