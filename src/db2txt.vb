@@ -316,7 +316,7 @@ Module db2txt
                     If (operando1 = "DA") Then
                         Funzione = Funzione & """" & operando1i & """"
                     Else
-                        Funzione = Funzione & operando1 & "(" & operando1i & ") "
+                        Funzione = Funzione & operando1 & "(" & operando1i & ")"
                     End If
                     Funzione = Funzione & ")"
                 Case "IC" 'contributi

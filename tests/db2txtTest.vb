@@ -15,6 +15,7 @@ Public Class db2txtTest
     <InlineData("KK(1) = Storico(DP(350), ""00/00/2020"")")>
     <InlineData("DP(350) = GGCalendario(TD(1), TD(2))")>
     <InlineData("DP(350) = ImpostaMese(DP(301))")>
+    <InlineData("DP(350) = SIimponibile(TD(1))")>
     <InlineData("Azzera(KK(3)) OUT")>
     <InlineData("Azzera(DP(301, 303))")>
     <InlineData("DP(350) = ArrotondaSup(0.01, KK(12))")>
