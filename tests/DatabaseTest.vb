@@ -12,6 +12,7 @@ Public Class DatabaseTest
 
     <Fact>
     Public Sub StartConnectionApreICataloghiEImpostaMaxVoci()
+        Operation.startConnection()
         Assert.Equal("APWGEN", GlobGen.Database)
         Assert.Equal("APWCORRENTE", GlobEro.Database)
         ' A_TBConf SCEsteso = 1 sull'archivio corrente: voci fino a 9999.

@@ -333,6 +333,12 @@ Public Module Traduttore
             End If
             ' A number against a word, as in "= 1AND Covo", gets its space.
             If Numero(t(i)) AndAlso i + 1 < t.Count AndAlso Parola(t(i + 1)) Then t(i) &= " "
+            ' A date 'gg/mm/aaaa' compared with >=, <=, > or < is read as SQL Server in Italian
+            ' reads it (dmy) and written as the stored text 'aaaa-mm-gg' that it is compared with.
+            If Letterale(t(i)) AndAlso Prec(t, i) >= 0 AndAlso {">=", "<=", ">", "<"}.Contains(t(Prec(t, i))) Then
+                Dim n = CInt(t(i).Trim(ChrW(1)))
+                letterali(n) = Regex.Replace(letterali(n), "^'(\d{1,2})/(\d{1,2})/(\d{4})'$", Function(m) String.Format("'{0}-{1:00}-{2:00}'", m.Groups(3).Value, CInt(m.Groups(2).Value), CInt(m.Groups(1).Value)))
+            End If
         Next
 
         If PrimaParola(istruzione) = "CREATE" Then trigger = Definizione(t)
