@@ -138,6 +138,7 @@ Partial Public Class GestioneFormule
 			caricaDataset()
 		End If
 		textLoaded = False
+		testataChanged = False
 		aggiornaTestata()
 		caricaCodiceDS()
 	End Sub

@@ -259,11 +259,13 @@ Partial Public Class GestioneFormule
 
 
                     ' The main form's selector is reinitialised for the current CodE, shown,
-                    ' enabled, pointed at this item and refreshed.
+                    ' enabled, pointed at this item and refreshed. The refill of init selects the
+                    ' first voce, which this editor loads into Covo, so the number is kept aside.
+                    Dim voceSalvata As Integer = Covo
                     SistemaElaborazione.SelettoreCovDev1.init(SistemaElaborazioneStart.CodE)
                     SistemaElaborazione.SelettoreCovDev1.Visible = True
                     SistemaElaborazione.SelettoreCovDev1.Enabled = True
-                    SistemaElaborazione.SelettoreCovDev1.Covo = Covo
+                    SistemaElaborazione.SelettoreCovDev1.Covo = voceSalvata
                     SistemaElaborazione.SelettoreCovDev1.Aggiorna()
 
                     ' The new-item entry box is hidden and the new-item button is enabled again.
@@ -277,9 +279,8 @@ Partial Public Class GestioneFormule
                 ' Returns the view to the caret line recorded before the text was rebuilt.
                 fctbCodice.Navigate(posizione.iLine)
             Else
-                ' The message appears only when Checker has error descriptions and the header
-                ' check also failed. Other rejected saves return without it.
-                If Checker.descrizioneErrori.Count <> 0 And esitoTestata = False Then
+                ' A broken header rule has already shown its own message in TestataChecked.
+                If liste.Count <> 0 Then
                     MsgBox("Non puoi salvare una voce con errori nelle istruzioni", MsgBoxStyle.Exclamation)
                 End If
             End If

@@ -188,6 +188,7 @@ Partial Public Class SistemaElaborazione
                     rbnGFDettaglioL.Enabled = False
                     rbnGFduplicaVoce.Enabled = False
                     GF.tabEditor.Visible = False
+                    GF.p_NuovaVoceFlag = False
 
                     rbnGFeliminaV.Text = "Elimina Voce"
                     txtNuovaVoce.Visible = False
