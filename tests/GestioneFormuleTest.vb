@@ -1,0 +1,154 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports FastColoredTextBoxNS
+
+''' <summary>
+''' Gestione Formule (lavori 2, 3 e 4) come la usa l'utente: si apre dal nastro, la voce si sceglie
+''' nel selettore, nel codice si scrive e ci si muove con i tasti, "Salva" è quello del nastro.
+''' Salva soltanto la voce 3; le altre voci si cambiano solo nell'editor.
+''' </summary>
+Public Class GestioneFormuleTest
+
+    Private Function Apri(f As SistemaElaborazione, voce As Integer) As GestioneFormule
+        RicercaTest.Premi(f, "SISTEMA DI CALCOLO")
+        RicercaTest.Premi(f, "Gestione Formule")
+        f.SelettoreCovDev1.Covo = voce
+        Application.DoEvents()
+        Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
+    End Function
+
+    Private Sub Chiudi(f As SistemaElaborazione)
+        For Each c In f.MdiChildren : c.Close() : Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Un tasto premuto e lasciato nell'editor, come arriva dalla tastiera.
+    ''' </summary>
+    Private Sub Tasto(gf As GestioneFormule, tasto As Keys)
+        Evento(gf.fctbCodice, "OnKeyDown", New KeyEventArgs(tasto))
+        Evento(gf.fctbCodice, "OnKeyUp", New KeyEventArgs(tasto))
+    End Sub
+
+    Private Sub Scrivi(gf As GestioneFormule, testo As String)
+        For Each c In testo
+            Evento(gf.fctbCodice, "OnKeyPress", New KeyPressEventArgs(c))
+        Next
+    End Sub
+
+    Private Sub Evento(c As Control, metodo As String, e As EventArgs)
+        GetType(Control).GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+        Application.DoEvents()
+    End Sub
+
+    Private Function Righe(voce As Integer) As String()
+        Dim ta As New AppEroTableAdapters.Z_SCaRiTableAdapter
+        ta.Connection.ConnectionString = GlobConnString
+        Return db2txt.ConvertV(ta.GetDataBy11(1, voce)).Cast(Of String)().ToArray()
+    End Function
+
+    Private Function Eventi39() As Integer
+        Using cmd As New SqlCommand("SELECT COUNT(*) FROM A_RegistroEventi WHERE Operazione = @op", GlobGen)
+            cmd.Parameters.AddWithValue("@op", 39)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub AprireLaVoce6NeCaricaTestataERigheConLErroreELaLegenda()
+        Dim f = Ambiente.Principale()
+        Try
+            Dim gf = Apri(f, 6)
+            Assert.Equal("STRAORDINARI", gf.txtDescrizione.Text)
+            Assert.Equal({"C", "S", "S", "N", "+"}, {gf.cmbTipo.SelectedValue, gf.cmbINPS.SelectedValue, gf.cmbIRPEF.SelectedValue, gf.cmbTFR.SelectedValue, gf.cmbDP1201.SelectedValue})
+            ' Qual 1: solo i dirigenti; STCe: "Non stampare su cedolino".
+            Assert.Equal({0}, gf.clbQualifiche.CheckedIndices.Cast(Of Integer)())
+            Assert.Equal({1}, gf.clbVarie.CheckedIndices.Cast(Of Integer)())
+            Assert.Equal({"Da correggere: salta a una riga che non esiste", "Manuale", "Mario Rossi"}, {gf.txtAnnotazioni.Text, gf.txtTipoMod.Text, gf.txtUtenteUltimaMod.Text})
+            Assert.Equal({"KK(6) = DP(303) X 2", "IF KK(6) > 0 ".PadRight(distanzaGOTO) & "GOTO 050", "ST(3) = KK(6)", "RV(6) = KK(6)", ""}, gf.fctbCodice.Lines)
+            Assert.Equal({"E", "2", "La riga numero 050 non esiste"}, {gf.fgErrori(1, 0), gf.fgErrori(1, 1), gf.fgErrori(1, 2)}.Select(Function(v) CStr(v)))
+
+            ' Salendo dalla riga 4 alla 3 la Legenda descrive "ST(3) = KK(6)".
+            gf.fctbCodice.Selection.Start = New Place(0, 3)
+            Tasto(gf, Keys.Up)
+            Assert.StartsWith("Assegnamento", gf.fctbDescrizione.Text)
+            Assert.Contains("CAMPO DI STAMPA (3)", gf.fctbDescrizione.Text)
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SalvaScriveRigheETestataERegistraEvento39()
+        Dim f = Ambiente.Principale()
+        Try
+            Dim gf = Apri(f, 3)
+            Dim eventi = Eventi39()
+            ' "KK(4) = KK(3) : 26" diventa "KK(4) = KK(3) : 22".
+            gf.fctbCodice.Selection.Start = New Place(gf.fctbCodice.Lines(2).Length, 2)
+            Tasto(gf, Keys.Back)
+            Scrivi(gf, "2")
+            gf.txtAnnotazioni.Text = "Giorni del mese"
+            RicercaTest.Premi(f, "Salva")
+
+            Assert.Equal("KK(4) = KK(3) : 22", Righe(3)(2))
+            Dim ta As New AppEroTableAdapters.Z_SCaTeTableAdapter
+            ta.Connection.ConnectionString = GlobConnString
+            Assert.Equal("Giorni del mese", ta.GetDataBy11(1, 3)(0).Annotazioni)
+            Assert.Equal(eventi + 1, Eventi39())
+            ' L'editor resta sulla voce salvata.
+            Assert.Equal({"GIORNI LAVORATI", "Sincronizzato con il database"}, {gf.txtDescrizione.Text, gf.ts_sincroDB.Text})
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConUnaRigaInErroreLaVoceNonSiSalvaEUnMessaggioLoDice()
+        Dim f = Ambiente.Principale()
+        Try
+            Dim gf = Apri(f, 3)
+            Dim prima = Righe(3)
+            gf.fctbCodice.Selection.Start = New Place(0, gf.fctbCodice.LinesCount - 1)
+            Scrivi(gf, "IF KK(4) > 0 GOTO 050")
+            Assert.Equal("E", gf.fgErrori(1, 0))
+
+            Ambiente.Rispondi("Galrira")
+            Assert.Contains("Galrira", RicercaTest.MessaggiDurante(Sub() RicercaTest.Premi(f, "Salva")))
+            Assert.Equal(prima, Righe(3))
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LaRigaScrittaSiCorreggeAllInvio()
+        Dim f = Ambiente.Principale()
+        Try
+            Dim gf = Apri(f, 3)
+            gf.fctbCodice.Selection.Start = New Place(0, gf.fctbCodice.LinesCount - 1)
+            Scrivi(gf, "if kk(1)=1 goto 5")
+            Tasto(gf, Keys.Enter)
+            Assert.Equal("IF KK(1) = 1 GOTO 005", gf.fctbCodice.Lines(5))
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub IGOTOSeguonoLeRigheInseriteETolte()
+        Dim f = Ambiente.Principale()
+        Try
+            ' Voce 2, riga 2: "IF KK(2) > 0 ... GOTO 004".
+            Dim gf = Apri(f, 2)
+            gf.fctbCodice.Selection.Start = New Place(0, 0)
+            Tasto(gf, Keys.Enter)
+            Assert.EndsWith("GOTO 005", gf.fctbCodice.Lines(2))
+            Tasto(gf, Keys.Back)
+            Assert.EndsWith("GOTO 004", gf.fctbCodice.Lines(1))
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+End Class
