@@ -611,7 +611,7 @@ Partial Public Class SistemaElaborazione
         Dim formGF As GestioneFormule
         formGF = Me.ActiveMdiChild
         Try
-            Dim vorig As Integer = Covo
+            Dim vorig As Integer = SelettoreCovDev1.Covo
             Dim g_string As String = ""
             Dim EsportaGruppo As New EsportaVoci
 
