@@ -608,6 +608,10 @@ Partial Public Class SistemaElaborazione
         Dim formula As String
 
         Dim contaErrori As Integer = 0
+        ' Emptied first, as SyntaxHighlight does, so index 0 is this check's first failure.
+        descrizioneErrori.Clear()
+        Error_Warning.Clear()
+        posizioneErrori.Clear()
 
         z_t.Connection = GlobEro
         z_r.Connection = GlobEro

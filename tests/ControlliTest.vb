@@ -1,0 +1,197 @@
+Imports FastColoredTextBoxNS
+
+''' <summary>
+''' I controlli sul codice (lavori 11, 12 e 13): trova e sostituisci e lo zoom dell'editor, l'elenco
+''' degli errori di tutte le voci, il confronto di due voci. Tutto parte dai pulsanti del nastro.
+''' </summary>
+Public Class ControlliTest
+
+    ''' <summary>
+    ''' Preme il pulsante del nastro con questa scritta, come l'utente.
+    ''' </summary>
+    Private Sub Premi(scritta As String)
+        Dim f = Ambiente.Principale()
+        Dim pulsante = f.C1Ribbon1.Controls.OfType(Of ToolStrip)().Where(Function(b) b.Dock = DockStyle.Fill).
+            SelectMany(Function(b) b.Items.Cast(Of ToolStripItem)()).First(Function(p) p.Text.Replace(vbLf, " ") = scritta)
+        pulsante.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Function Finestra(titolo As String) As Form
+        Return Application.OpenForms.Cast(Of Form)().First(Function(d) d.Text = titolo AndAlso d.Visible)
+    End Function
+
+    Private Sub Clicca(dialogo As Form, scritta As String)
+        dialogo.Controls.OfType(Of Button)().First(Function(b) b.Text = scritta).PerformClick()
+    End Sub
+
+    Private Sub Chiudi(f As SistemaElaborazione)
+        For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Text = "Trova" OrElse x.Text = "Sostituisci").ToList()
+            d.Close()
+        Next
+        For Each c In f.MdiChildren
+            c.Close()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    Private Function ApriVoce(covo As Integer) As GestioneFormule
+        Dim f = Ambiente.Principale()
+        Premi("Gestione Formule")
+        f.SelettoreCovDev1.Covo = covo
+        Application.DoEvents()
+        Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
+    End Function
+
+    <Fact>
+    Public Sub TrovaESostituisciCambianoIlCodiceEIlCursoreCambiaLoZoom()
+        Dim f = Ambiente.Principale()
+        Dim zoom = f.rbnGFdimensioniCodice.Value
+        Try
+            Dim gf = ApriVoce(6)
+            Premi("Cerca nel codice")
+            Dim trova = Finestra("Trova")
+            trova.Controls.OfType(Of TextBox)().First().Text = "GOTO"
+            Clicca(trova, "Trova successivo")
+            Assert.Equal("GOTO", gf.fctbCodice.SelectedText)
+
+            Dim prima = gf.fctbCodice.Text.Split({"KK(6)"}, StringSplitOptions.None).Length
+            Premi("Sostituisci nel codice")
+            Dim sostituisci = Finestra("Sostituisci")
+            Dim campi = sostituisci.Controls.OfType(Of TextBox)().ToList()
+            campi(0).Text = "KK(6)"
+            campi(1).Text = "KK(7)"
+            Clicca(sostituisci, "Trova successivo")
+            Clicca(sostituisci, "Sostituisci")
+            Assert.Equal(prima - 1, gf.fctbCodice.Text.Split({"KK(6)"}, StringSplitOptions.None).Length)
+            Assert.Contains("KK(7)", gf.fctbCodice.Text)
+
+            Dim nuovo = {150, 200, 250}.First(Function(z) z <> zoom AndAlso z <> gf.fctbCodice.Zoom)
+            f.rbnGFdimensioniCodice.Value = nuovo
+            Assert.Equal(nuovo, gf.fctbCodice.Zoom)
+        Finally
+            f.rbnGFdimensioniCodice.Value = zoom
+            Chiudi(f)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Le righe dell'elenco errori che riguardano la riga 2 della voce 6.
+    ''' </summary>
+    Private Function RigheVoce6(el As ElencoErrori) As List(Of Integer)
+        Dim g = el.fgErroriMultiVoce
+        Return Enumerable.Range(1, g.Rows.Count - 1).Where(Function(r) CStr(g(r, 0)) = "6" AndAlso CStr(g(r, 1)) = "2").ToList()
+    End Function
+
+    Private Function Controlla() As ElencoErrori
+        Ambiente.Rispondi("Procedere con il controllo\?")
+        Premi("Controllo Voci")
+        Return Ambiente.Principale().MdiChildren.OfType(Of ElencoErrori)().Single()
+    End Function
+
+    <Fact>
+    Public Sub ElencoErroriMostraLaRigaSbagliataAggiornaLaRimostraUnaVoltaEIlDoppioClickApreLaVoce()
+        Dim f = Ambiente.Principale()
+        Try
+            Dim el = Controlla()
+            Dim riga = Assert.Single(RigheVoce6(el))
+            Assert.Equal("  La riga numero 050 non esiste", el.fgErroriMultiVoce(riga, 4))
+
+            Ambiente.Rispondi("Procedere con il controllo\?")
+            Premi("Aggiorna")
+            riga = Assert.Single(RigheVoce6(el))
+
+            ' Il doppio click vero sulla riga, con la finestra principale attiva come la rende il
+            ' window manager quando l'utente ci clicca (Xvfb non ne ha).
+            Dim griglia As DataGridView = el.fgErroriMultiVoce.Controls(0)
+            Dim cella = griglia.GetCellDisplayRectangle(0, riga - 1, False)
+            Dim punto = griglia.PointToScreen(New Point(cella.X + 5, cella.Y + cella.Height \ 2))
+            Process.Start("xdotool", String.Format("search --sync --onlyvisible --name ""^ALAPAGPLUS - Sistema di calcolo"" windowfocus --sync mousemove --sync {0} {1} click --repeat 2 --delay 100 1", punto.X, punto.Y))
+            Dim fine = Now.AddSeconds(20)
+            While Not f.MdiChildren.OfType(Of GestioneFormule)().Any() AndAlso Now < fine
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
+            Dim aperta = Assert.Single(f.MdiChildren.OfType(Of GestioneFormule)())
+            Assert.Equal(6, aperta.GFCovo)
+            Assert.Contains("050", aperta.fctbCodice.Text)
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ElencoErroriNonPrendeLeDescrizioniDegliErroriDellEditor()
+        Dim f = Ambiente.Principale()
+        Try
+            ApriVoce(3).fctbCodice.Text = "XX"
+            Dim el = Controlla()
+            Assert.Equal("  La riga numero 050 non esiste", el.fgErroriMultiVoce(Assert.Single(RigheVoce6(el)), 4))
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Per ogni riga dell'editor lo sfondo che si vede sullo schermo: "verde", "rosso" o "".
+    ''' </summary>
+    Private Function Sfondi(tb As FastColoredTextBox) As String()
+        tb.Refresh()
+        Dim area = tb.RectangleToScreen(tb.ClientRectangle)
+        Using schermo As New Bitmap(area.Width, area.Height)
+            Using g = Graphics.FromImage(schermo)
+                g.CopyFromScreen(area.Location, Point.Empty, area.Size)
+            End Using
+            Return Enumerable.Range(0, tb.LinesCount).Select(
+                Function(i)
+                    Dim colori = Enumerable.Range(0, area.Width).Select(Function(x) schermo.GetPixel(x, i * tb.CharHeight + 1)).ToList()
+                    If colori.Any(Function(c) c.ToArgb() = Color.LightGreen.ToArgb()) Then Return "verde"
+                    If colori.Any(Function(c) c.R = 255 AndAlso c.G < 230 AndAlso c.G > 150 AndAlso Math.Abs(CInt(c.G) - c.B) < 8) Then Return "rosso"
+                    Return ""
+                End Function).ToArray()
+        End Using
+    End Function
+
+    Private Function Confronta(eroganteSel As Integer, voceSel As Integer, eroganteConf As Integer, voceConf As Integer) As ConfrontoVoci
+        Dim f = Ambiente.Principale()
+        ApriVoce(voceSel)
+        Premi("Confronta")
+        ' L'utente sceglie erogante e voce nelle due coppie di selettori.
+        f.SelettoreErog_select.CodE = eroganteSel
+        f.SelettoreVoce_select.Covo = voceSel
+        f.SelettoreErog_Conf.CodE = eroganteConf
+        f.SelettoreVoce_conf.Covo = voceConf
+        Assert.Equal({voceSel, voceConf}, {f.SelettoreVoce_select.Covo, f.SelettoreVoce_conf.Covo})
+        Return f.MdiChildren.OfType(Of ConfrontoVoci)().Single()
+    End Function
+
+    <Fact>
+    Public Sub ConfrontoDiDueVociColoraLeRigheCheStannoInUnaSola()
+        Dim f = Ambiente.Principale()
+        Try
+            ' La voce 1 dell'erogante 1 e quella dell'erogante 2 hanno in comune solo ST(3) = KK(1).
+            Dim cv = Confronta(1, 1, 2, 1)
+            Premi("Esegui Confronto")
+            Assert.Equal(cv.fctbSelezionata.GetLineText(3), cv.fctbConfronto.GetLineText(3))
+            Assert.StartsWith("ST(3)", cv.fctbSelezionata.GetLineText(3))
+            Assert.Equal({"rosso", "rosso", "", "", "rosso", ""}, Sfondi(cv.fctbSelezionata).Take(6))
+            Assert.Equal({"", "", "verde", "", "", "verde"}, Sfondi(cv.fctbConfronto).Take(6))
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConfrontoDellaStessaVoceERifiutato()
+        Dim f = Ambiente.Principale()
+        Try
+            Dim cv = Confronta(1, 6, 1, 6)
+            Ambiente.Rispondi("Galrira")
+            Premi("Esegui Confronto")
+            Assert.Equal("", cv.fctbConfronto.Text)
+        Finally
+            Chiudi(f)
+        End Try
+    End Sub
+
+End Class
