@@ -168,6 +168,11 @@ Public Class FileTest
             Assert.Equal(5, Leggi("SELECT COUNT(*) FROM Z_SCaRi WHERE CodErogante = 1 AND CoVo = @covo", 302))
         Finally
             ChiudiFinestre(f)
+            ' Le voci importate non restano per gli altri test, che cercano nelle voci d'esempio.
+            For Each covo In {301, 302}
+                Leggi("DELETE FROM Z_SCaRi WHERE CodErogante = 1 AND CoVo = @covo", covo)
+                Leggi("DELETE FROM Z_SCaTe WHERE CodErogante = 1 AND CoVo = @covo", covo)
+            Next
         End Try
     End Sub
 
