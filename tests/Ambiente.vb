@@ -59,9 +59,12 @@ Module Ambiente
     ''' farebbe l'utente: xdotool la cerca nel display dei test, scrive il testo e preme i tasti.
     ''' </summary>
     Public Sub Rispondi(titolo As String, Optional testo As String = Nothing, Optional tasti As String = "Return")
-        Dim comando = "timeout 30 xdotool search --sync --onlyvisible --name '^" & titolo & "$' windowfocus --sync"
-        If testo IsNot Nothing Then comando &= " key ctrl+a BackSpace && xdotool type '" & testo & "'"
-        Process.Start(New ProcessStartInfo("bash", "-c """ & comando & " && xdotool key " & tasti & """") With {.UseShellExecute = False})
+        ' La finestra può essere trovata prima di essere visibile e rifiutare il fuoco: si riprova.
+        Dim comando = "for i in $(seq 150); do w=$(xdotool search --onlyvisible --name '^" & titolo & "$' | tail -1); " &
+            "[ -n ""$w"" ] && timeout 2 xdotool windowfocus --sync $w 2>/dev/null && break; sleep 0.2; done"
+        If testo IsNot Nothing Then comando &= "; xdotool key ctrl+a BackSpace; xdotool type '" & testo & "'"
+        comando = (comando & "; xdotool key " & tasti).Replace("""", "\""")
+        Process.Start(New ProcessStartInfo("bash", "-c """ & comando & """") With {.UseShellExecute = False})
     End Sub
 
     ''' <summary>
