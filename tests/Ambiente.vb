@@ -81,4 +81,41 @@ Module Ambiente
                                End Sub
         timer.Start()
     End Sub
+
+    ''' <summary>
+    ''' Preme nel nastro l'elemento visibile con quel testo (l'intestazione di una scheda, un
+    ''' pulsante o una voce dei suoi menu), come l'utente con il mouse.
+    ''' </summary>
+    Public Sub Premi(f As SistemaElaborazione, testo As String)
+        Dim elementi As New List(Of ToolStripItem)
+        For Each barra In f.C1Ribbon1.Controls.OfType(Of ToolStrip)().Where(Function(b) b.Visible)
+            Raccogli(barra.Items, elementi)
+        Next
+        elementi.First(Function(x) x.Text.Replace(vbLf, " ") = testo AndAlso x.Available AndAlso x.Enabled).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Sub Raccogli(voci As ToolStripItemCollection, elementi As List(Of ToolStripItem))
+        For Each voce As ToolStripItem In voci
+            elementi.Add(voce)
+            If TypeOf voce Is ToolStripDropDownItem Then Raccogli(CType(voce, ToolStripDropDownItem).DropDownItems, elementi)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Esegue azione e dà i titoli delle finestre modali (MsgBox) apparse nel frattempo; a
+    ''' rispondere è Ambiente.Rispondi, chiamata prima.
+    ''' </summary>
+    Public Function MessaggiDurante(azione As Action) As List(Of String)
+        Dim titoli As New List(Of String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub() titoli.AddRange(Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal).Select(Function(m) m.Text))
+        timer.Start()
+        Try
+            azione()
+        Finally
+            timer.Stop()
+        End Try
+        Return titoli
+    End Function
 End Module

@@ -15,15 +15,6 @@ Public Class FileTest
     End Sub
 
     ''' <summary>
-    ''' Preme nel nastro l'elemento visibile con quel testo (scheda o pulsante).
-    ''' </summary>
-    Private Sub Premi(f As SistemaElaborazione, testo As String)
-        Dim elementi = f.C1Ribbon1.Controls.OfType(Of ToolStrip)().Where(Function(b) b.Visible).SelectMany(Function(b) b.Items.Cast(Of ToolStripItem)())
-        elementi.First(Function(x) x.Text.Replace(vbLf, " ") = testo AndAlso x.Available AndAlso x.Enabled).PerformClick()
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>
     ''' Apre Gestione Formule sulla voce 2 (scelta nel selettore, così l'editor la carica).
     ''' </summary>
     Private Function ApriVoce2(f As SistemaElaborazione) As GestioneFormule

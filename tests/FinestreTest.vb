@@ -13,8 +13,8 @@ Public Class FinestreTest
     Private Const Titolo As String = "^ALAPAGPLUS - Sistema di calcolo"
 
     Private Function Apri(f As SistemaElaborazione) As GestioneFormule
-        RicercaTest.Premi(f, "SISTEMA DI CALCOLO")
-        RicercaTest.Premi(f, "Gestione Formule")
+        Ambiente.Premi(f, "SISTEMA DI CALCOLO")
+        Ambiente.Premi(f, "Gestione Formule")
         Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
     End Function
 
@@ -79,19 +79,19 @@ Public Class FinestreTest
         Dim f = Ambiente.Principale()
         Try
             Apri(f)
-            RicercaTest.Premi(f, "SISTEMA DI CALCOLO")
-            RicercaTest.Premi(f, "Ricerca Parametri")
-            RicercaTest.Premi(f, "VISUALIZZA")
-            RicercaTest.Premi(f, "Sovrapponi")
+            Ambiente.Premi(f, "SISTEMA DI CALCOLO")
+            Ambiente.Premi(f, "Ricerca Parametri")
+            Ambiente.Premi(f, "VISUALIZZA")
+            Ambiente.Premi(f, "Sovrapponi")
             Dim finestre = f.MdiChildren.OrderBy(Function(c) c.Left).ToArray()
             Assert.Equal(2, finestre.Length)
             Assert.All(finestre, Sub(c) Assert.Equal(FormWindowState.Normal, c.WindowState))
             Assert.True(finestre(0).Top < finestre(1).Top AndAlso finestre(0).Left < finestre(1).Left)
-            RicercaTest.Premi(f, "Affianca Verticalmente")
+            Ambiente.Premi(f, "Affianca Verticalmente")
             finestre = f.MdiChildren.OrderBy(Function(c) c.Left).ToArray()
             Assert.Equal(finestre(0).Top, finestre(1).Top)
             Assert.Equal(finestre(0).Right, finestre(1).Left)
-            RicercaTest.Premi(f, "Affianca Orizzontalmente")
+            Ambiente.Premi(f, "Affianca Orizzontalmente")
             finestre = f.MdiChildren.OrderBy(Function(c) c.Top).ToArray()
             Assert.Equal(finestre(0).Left, finestre(1).Left)
             Assert.Equal(finestre(0).Bottom, finestre(1).Top)
@@ -128,8 +128,8 @@ Public Class FinestreTest
             gf.SplitContainer2.SplitterDistance = divisore2 + 40
             f.rbnGFdimensioniCodice.Value = 150
             Assert.Equal(150, gf.fctbCodice.Zoom)
-            RicercaTest.Premi(f, "FILE")
-            RicercaTest.Premi(f, "Chiudi")
+            Ambiente.Premi(f, "FILE")
+            Ambiente.Premi(f, "Chiudi")
             Assert.Empty(f.MdiChildren)
             gf = Apri(f)
             Assert.Equal(divisore1 - 100, gf.SplitContainer1.SplitterDistance)
@@ -140,8 +140,8 @@ Public Class FinestreTest
             gf.SplitContainer1.SplitterDistance = divisore1
             gf.SplitContainer2.SplitterDistance = divisore2
             f.rbnGFdimensioniCodice.Value = 100
-            RicercaTest.Premi(f, "FILE")
-            RicercaTest.Premi(f, "Chiudi")
+            Ambiente.Premi(f, "FILE")
+            Ambiente.Premi(f, "Chiudi")
         Finally
             Chiudi(f)
         End Try
@@ -194,7 +194,7 @@ Public Class FinestreTest
                                       End Sub)
             Assert.NotEmpty(aperte)
             Assert.All(aperte, Sub(a) Assert.Equal(Guida & "arrotondamento_di_variabili.htm", a))
-            Assert.Equal({Guida & "index.htm"}, PagineAperte({Guida & "index.htm"}, Sub() RicercaTest.Premi(f, "Guida in linea")))
+            Assert.Equal({Guida & "index.htm"}, PagineAperte({Guida & "index.htm"}, Sub() Ambiente.Premi(f, "Guida in linea")))
         Finally
             Chiudi(f)
         End Try

@@ -10,8 +10,8 @@ Imports FastColoredTextBoxNS
 Public Class GestioneFormuleTest
 
     Private Function Apri(f As SistemaElaborazione, voce As Integer) As GestioneFormule
-        RicercaTest.Premi(f, "SISTEMA DI CALCOLO")
-        RicercaTest.Premi(f, "Gestione Formule")
+        Ambiente.Premi(f, "SISTEMA DI CALCOLO")
+        Ambiente.Premi(f, "Gestione Formule")
         f.SelettoreCovDev1.Covo = voce
         Application.DoEvents()
         Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
@@ -89,7 +89,7 @@ Public Class GestioneFormuleTest
             Tasto(gf, Keys.Back)
             Scrivi(gf, "2")
             gf.txtAnnotazioni.Text = "Giorni del mese"
-            RicercaTest.Premi(f, "Salva")
+            Ambiente.Premi(f, "Salva")
 
             Assert.Equal("KK(4) = KK(3) : 22", Righe(3)(2))
             Dim ta As New AppEroTableAdapters.Z_SCaTeTableAdapter
@@ -114,7 +114,7 @@ Public Class GestioneFormuleTest
             Assert.Equal("E", gf.fgErrori(1, 0))
 
             Ambiente.Rispondi("Galrira")
-            Assert.Contains("Galrira", RicercaTest.MessaggiDurante(Sub() RicercaTest.Premi(f, "Salva")))
+            Assert.Contains("Galrira", Ambiente.MessaggiDurante(Sub() Ambiente.Premi(f, "Salva")))
             Assert.Equal(prima, Righe(3))
         Finally
             Chiudi(f)

@@ -27,8 +27,8 @@ Public Class ReportTest
 
     Private Sub ApriDalNastro(f As SistemaElaborazione, pulsante As String, risposta As String)
         Ambiente.Rispondi("Selezione testate", risposta)
-        RicercaTest.Premi(f, "SISTEMA DI CALCOLO")
-        RicercaTest.Premi(f, pulsante)
+        Ambiente.Premi(f, "SISTEMA DI CALCOLO")
+        Ambiente.Premi(f, pulsante)
     End Sub
 
     ''' <summary>
@@ -51,7 +51,7 @@ Public Class ReportTest
             Report(f).chiudi()
 
             Ambiente.Rispondi("Galrira")
-            Assert.Contains("Galrira", RicercaTest.MessaggiDurante(Sub() ApriDalNastro(f, "Elenco Testate", "31/31/2024")))
+            Assert.Contains("Galrira", Ambiente.MessaggiDurante(Sub() ApriDalNastro(f, "Elenco Testate", "31/31/2024")))
             Assert.Empty(f.MdiChildren)
         Finally
             For Each c In f.MdiChildren : c.Close() : Next
@@ -81,24 +81,24 @@ Public Class ReportTest
     Public Sub DettaglioVoceDalDatabaseEDalTestoDellEditor()
         Dim f = Ambiente.Principale()
         Try
-            RicercaTest.Premi(f, "SISTEMA DI CALCOLO")
-            RicercaTest.Premi(f, "Gestione Formule")
+            Ambiente.Premi(f, "SISTEMA DI CALCOLO")
+            Ambiente.Premi(f, "Gestione Formule")
             Dim gf = f.MdiChildren.OfType(Of GestioneFormule)().Single()
             f.SelettoreCovDev1.Covo = 2
             Application.DoEvents()
             Dim editor = gf.fctbCodice.Lines.Select(Function(l) Compatta(l)).ToList()
             Assert.Equal("KK(2) = RV(1) X 0.0919 'quota a carico dipendente", editor(0))
 
-            RicercaTest.Premi(f, "Dettaglio Tabulato")
+            Ambiente.Premi(f, "Dettaglio Tabulato")
             Assert.Equal({"2"}, Voci(f))
             Assert.Equal(5, Righe(f, "2").Count)
             Assert.Equal("KK(2) = RV(1) X 0.0919 'quota a carico dipendente", Righe(f, "2")(0))
-            RicercaTest.Premi(f, "Chiudi")
+            Ambiente.Premi(f, "Chiudi")
             ' Mono non alza MdiChildActivate quando si chiude la finestra attiva: l'utente torna
             ' all'editor attivandolo.
             gf.Activate()
 
-            RicercaTest.Premi(f, "Dettaglio Galrira")
+            Ambiente.Premi(f, "Dettaglio Galrira")
             Assert.Equal({"2"}, Voci(f))
             Assert.Equal(editor, Righe(f, "2"))
         Finally

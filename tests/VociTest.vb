@@ -7,15 +7,6 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class VociTest
 
-    ''' <summary>
-    ''' Preme nel nastro l'elemento visibile e abilitato con quel testo, come l'utente con il mouse.
-    ''' </summary>
-    Private Sub Premi(f As SistemaElaborazione, testo As String)
-        f.C1Ribbon1.Controls.OfType(Of ToolStrip)().Where(Function(b) b.Visible).SelectMany(Function(b) b.Items.Cast(Of ToolStripItem)()) _
-            .First(Function(x) x.Text.Replace(vbLf, " ") = testo AndAlso x.Available AndAlso x.Enabled).PerformClick()
-        Application.DoEvents()
-    End Sub
-
     Private Function ApriEditor(f As SistemaElaborazione, voce As Integer) As GestioneFormule
         Premi(f, "SISTEMA DI CALCOLO")
         Premi(f, "Gestione Formule")
