@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Data.SqlClient
 
 ''' <summary>
 ''' Un solo server sostitutivo di SQL Server (stubs/SqlServer) per tutta l'esecuzione, su una porta
@@ -60,8 +61,9 @@ Module Ambiente
     ''' </summary>
     Public Sub Rispondi(titolo As String, Optional testo As String = Nothing, Optional tasti As String = "Return")
         ' La finestra può essere trovata prima di essere visibile e rifiutare il fuoco: si riprova.
+        ' Poi, come l'utente che la legge, si attende un attimo prima di rispondere.
         Dim comando = "for i in $(seq 150); do w=$(xdotool search --onlyvisible --name '^" & titolo & "$' | tail -1); " &
-            "[ -n ""$w"" ] && timeout 2 xdotool windowfocus --sync $w 2>/dev/null && break; sleep 0.2; done"
+            "[ -n ""$w"" ] && timeout 2 xdotool windowfocus --sync $w 2>/dev/null && break; sleep 0.2; done; sleep 0.3"
         If testo IsNot Nothing Then comando &= "; xdotool key ctrl+a BackSpace; xdotool type '" & testo & "'"
         comando = (comando & "; xdotool key " & tasti).Replace("""", "\""")
         Process.Start(New ProcessStartInfo("bash", "-c """ & comando & """") With {.UseShellExecute = False})
@@ -117,5 +119,34 @@ Module Ambiente
             timer.Stop()
         End Try
         Return titoli
+    End Function
+
+    ''' <summary>
+    ''' Apre Gestione Formule dal nastro e sceglie la voce nel selettore, così l'editor la carica.
+    ''' </summary>
+    Public Function ApriEditor(f As SistemaElaborazione, voce As Integer) As GestioneFormule
+        Premi(f, "SISTEMA DI CALCOLO")
+        Premi(f, "Gestione Formule")
+        ' La finestra finisce di mostrarsi (e di legare le sue liste) prima della scelta, come per l'utente.
+        For i = 1 To 5
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+        f.SelettoreCovDev1.Covo = voce
+        Application.DoEvents()
+        Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
+    End Function
+
+    Public Function Righe(voce As Integer) As String()
+        Dim ta As New AppEroTableAdapters.Z_SCaRiTableAdapter
+        ta.Connection.ConnectionString = GlobConnString
+        Return db2txt.ConvertV(ta.GetDataBy11(1, voce)).Cast(Of String)().ToArray()
+    End Function
+
+    Public Function Eventi(operazione As Integer) As Integer
+        Using cmd As New SqlCommand("SELECT COUNT(*) FROM A_RegistroEventi WHERE Operazione = @op", GlobGen)
+            cmd.Parameters.AddWithValue("@op", operazione)
+            Return cmd.ExecuteScalar()
+        End Using
     End Function
 End Module

@@ -15,17 +15,6 @@ Public Class FileTest
     End Sub
 
     ''' <summary>
-    ''' Apre Gestione Formule sulla voce 2 (scelta nel selettore, così l'editor la carica).
-    ''' </summary>
-    Private Function ApriVoce2(f As SistemaElaborazione) As GestioneFormule
-        Premi(f, "SISTEMA DI CALCOLO")
-        Premi(f, "Gestione Formule")
-        f.SelettoreCovDev1.Covo = 2
-        Application.DoEvents()
-        Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
-    End Function
-
-    ''' <summary>
     ''' La testata (senza descrizione) e il codice come li mostra l'editor.
     ''' </summary>
     Private Function Mostrata(gf As GestioneFormule) As String
@@ -66,19 +55,6 @@ Public Class FileTest
         timer.Start()
     End Sub
 
-    ''' <summary>
-    ''' I titoli delle finestre modali aperte mentre l'azione gira.
-    ''' </summary>
-    Private Function FinestreDurante(azione As Action) As List(Of String)
-        Dim titoli As New List(Of String)
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub() titoli.AddRange(Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal).Select(Function(m) m.Text))
-        timer.Start()
-        azione()
-        timer.Stop()
-        Return titoli
-    End Function
-
     Private Sub ChiudiFinestre(f As SistemaElaborazione)
         For Each c In f.MdiChildren : c.Close() : Next
         Application.DoEvents()
@@ -88,7 +64,7 @@ Public Class FileTest
     Public Sub EsportaVoceLaRileggeImportaDaFileEsportaGruppoScriveLeVociScelte()
         Dim f = Ambiente.Principale()
         Try
-            Dim gf = ApriVoce2(f)
+            Dim gf = ApriEditor(f, 2)
             Dim voce2 = Mostrata(gf)
             Dim file = Path.Combine(cartella, "voce.lap")
             Premi(f, "FILE")
@@ -137,7 +113,7 @@ Public Class FileTest
     Public Sub ImportaGruppoConSalvaTutteSalvaOgniVoce()
         Dim f = Ambiente.Principale()
         Try
-            Dim gf = ApriVoce2(f)
+            Dim gf = ApriEditor(f, 2)
             Dim v2 = gf.creaFiledaEsportare().Replace("<CoVo>2</CoVo>", "<CoVo>302</CoVo>")
             f.SelettoreCovDev1.Covo = 1
             Application.DoEvents()
@@ -175,7 +151,7 @@ Public Class FileTest
     Public Sub VoceDiAltroEroganteOFileCheNonEUnaVoceSonoRifiutati()
         Dim f = Ambiente.Principale()
         Try
-            Dim gf = ApriVoce2(f)
+            Dim gf = ApriEditor(f, 2)
             Dim codice = gf.fctbCodice.Text
             Dim file = Path.Combine(cartella, "erogante2.lap")
             IO.File.WriteAllText(file, gf.creaFiledaEsportare().Replace("<CodErogante>1</CodErogante><CoVo>2</CoVo>", "<CodErogante>2</CodErogante><CoVo>303</CoVo>"))
@@ -185,7 +161,7 @@ Public Class FileTest
                                                   End Sub)
             ScegliFile("Seleziona un file da importare", file)
             Ambiente.Rispondi("Galrira")
-            Dim finestre = FinestreDurante(Sub()
+            Dim finestre = MessaggiDurante(Sub()
                                                Premi(f, "FILE")
                                                Premi(f, "Importa Gruppo")
                                            End Sub)
@@ -197,7 +173,7 @@ Public Class FileTest
             IO.File.WriteAllText(testo, "KK(9) = 1")
             ScegliFile("Seleziona un file da importare", testo)
             Ambiente.Rispondi("Galrira")
-            Assert.Contains("Galrira", FinestreDurante(Sub() Premi(f, "Importa su voce corrente")))
+            Assert.Contains("Galrira", MessaggiDurante(Sub() Premi(f, "Importa su voce corrente")))
             Assert.Equal(codice, gf.fctbCodice.Text)
         Finally
             ChiudiFinestre(f)
@@ -208,7 +184,7 @@ Public Class FileTest
     Public Sub SalvaSuFileEApriDaFileRiportanoLoStessoCodice()
         Dim f = Ambiente.Principale()
         Try
-            Dim gf = ApriVoce2(f)
+            Dim gf = ApriEditor(f, 2)
             Dim codice = gf.fctbCodice.Text.Trim()
             Dim file = Path.Combine(cartella, "codice.txt")
             Premi(f, "OPERAZIONI SUL CODICE")

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.Reflection
 Imports FastColoredTextBoxNS
 
@@ -8,14 +7,6 @@ Imports FastColoredTextBoxNS
 ''' Salva soltanto la voce 3; le altre voci si cambiano solo nell'editor.
 ''' </summary>
 Public Class GestioneFormuleTest
-
-    Private Function Apri(f As SistemaElaborazione, voce As Integer) As GestioneFormule
-        Ambiente.Premi(f, "SISTEMA DI CALCOLO")
-        Ambiente.Premi(f, "Gestione Formule")
-        f.SelettoreCovDev1.Covo = voce
-        Application.DoEvents()
-        Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
-    End Function
 
     Private Sub Chiudi(f As SistemaElaborazione)
         For Each c In f.MdiChildren : c.Close() : Next
@@ -41,24 +32,11 @@ Public Class GestioneFormuleTest
         Application.DoEvents()
     End Sub
 
-    Private Function Righe(voce As Integer) As String()
-        Dim ta As New AppEroTableAdapters.Z_SCaRiTableAdapter
-        ta.Connection.ConnectionString = GlobConnString
-        Return db2txt.ConvertV(ta.GetDataBy11(1, voce)).Cast(Of String)().ToArray()
-    End Function
-
-    Private Function Eventi39() As Integer
-        Using cmd As New SqlCommand("SELECT COUNT(*) FROM A_RegistroEventi WHERE Operazione = @op", GlobGen)
-            cmd.Parameters.AddWithValue("@op", 39)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     <Fact>
     Public Sub AprireLaVoce6NeCaricaTestataERigheConLErroreELaLegenda()
         Dim f = Ambiente.Principale()
         Try
-            Dim gf = Apri(f, 6)
+            Dim gf = ApriEditor(f, 6)
             Assert.Equal("STRAORDINARI", gf.txtDescrizione.Text)
             Assert.Equal({"C", "S", "S", "N", "+"}, {gf.cmbTipo.SelectedValue, gf.cmbINPS.SelectedValue, gf.cmbIRPEF.SelectedValue, gf.cmbTFR.SelectedValue, gf.cmbDP1201.SelectedValue})
             ' Qual 1: solo i dirigenti; STCe: "Non stampare su cedolino".
@@ -82,8 +60,8 @@ Public Class GestioneFormuleTest
     Public Sub SalvaScriveRigheETestataERegistraEvento39()
         Dim f = Ambiente.Principale()
         Try
-            Dim gf = Apri(f, 3)
-            Dim eventi = Eventi39()
+            Dim gf = ApriEditor(f, 3)
+            Dim registrati = Eventi(39)
             ' "KK(4) = KK(3) : 26" diventa "KK(4) = KK(3) : 22".
             gf.fctbCodice.Selection.Start = New Place(gf.fctbCodice.Lines(2).Length, 2)
             Tasto(gf, Keys.Back)
@@ -95,7 +73,7 @@ Public Class GestioneFormuleTest
             Dim ta As New AppEroTableAdapters.Z_SCaTeTableAdapter
             ta.Connection.ConnectionString = GlobConnString
             Assert.Equal("Giorni del mese", ta.GetDataBy11(1, 3)(0).Annotazioni)
-            Assert.Equal(eventi + 1, Eventi39())
+            Assert.Equal(registrati + 1, Eventi(39))
             ' L'editor resta sulla voce salvata.
             Assert.Equal({"GIORNI LAVORATI", "Sincronizzato con il database"}, {gf.txtDescrizione.Text, gf.ts_sincroDB.Text})
         Finally
@@ -107,7 +85,7 @@ Public Class GestioneFormuleTest
     Public Sub ConUnaRigaInErroreLaVoceNonSiSalvaEUnMessaggioLoDice()
         Dim f = Ambiente.Principale()
         Try
-            Dim gf = Apri(f, 3)
+            Dim gf = ApriEditor(f, 3)
             Dim prima = Righe(3)
             gf.fctbCodice.Selection.Start = New Place(0, gf.fctbCodice.LinesCount - 1)
             Scrivi(gf, "IF KK(4) > 0 GOTO 050")
@@ -125,7 +103,7 @@ Public Class GestioneFormuleTest
     Public Sub LaRigaScrittaSiCorreggeAllInvio()
         Dim f = Ambiente.Principale()
         Try
-            Dim gf = Apri(f, 3)
+            Dim gf = ApriEditor(f, 3)
             gf.fctbCodice.Selection.Start = New Place(0, gf.fctbCodice.LinesCount - 1)
             Scrivi(gf, "if kk(1)=1 goto 5")
             Tasto(gf, Keys.Enter)
@@ -140,7 +118,7 @@ Public Class GestioneFormuleTest
         Dim f = Ambiente.Principale()
         Try
             ' Voce 2, riga 2: "IF KK(2) > 0 ... GOTO 004".
-            Dim gf = Apri(f, 2)
+            Dim gf = ApriEditor(f, 2)
             gf.fctbCodice.Selection.Start = New Place(0, 0)
             Tasto(gf, Keys.Enter)
             Assert.EndsWith("GOTO 005", gf.fctbCodice.Lines(2))

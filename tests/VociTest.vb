@@ -1,5 +1,3 @@
-Imports System.Data.SqlClient
-
 ''' <summary>
 ''' Nuova voce, eliminazione e duplicazione (lavori 5, 6 e 7) come le fa l'utente dal nastro di
 ''' Gestione Formule, con i dialoghi NuovaVoce, frmEliminaVoce e SelezionaVoceLibera. Crea e
@@ -7,31 +5,10 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class VociTest
 
-    Private Function ApriEditor(f As SistemaElaborazione, voce As Integer) As GestioneFormule
-        Premi(f, "SISTEMA DI CALCOLO")
-        Premi(f, "Gestione Formule")
-        f.SelettoreCovDev1.Covo = voce
-        Application.DoEvents()
-        Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
-    End Function
-
     Private Function Testata(voce As Integer) As AppEro.Z_SCaTeDataTable
         Dim t As New AppEroTableAdapters.Z_SCaTeTableAdapter
         t.Connection.ConnectionString = GlobConnString
         Return t.GetDataBy11(1, voce)
-    End Function
-
-    Private Function Righe(voce As Integer) As String()
-        Dim r As New AppEroTableAdapters.Z_SCaRiTableAdapter
-        r.Connection.ConnectionString = GlobConnString
-        Return db2txt.ConvertV(r.GetDataBy11(1, voce)).Cast(Of String)().ToArray()
-    End Function
-
-    Private Function Eventi(operazione As Integer) As Integer
-        Using cmd As New SqlCommand("SELECT COUNT(*) FROM A_RegistroEventi WHERE Operazione = @op", GlobGen)
-            cmd.Parameters.AddWithValue("@op", operazione)
-            Return cmd.ExecuteScalar()
-        End Using
     End Function
 
     ''' <summary>
