@@ -132,6 +132,8 @@ Module Ambiente
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Next
+        ' Anche se il selettore mostra già quella voce, l'utente la sceglie: la scelta si rifà da capo.
+        f.SelettoreCovDev1.Covo = 0
         f.SelettoreCovDev1.Covo = voce
         Application.DoEvents()
         Return f.MdiChildren.OfType(Of GestioneFormule)().Single()

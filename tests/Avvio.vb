@@ -8,6 +8,12 @@ Module Avvio
     Function Main() As Integer
         Dim argomenti As New List(Of String) From {GetType(Avvio).Assembly.Location, "-parallel", "none", "-noappdomain"}
         argomenti.AddRange(Environ("XUNIT_ARGS").Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
-        Return AppDomain.CurrentDomain.ExecuteAssembly(Environ("XUNIT_CONSOLE"), argomenti.ToArray())
+        Dim esito = AppDomain.CurrentDomain.ExecuteAssembly(Environ("XUNIT_CONSOLE"), argomenti.ToArray())
+        ' Le finestre rimaste si chiudono qui: lasciate ai finalizzatori dell'uscita, Mono le
+        ' smonta in ordine sparso e può fallire dopo che i test sono finiti.
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Return esito
     End Function
 End Module
