@@ -11,15 +11,11 @@ Option Explicit On
 Partial Public Class AppEro
     Inherits Global.System.Data.DataSet
     
-    Private tableG_AnaErog As G_AnaErogDataTable
-    
     Private tableG_AnaErog1 As G_AnaErog1DataTable
     
     Private tableZ_SCaTe As Z_SCaTeDataTable
     
     Private tableZ_SCaTe1 As Z_SCaTe1DataTable
-    
-    Private tableZ_SCaRi As Z_SCaRiDataTable
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
@@ -29,12 +25,6 @@ Partial Public Class AppEro
         Me.InitClass
         Me.EndInit
     End Sub
-    
-    Public ReadOnly Property G_AnaErog() As G_AnaErogDataTable
-        Get
-            Return Me.tableG_AnaErog
-        End Get
-    End Property
     
     Public ReadOnly Property G_AnaErog1() As G_AnaErog1DataTable
         Get
@@ -54,24 +44,14 @@ Partial Public Class AppEro
         End Get
     End Property
     
-    Public ReadOnly Property Z_SCaRi() As Z_SCaRiDataTable
-        Get
-            Return Me.tableZ_SCaRi
-        End Get
-    End Property
-    
     Private Sub InitClass()
         Me.DataSetName = "AppEro"
-        Me.tableG_AnaErog = New G_AnaErogDataTable()
-        MyBase.Tables.Add(Me.tableG_AnaErog)
         Me.tableG_AnaErog1 = New G_AnaErog1DataTable()
         MyBase.Tables.Add(Me.tableG_AnaErog1)
         Me.tableZ_SCaTe = New Z_SCaTeDataTable()
         MyBase.Tables.Add(Me.tableZ_SCaTe)
         Me.tableZ_SCaTe1 = New Z_SCaTe1DataTable()
         MyBase.Tables.Add(Me.tableZ_SCaTe1)
-        Me.tableZ_SCaRi = New Z_SCaRiDataTable()
-        MyBase.Tables.Add(Me.tableZ_SCaRi)
     End Sub
     
     ''' <summary>

@@ -11,10 +11,6 @@ Option Explicit On
 Partial Public Class AppGen
     Inherits Global.System.Data.DataSet
     
-    Private tableA_Utenti As A_UtentiDataTable
-    
-    Private tableA_Abilitazioni As A_AbilitazioniDataTable
-    
     Private tableT_TabSCTipo As T_TabSCTipoDataTable
     
     Private tableT_TabSCINPS As T_TabSCINPSDataTable
@@ -25,8 +21,6 @@ Partial Public Class AppGen
     
     Private tabletipiTot As tipiTotDataTable
     
-    Private tableW_TmpStampa As W_TmpStampaDataTable
-    
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
     Public Sub New()
@@ -35,18 +29,6 @@ Partial Public Class AppGen
         Me.InitClass
         Me.EndInit
     End Sub
-    
-    Public ReadOnly Property A_Utenti() As A_UtentiDataTable
-        Get
-            Return Me.tableA_Utenti
-        End Get
-    End Property
-    
-    Public ReadOnly Property A_Abilitazioni() As A_AbilitazioniDataTable
-        Get
-            Return Me.tableA_Abilitazioni
-        End Get
-    End Property
     
     Public ReadOnly Property T_TabSCTipo() As T_TabSCTipoDataTable
         Get
@@ -78,18 +60,8 @@ Partial Public Class AppGen
         End Get
     End Property
     
-    Public ReadOnly Property W_TmpStampa() As W_TmpStampaDataTable
-        Get
-            Return Me.tableW_TmpStampa
-        End Get
-    End Property
-    
     Private Sub InitClass()
         Me.DataSetName = "AppGen"
-        Me.tableA_Utenti = New A_UtentiDataTable()
-        MyBase.Tables.Add(Me.tableA_Utenti)
-        Me.tableA_Abilitazioni = New A_AbilitazioniDataTable()
-        MyBase.Tables.Add(Me.tableA_Abilitazioni)
         Me.tableT_TabSCTipo = New T_TabSCTipoDataTable()
         MyBase.Tables.Add(Me.tableT_TabSCTipo)
         Me.tableT_TabSCINPS = New T_TabSCINPSDataTable()
@@ -100,8 +72,6 @@ Partial Public Class AppGen
         MyBase.Tables.Add(Me.tableT_TabSCTFR)
         Me.tabletipiTot = New tipiTotDataTable()
         MyBase.Tables.Add(Me.tabletipiTot)
-        Me.tableW_TmpStampa = New W_TmpStampaDataTable()
-        MyBase.Tables.Add(Me.tableW_TmpStampa)
     End Sub
     
     ''' <summary>
@@ -298,12 +268,6 @@ Partial Public Class AppGen
             Me.InitClass
             Me.EndInit
         End Sub
-        
-        Default Public ReadOnly Property Item(ByVal index As Integer) As W_TmpStampaRow
-            Get
-                Return CType(Me.Rows(index),W_TmpStampaRow)
-            End Get
-        End Property
         
         Protected Overrides Function CreateInstance() As Global.System.Data.DataTable
             Return New W_TmpStampaDataTable()
@@ -2938,13 +2902,10 @@ Namespace AppGenTableAdapters
         
         Private _commandCollection() As Global.System.Data.SqlClient.SqlCommand
         
-        Private _clearBeforeFill As Boolean
-        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Sub New()
             MyBase.New
-            Me.ClearBeforeFill = true
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -2988,17 +2949,6 @@ Namespace AppGenTableAdapters
                 End If
                 Return Me._commandCollection
             End Get
-        End Property
-        
-        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public Property ClearBeforeFill() As Boolean
-            Get
-                Return Me._clearBeforeFill
-            End Get
-            Set
-                Me._clearBeforeFill = value
-            End Set
         End Property
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -3058,13 +3008,10 @@ Namespace AppGenTableAdapters
         
         Private _commandCollection() As Global.System.Data.SqlClient.SqlCommand
         
-        Private _clearBeforeFill As Boolean
-        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Sub New()
             MyBase.New
-            Me.ClearBeforeFill = true
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -3108,17 +3055,6 @@ Namespace AppGenTableAdapters
                 End If
                 Return Me._commandCollection
             End Get
-        End Property
-        
-        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public Property ClearBeforeFill() As Boolean
-            Get
-                Return Me._clearBeforeFill
-            End Get
-            Set
-                Me._clearBeforeFill = value
-            End Set
         End Property
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -3778,13 +3714,10 @@ Namespace AppGenTableAdapters
         
         Private _commandCollection() As Global.System.Data.SqlClient.SqlCommand
         
-        Private _clearBeforeFill As Boolean
-        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Sub New()
             MyBase.New
-            Me.ClearBeforeFill = true
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
@@ -3828,17 +3761,6 @@ Namespace AppGenTableAdapters
                 End If
                 Return Me._commandCollection
             End Get
-        End Property
-        
-        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
-        Public Property ClearBeforeFill() As Boolean
-            Get
-                Return Me._clearBeforeFill
-            End Get
-            Set
-                Me._clearBeforeFill = value
-            End Set
         End Property
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _

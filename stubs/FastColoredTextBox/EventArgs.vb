@@ -17,32 +17,28 @@ Namespace FastColoredTextBoxNS
     End Class
 
     ''' <summary>
-    ''' Index è la prima riga nuova (base 0), Count quante ne sono nate.
+    ''' Index è la prima riga nuova (base 0).
     ''' </summary>
     Public Class LineInsertedEventArgs
         Inherits EventArgs
 
         Public ReadOnly Property Index As Integer
-        Public ReadOnly Property Count As Integer
 
-        Public Sub New(index As Integer, count As Integer)
+        Public Sub New(index As Integer)
             Me.Index = index
-            Me.Count = count
         End Sub
     End Class
 
     ''' <summary>
-    ''' Index è la prima riga tolta (base 0, com'era prima), Count quante ne sono sparite.
+    ''' Index è la prima riga tolta (base 0, com'era prima).
     ''' </summary>
     Public Class LineRemovedEventArgs
         Inherits EventArgs
 
         Public ReadOnly Property Index As Integer
-        Public ReadOnly Property Count As Integer
 
-        Public Sub New(index As Integer, count As Integer)
+        Public Sub New(index As Integer)
             Me.Index = index
-            Me.Count = count
         End Sub
     End Class
 

@@ -220,8 +220,8 @@ Namespace FastColoredTextBoxNS
             AggiornaDimensioni()
             Invalidate()
 
-            If differenza > 0 Then RaiseEvent LineInserted(Me, New LineInsertedEventArgs(da.iLine + 1, differenza))
-            If differenza < 0 Then RaiseEvent LineRemoved(Me, New LineRemovedEventArgs(da.iLine + 1, -differenza))
+            If differenza > 0 Then RaiseEvent LineInserted(Me, New LineInsertedEventArgs(da.iLine + 1))
+            If differenza < 0 Then RaiseEvent LineRemoved(Me, New LineRemovedEventArgs(da.iLine + 1))
 
             If cursore = CURSORE_DOPO Then
                 selezione.Imposta(fine, fine)
