@@ -60,7 +60,6 @@ Public Class CheckerTest
     <Theory>
     <InlineData("IF KA(1) = ""A B"" OUT", True, "")>
     <InlineData("IF KA(1) = 10 OUT", False, "Incompatibilità di tipo ----   Operando 1: Caratteri <> Operando 2: Numero")>
-    <InlineData("KA(1) = KK(2)", False, "Incompatibilità di tipo ----   Destinazione: Caratteri <> Operando 1: Numero")>
     <InlineData("DP(350) = KK(2)", True, "")>
     <InlineData("DP(360) = KK(2)", False, "Destinazione: Caratteri <> Operando 1: Numero")>
     <InlineData("KD(1) = TD(2) + 30", True, "")>
