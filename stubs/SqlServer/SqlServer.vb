@@ -1,8 +1,9 @@
 ' Stands in for SQL Server, for the Galrira tests and the start command. It listens on
 ' 127.0.0.1 and speaks the part of TDS 7.4 that System.Data.SqlClient (Mono 6.8) uses: PRELOGIN
-' without encryption, LOGIN7 (any login is accepted), SQL batches, sp_executesql RPCs, the
-' transaction requests and attention. The T-SQL goes, translated by Traduttore, to SQLite: one file
-' per catalog, <cartellaDati>/<CATALOGO>.db, whose schema scripts run when the file is new.
+' without encryption, LOGIN7 (any login is accepted), SQL batches and sp_executesql RPCs (the
+' Server setting carries Enlist=false, so no transaction requests come). The T-SQL goes, translated
+' by Traduttore, to SQLite: one file per catalog, <cartellaDati>/<CATALOGO>.db, whose schema
+' scripts run when the file is new.
 '
 ' Uso: SqlServer <porta> <cartellaDati> [<cartellaScript> ...]
 ' For each script folder, in order, a new catalog runs <CATALOGO>.sql, or else (any catalog other
@@ -114,11 +115,10 @@ Public Class Connessione
 
     ' Token types and DONE status bits.
     Const TK_DONE As Byte = &HFD, TK_DONEPROC As Byte = &HFE, TK_DONEINPROC As Byte = &HFF
-    Const ST_ALTRO As UShort = &H1, ST_ERRORE As UShort = &H2, ST_CONTEGGIO As UShort = &H10, ST_ATTENZIONE As UShort = &H20
+    Const ST_ALTRO As UShort = &H1, ST_ERRORE As UShort = &H2, ST_CONTEGGIO As UShort = &H10
 
     ' Data types used in COLMETADATA, ROW and RPC parameters.
-    Const INTN As Byte = &H26, BITN As Byte = &H68, FLTN As Byte = &H6D, MONEYN As Byte = &H6E,
-          DATETIMN As Byte = &H6F, DECIMALN As Byte = &H6A, NUMERICN As Byte = &H6C,
+    Const INTN As Byte = &H26, BITN As Byte = &H68, FLTN As Byte = &H6D, DATETIMN As Byte = &H6F,
           NVARCHAR As Byte = &HE7, BIGVARBINARY As Byte = &HA5
 
     ''' SQL_Latin1_General_CP1_CI_AS (code page 1252), sent at login and with every text column.
@@ -130,8 +130,6 @@ Public Class Connessione
     Private catalogo As String = "APWGEN"
     Private ReadOnly uscita As New MemoryStream
     Private ReadOnly w As New BinaryWriter(uscita, Encoding.Unicode)
-    Private idTransazione As Long = 0
-    Private numeroTransazioni As Long = 0
 
     Public Sub New(client As TcpClient)
         Me.client = client
@@ -155,8 +153,6 @@ Public Class Connessione
                     Case &H10 : Login(dati)
                     Case &H1 : Batch(dati)
                     Case &H3 : Rpc(dati)
-                    Case &HE : Transazione(dati)
-                    Case &H6 : Done(TK_DONE, ST_ATTENZIONE, 0, 0)
                 End Select
                 Invia()
             Loop
@@ -217,7 +213,7 @@ Public Class Connessione
 
 #End Region
 
-#Region "Login e transazioni"
+#Region "Login"
 
     Private Sub Prelogin()
         ' Options VERSION, ENCRYPTION (2 = not supported), INSTOPT, THREADID, MARS, then their data.
@@ -260,39 +256,6 @@ Public Class Connessione
         Done(TK_DONE, 0, 0, 0)
     End Sub
 
-    ''' <summary>
-    ''' Transaction Manager requests: begin (5), commit (7) and rollback (8) run as SQLite
-    ''' transactions, and the client gets the ENVCHANGE with the transaction descriptor.
-    ''' </summary>
-    Private Sub Transazione(dati As Byte())
-        Dim p = BitConverter.ToInt32(dati, 0)
-        Dim richiesta = BitConverter.ToUInt16(dati, p)
-        Try
-            Select Case richiesta
-                Case 5
-                    If idTransazione = 0 Then EseguiSqlite("BEGIN")
-                    numeroTransazioni += 1
-                    idTransazione = numeroTransazioni
-                    EnvChange(8, BitConverter.GetBytes(idTransazione), {})
-                Case 7, 8
-                    If idTransazione <> 0 Then EseguiSqlite(If(richiesta = 7, "COMMIT", "ROLLBACK"))
-                    EnvChange(CByte(If(richiesta = 7, 9, 10)), {}, BitConverter.GetBytes(idTransazione))
-                    idTransazione = 0
-            End Select
-            Done(TK_DONE, 0, 0, 0)
-        Catch ex As Exception
-            Errore(ex.Message)
-            Done(TK_DONE, ST_ERRORE, 0, 0)
-        End Try
-    End Sub
-
-    Private Sub EseguiSqlite(sql As String)
-        Using cmd = db.CreateCommand()
-            cmd.CommandText = sql
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
 #End Region
 
 #Region "Batch e RPC"
@@ -310,34 +273,20 @@ Public Class Connessione
     ''' </summary>
     Private Sub Rpc(dati As Byte())
         Dim p = BitConverter.ToInt32(dati, 0)
-        Dim lungNome = BitConverter.ToUInt16(dati, p) : p += 2
-        Dim procedura As String = "SP_EXECUTESQL"
-        If lungNome = &HFFFF Then
-            If BitConverter.ToUInt16(dati, p) <> 10 Then procedura = "#" & BitConverter.ToUInt16(dati, p)
-            p += 2
-        Else
-            procedura = Encoding.Unicode.GetString(dati, p, lungNome * 2).ToUpperInvariant()
-            p += lungNome * 2
-        End If
-        p += 2
+        ' 0xFFFF and ProcID 10, then the option flags.
+        p += 6
         Dim valori As New List(Of KeyValuePair(Of String, Object))
-        While p < dati.Length AndAlso dati(p) <> &H80 AndAlso dati(p) <> &HFF
+        While p < dati.Length
             Dim lung = dati(p)
             Dim nome = Encoding.Unicode.GetString(dati, p + 1, lung * 2)
             p += 1 + lung * 2 + 1
             valori.Add(New KeyValuePair(Of String, Object)(nome, PerSqlite(LeggiValore(dati, p))))
         End While
-        Dim riuscito As Boolean
-        If procedura.EndsWith("SP_EXECUTESQL") AndAlso valori.Count > 0 Then
-            Dim parametri As New Dictionary(Of String, Object)
-            For Each v In valori.Skip(2)
-                parametri(v.Key) = v.Value
-            Next
-            riuscito = EseguiBatch(CStr(valori(0).Value), parametri, TK_DONEINPROC)
-        Else
-            Errore("Procedura RPC non gestita: " & procedura)
-            riuscito = False
-        End If
+        Dim parametri As New Dictionary(Of String, Object)
+        For Each v In valori.Skip(2)
+            parametri(v.Key) = v.Value
+        Next
+        Dim riuscito = EseguiBatch(CStr(valori(0).Value), parametri, TK_DONEINPROC)
         w.Write(CByte(&H79)) : w.Write(If(riuscito, 0, -6))
         Done(TK_DONEPROC, If(riuscito, 0US, ST_ERRORE), 0, 0)
     End Sub
@@ -360,26 +309,23 @@ Public Class Connessione
     End Function
 
     ''' <summary>
-    ''' Runs one T-SQL statement: SET, USE and PRINT are ignored, CREATE PROCEDURE stores the
-    ''' procedure, EXEC runs one; anything else is translated and run by SQLite.
+    ''' Runs one T-SQL statement: CREATE PROCEDURE stores the procedure, EXEC runs one; anything
+    ''' else is translated and run by SQLite.
     ''' </summary>
     Public Sub EseguiIstruzione(istruzione As String, parametri As Dictionary(Of String, Object), tipoDone As Byte)
         Dim parola = PrimaParola(istruzione)
         Select Case parola
-            Case "SET", "USE", "PRINT"
-                Done(tipoDone, ST_ALTRO, 0, 0)
+            Case "EXEC"
+                EseguiProcedura(istruzione, tipoDone)
                 Return
-            Case "EXEC", "EXECUTE"
-                EseguiProcedura(istruzione, parametri, tipoDone)
-                Return
-            Case "CREATE", "ALTER"
+            Case "CREATE"
                 If SalvaProcedura(istruzione) Then
                     Done(tipoDone, ST_ALTRO, 0, 0)
                     Return
                 End If
         End Select
         Using cmd = db.CreateCommand()
-            cmd.CommandText = Traduci(istruzione, catalogo)
+            cmd.CommandText = Traduci(istruzione)
             For Each p In parametri
                 cmd.Parameters.AddWithValue(p.Key, If(p.Value, DBNull.Value))
             Next
@@ -405,13 +351,11 @@ Public Class Connessione
     Private Function SalvaProcedura(istruzione As String) As Boolean
         Dim letterali As New List(Of String)
         Dim testo = Proteggi(istruzione, letterali)
-        Dim m = Regex.Match(testo, "^\s*(CREATE|ALTER)\s+PROC(EDURE)?\s+([\w\[\].]+)(.*?)\bAS\b(.*)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        Dim m = Regex.Match(testo, "^\s*CREATE\s+PROCEDURE\s+(\w+)(.*?)\bAS\b(.*)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         If Not m.Success Then Return False
-        Dim nomeProcedura = Nome(m.Groups(3).Value.Split("."c).Last())
-        Dim nomiParametri = Regex.Matches(m.Groups(4).Value, "@\w+").Cast(Of Match)().Select(Function(x) x.Value)
-        Dim corpo = Ripristina(m.Groups(5).Value, letterali).Trim()
-        Dim blocco = Regex.Match(corpo, "^BEGIN\b(.*)\bEND$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-        If blocco.Success Then corpo = blocco.Groups(1).Value
+        Dim nomeProcedura = Nome(m.Groups(1).Value)
+        Dim nomiParametri = Regex.Matches(m.Groups(2).Value, "@\w+").Cast(Of Match)().Select(Function(x) x.Value)
+        Dim corpo = Ripristina(m.Groups(3).Value, letterali).Trim()
         Using cmd = db.CreateCommand()
             cmd.CommandText = "INSERT OR REPLACE INTO __procedure (nome, parametri, corpo) VALUES (@nome, @parametri, @corpo)"
             cmd.Parameters.AddWithValue("@nome", nomeProcedura)
@@ -423,20 +367,18 @@ Public Class Connessione
     End Function
 
     ''' <summary>
-    ''' EXEC [catalogo..]nome arg1, arg2, ...: the positional arguments are worked out by SQLite
+    ''' EXEC nome arg1, arg2, ...: the positional arguments are worked out by SQLite
     ''' (SELECT arg1, arg2, ...) and bound to the procedure's @names in each statement of its body;
     ''' the missing ones are NULL.
     ''' </summary>
-    Private Sub EseguiProcedura(istruzione As String, parametri As Dictionary(Of String, Object), tipoDone As Byte)
+    Private Sub EseguiProcedura(istruzione As String, tipoDone As Byte)
         Dim letterali As New List(Of String)
         Dim testo = Proteggi(istruzione, letterali)
-        Dim m = Regex.Match(testo, "^\s*EXEC(UTE)?\s+([\w\[\].]+)\s*(.*)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-        Dim parti = m.Groups(2).Value.Split("."c)
-        Dim nomeProcedura = Nome(parti.Last())
-        Dim schema = If(parti.Length > 1 AndAlso Nome(parti(0)) <> catalogo, Nome(parti(0)) & ".", "main.")
+        Dim m = Regex.Match(testo, "^\s*EXEC\s+(\w+)\s*(.*)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        Dim nomeProcedura = Nome(m.Groups(1).Value)
         Dim nomiParametri As String() = Nothing, corpo As String = Nothing
         Using cmd = db.CreateCommand()
-            cmd.CommandText = "SELECT parametri, corpo FROM " & schema & "__procedure WHERE nome = @nome"
+            cmd.CommandText = "SELECT parametri, corpo FROM main.__procedure WHERE nome = @nome"
             cmd.Parameters.AddWithValue("@nome", nomeProcedura)
             Using r = cmd.ExecuteReader()
                 If Not r.Read() Then Throw New Exception("Could not find stored procedure '" & nomeProcedura & "'.")
@@ -448,21 +390,16 @@ Public Class Connessione
         For Each n In nomiParametri
             argomenti(n) = Nothing
         Next
-        Dim elenco = Ripristina(m.Groups(3).Value, letterali).Trim()
-        If elenco <> "" Then
-            Using cmd = db.CreateCommand()
-                cmd.CommandText = Traduci("SELECT " & elenco, catalogo)
-                For Each p In parametri
-                    cmd.Parameters.AddWithValue(p.Key, If(p.Value, DBNull.Value))
+        Dim elenco = Ripristina(m.Groups(2).Value, letterali).Trim()
+        Using cmd = db.CreateCommand()
+            cmd.CommandText = Traduci("SELECT " & elenco)
+            Using r = cmd.ExecuteReader()
+                r.Read()
+                For i = 0 To Math.Min(r.FieldCount, nomiParametri.Length) - 1
+                    argomenti(nomiParametri(i)) = If(r.IsDBNull(i), Nothing, r.GetValue(i))
                 Next
-                Using r = cmd.ExecuteReader()
-                    r.Read()
-                    For i = 0 To Math.Min(r.FieldCount, nomiParametri.Length) - 1
-                        argomenti(nomiParametri(i)) = If(r.IsDBNull(i), Nothing, r.GetValue(i))
-                    Next
-                End Using
             End Using
-        End If
+        End Using
         For Each istr In Dividi(corpo)
             EseguiIstruzione(istr, argomenti, tipoDone)
         Next
@@ -476,7 +413,7 @@ Public Class Connessione
     Private Function LeggiValore(d As Byte(), ByRef p As Integer) As Object
         Dim tipo = d(p) : p += 1
         Select Case tipo
-            Case INTN, BITN, FLTN, MONEYN, DATETIMN, &H24
+            Case INTN, BITN, FLTN, DATETIMN
                 p += 1
                 Dim l = d(p) : p += 1
                 If l = 0 Then Return Nothing
@@ -487,60 +424,23 @@ Public Class Connessione
                         Select Case l
                             Case 1 : Return CInt(v(0))
                             Case 2 : Return CInt(BitConverter.ToInt16(v, 0))
-                            Case 4 : Return BitConverter.ToInt32(v, 0)
-                            Case Else : Return BitConverter.ToInt64(v, 0)
+                            Case Else : Return BitConverter.ToInt32(v, 0)
                         End Select
                     Case BITN : Return v(0) <> 0
-                    Case FLTN : Return If(l = 4, CDbl(BitConverter.ToSingle(v, 0)), BitConverter.ToDouble(v, 0))
-                    Case MONEYN
-                        If l = 4 Then Return BitConverter.ToInt32(v, 0) / 10000D
-                        Return ((CLng(BitConverter.ToInt32(v, 0)) << 32) Or BitConverter.ToUInt32(v, 4)) / 10000D
+                    Case FLTN : Return BitConverter.ToDouble(v, 0)
                     Case DATETIMN
-                        If l = 4 Then Return New DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(v, 0)).AddMinutes(BitConverter.ToUInt16(v, 2))
                         Return New DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(v, 0)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(v, 4) * 10 / 3.0))
-                    Case Else : Return New Guid(v)
                 End Select
-            Case DECIMALN, NUMERICN
-                Dim scala = d(p + 2) : p += 3
-                Dim l = d(p) : p += 1
-                If l = 0 Then Return Nothing
-                Dim m(15) As Byte
-                Array.Copy(d, p + 1, m, 0, l - 1)
-                Dim valore = New Decimal(BitConverter.ToInt32(m, 0), BitConverter.ToInt32(m, 4), BitConverter.ToInt32(m, 8), d(p) = 0, scala)
-                p += l
-                Return valore
-            Case &H28, &H2A, &H2B
-                ' date, datetime2, datetimeoffset: time in 10^-scale seconds, days from 0001-01-01.
-                Dim scala = If(tipo = &H28, 0, d(p))
-                If tipo <> &H28 Then p += 1
-                Dim l = d(p) : p += 1
-                If l = 0 Then Return Nothing
-                Dim lungOra = If(tipo = &H28, 0, If(scala <= 2, 3, If(scala <= 4, 4, 5)))
-                Dim ora As Long = 0
-                For i = lungOra - 1 To 0 Step -1
-                    ora = ora * 256 + d(p + i)
-                Next
-                Dim giorni = d(p + lungOra) + d(p + lungOra + 1) * 256 + d(p + lungOra + 2) * 65536
-                Dim valore = New DateTime(1, 1, 1).AddDays(giorni).AddTicks(ora * CLng(Math.Pow(10, 7 - scala)))
-                If tipo = &H2B Then valore = valore.AddMinutes(BitConverter.ToInt16(d, p + lungOra + 3))
-                p += l
-                Return valore
-            Case NVARCHAR, &HEF, &HA7, &HAF, BIGVARBINARY, &HAD
-                Dim massimo = BitConverter.ToUInt16(d, p) : p += 2
-                If tipo <> BIGVARBINARY AndAlso tipo <> &HAD Then p += 5
-                Dim v As Byte()
-                If massimo = &HFFFF Then
-                    v = LeggiPlp(d, p)
-                Else
-                    Dim l = BitConverter.ToUInt16(d, p) : p += 2
-                    If l = &HFFFF Then Return Nothing
-                    v = New Byte(l - 1) {}
-                    Array.Copy(d, p, v, 0, l) : p += l
-                End If
-                If v Is Nothing Then Return Nothing
+            Case NVARCHAR, &HA7, &HAF
+                ' nvarchar, varchar, char: 2-byte maximum, collation and length.
+                p += 2 + 5
+                Dim l = BitConverter.ToUInt16(d, p) : p += 2
+                If l = &HFFFF Then Return Nothing
+                Dim v = New Byte(l - 1) {}
+                Array.Copy(d, p, v, 0, l) : p += l
                 Return Decodifica(tipo, v)
-            Case &H23, &H63, &H22
-                ' text, ntext, image: 4-byte maximum and length.
+            Case &H63, &H22
+                ' ntext, image: 4-byte maximum and length.
                 p += 4
                 If tipo <> &H22 Then p += 5
                 Dim l = BitConverter.ToInt32(d, p) : p += 4
@@ -552,32 +452,18 @@ Public Class Connessione
         Throw New Exception("Tipo di parametro non gestito: 0x" & tipo.ToString("X2"))
     End Function
 
-    Private Function LeggiPlp(d As Byte(), ByRef p As Integer) As Byte()
-        Dim totale = BitConverter.ToUInt64(d, p) : p += 8
-        If totale = UInt64.MaxValue Then Return Nothing
-        Dim v As New MemoryStream
-        Do
-            Dim pezzo = BitConverter.ToInt32(d, p) : p += 4
-            If pezzo = 0 Then Exit Do
-            v.Write(d, p, pezzo) : p += pezzo
-        Loop
-        Return v.ToArray()
-    End Function
-
     Private Function Decodifica(tipo As Byte, v As Byte()) As Object
         Select Case tipo
-            Case NVARCHAR, &HEF, &H63 : Return Encoding.Unicode.GetString(v)
-            Case &HA7, &HAF, &H23 : Return Encoding.Latin1.GetString(v)
+            Case NVARCHAR, &H63 : Return Encoding.Unicode.GetString(v)
+            Case &HA7, &HAF : Return Encoding.Latin1.GetString(v)
         End Select
         Return v
     End Function
 
-    ''' <summary>A parameter value as SQLite keeps it: bit as 0/1, dates as text, decimals as REAL.</summary>
+    ''' <summary>A parameter value as SQLite keeps it: bit as 0/1, dates as text.</summary>
     Private Function PerSqlite(v As Object) As Object
         If TypeOf v Is Boolean Then Return If(CBool(v), 1L, 0L)
         If TypeOf v Is DateTime Then Return CDate(v).ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture)
-        If TypeOf v Is Decimal Then Return CDbl(v)
-        If TypeOf v Is Guid Then Return v.ToString()
         Return v
     End Function
 
@@ -590,13 +476,13 @@ Public Class Connessione
         Public Nome As String
         Public Tipo As Byte
         Public Lunghezza As Byte
-        Public Scala As Byte
     End Class
 
     ''' <summary>
     ''' Writes a result set: COLMETADATA, the ROWs and a TK_DONE with the count. The type of a column
-    ''' comes from its declared type when it has one (a smallint column arrives as Int16, a bit as
-    ''' Boolean, a datetime as DateTime), otherwise from the values SQLite returned.
+    ''' comes from its declared type (a smallint column arrives as Int16, a bit as Boolean, a datetime
+    ''' as DateTime) or, for an expression, from the type SQLite gives its first value; an
+    ''' expression without one (no rows, or NULL first) is text.
     ''' </summary>
     Private Sub ScriviRisultato(r As SqliteDataReader, tipoDone As Byte)
         Dim n = r.FieldCount
@@ -616,8 +502,7 @@ Public Class Connessione
         End While
         Dim colonne(n - 1) As Colonna
         For i = 0 To n - 1
-            Dim indice = i
-            colonne(i) = TipoColonna(r.GetName(i), dichiarati(i), righe.Select(Function(x) x(indice)).Where(Function(x) x IsNot DBNull.Value).ToList())
+            colonne(i) = TipoColonna(r.GetName(i), dichiarati(i))
         Next
 
         w.Write(CByte(&H81))
@@ -632,8 +517,6 @@ Public Class Connessione
                     w.Write(collazione)
                 Case BIGVARBINARY
                     w.Write(UShort.MaxValue)
-                Case DECIMALN
-                    w.Write(CByte(17)) : w.Write(CByte(38)) : w.Write(c.Scala)
                 Case Else
                     w.Write(c.Lunghezza)
             End Select
@@ -648,38 +531,22 @@ Public Class Connessione
         Done(tipoDone, ST_ALTRO Or ST_CONTEGGIO, &HC1, righe.Count)
     End Sub
 
-    Private Function TipoColonna(nome As String, dichiarato As String, valori As List(Of Object)) As Colonna
+    Private Function TipoColonna(nome As String, dichiarato As String) As Colonna
         Dim c As New Colonna With {.Nome = nome, .Lunghezza = 8}
         Dim d = If(dichiarato, "").Split("("c)(0).Trim().ToLowerInvariant()
         Select Case d
             Case "int", "integer" : c.Tipo = INTN : c.Lunghezza = 4
             Case "smallint" : c.Tipo = INTN : c.Lunghezza = 2
             Case "tinyint" : c.Tipo = INTN : c.Lunghezza = 1
-            Case "bigint" : c.Tipo = INTN
             Case "bit" : c.Tipo = BITN : c.Lunghezza = 1
-            Case "float", "real", "double" : c.Tipo = FLTN
-            Case "money", "smallmoney" : c.Tipo = MONEYN
-            Case "decimal", "numeric" : c.Tipo = DECIMALN
-            Case "datetime", "datetime2", "smalldatetime", "date" : c.Tipo = DATETIMN
-            Case "char", "varchar", "nchar", "nvarchar", "text", "ntext" : c.Tipo = NVARCHAR
-            Case "image", "varbinary", "binary" : c.Tipo = BIGVARBINARY
+            Case "float" : c.Tipo = FLTN
+            Case "datetime" : c.Tipo = DATETIMN
+            Case "varchar", "nvarchar", "text", "ntext" : c.Tipo = NVARCHAR
+            Case "image" : c.Tipo = BIGVARBINARY
             Case Else
-                ' An expression: the values decide (text wins over numbers).
-                If valori.Any(Function(v) TypeOf v Is Byte()) Then
-                    c.Tipo = BIGVARBINARY
-                ElseIf valori.Count = 0 OrElse valori.Any(Function(v) TypeOf v Is String) Then
-                    c.Tipo = NVARCHAR
-                ElseIf valori.Any(Function(v) TypeOf v Is Double) Then
-                    c.Tipo = FLTN
-                Else
-                    c.Tipo = INTN
-                    c.Lunghezza = CByte(If(valori.All(Function(v) CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue), 4, 8))
-                End If
+                ' An expression without a value to type it (no rows, or NULL first): text.
+                c.Tipo = NVARCHAR
         End Select
-        If c.Tipo = INTN AndAlso c.Lunghezza = 4 AndAlso valori.Any(Function(v) TypeOf v Is Long AndAlso (CLng(v) > Integer.MaxValue OrElse CLng(v) < Integer.MinValue)) Then c.Lunghezza = 8
-        If c.Tipo = DECIMALN Then
-            c.Scala = CByte(valori.Select(Function(v) (Decimal.GetBits(Convert.ToDecimal(v, CultureInfo.InvariantCulture))(3) >> 16) And &HFF).DefaultIfEmpty(0).Max())
-        End If
         Return c
     End Function
 
@@ -695,10 +562,8 @@ Public Class Connessione
                 Dim b As Byte()
                 If TypeOf v Is Byte() Then
                     b = CType(v, Byte())
-                ElseIf c.Tipo = BIGVARBINARY Then
-                    b = Encoding.UTF8.GetBytes(Convert.ToString(v, ic))
                 Else
-                    b = Encoding.Unicode.GetBytes(If(TypeOf v Is Double, CDbl(v).ToString("R", ic), Convert.ToString(v, ic)))
+                    b = Encoding.Unicode.GetBytes(Convert.ToString(v, ic))
                 End If
                 w.Write(CULng(b.Length))
                 If b.Length > 0 Then
@@ -718,38 +583,16 @@ Public Class Connessione
                 Select Case c.Lunghezza
                     Case 1 : w.Write(Convert.ToByte(v, ic))
                     Case 2 : w.Write(Convert.ToInt16(v, ic))
-                    Case 4 : w.Write(Convert.ToInt32(v, ic))
-                    Case Else : w.Write(Convert.ToInt64(v, ic))
+                    Case Else : w.Write(Convert.ToInt32(v, ic))
                 End Select
             Case BITN
                 w.Write(CByte(1))
-                If TypeOf v Is String Then
-                    w.Write(CByte(If(CStr(v) = "1" OrElse CStr(v).Equals("true", StringComparison.OrdinalIgnoreCase), 1, 0)))
-                Else
-                    w.Write(CByte(If(Convert.ToDouble(v, ic) <> 0, 1, 0)))
-                End If
+                w.Write(CByte(If(Convert.ToDouble(v, ic) <> 0, 1, 0)))
             Case FLTN
                 w.Write(CByte(8))
                 w.Write(Convert.ToDouble(v, ic))
-            Case MONEYN
-                w.Write(CByte(8))
-                Dim m = CLng(Math.Round(Convert.ToDecimal(v, ic) * 10000D))
-                w.Write(CInt(m >> 32))
-                w.Write(CUInt(m And &HFFFFFFFFL))
-            Case DECIMALN
-                Dim valore = Math.Round(Convert.ToDecimal(v, ic), c.Scala)
-                Dim intero = Decimal.Truncate(Math.Abs(valore) * CDec(Math.Pow(10, c.Scala)))
-                Dim bits = Decimal.GetBits(intero)
-                w.Write(CByte(17))
-                w.Write(CByte(If(valore < 0, 0, 1)))
-                w.Write(bits(0)) : w.Write(bits(1)) : w.Write(bits(2)) : w.Write(0)
             Case DATETIMN
-                Dim data As DateTime
-                If TypeOf v Is String Then
-                    data = DateTime.Parse(CStr(v), ic)
-                Else
-                    data = DateTime.FromOADate(Convert.ToDouble(v, ic))
-                End If
+                Dim data = DateTime.Parse(CStr(v), ic)
                 w.Write(CByte(8))
                 w.Write((data.Date - New DateTime(1900, 1, 1)).Days)
                 w.Write(CUInt(Math.Round(data.TimeOfDay.TotalMilliseconds * 0.3)))

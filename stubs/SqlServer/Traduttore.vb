@@ -1,5 +1,7 @@
 ' Part of the SQL Server stand-in (see SqlServer.vb): turns the T-SQL that Galrira and its schema
-' scripts send into SQLite's dialect. Only the constructs that the project uses are translated.
+' scripts send into SQLite's dialect. Only the constructs that the project uses are translated:
+' db..tabella, = ANY (subquery), ISNULL, GETDATE, SUBSTRING, CAST to varchar, + between text,
+' dates gg/mm/aaaa compared, and in CREATE TABLE the IDENTITY key and the text columns.
 
 ''' <summary>
 ''' Splits T-SQL batches into statements and rewrites each statement for SQLite. String literals are
@@ -10,21 +12,20 @@ Public Module Traduttore
 
     Private ReadOnly reToken As New Regex("\x01\d+\x01|\s+|0x[0-9A-Fa-f]*|\d+(\.\d*)?([eE][+-]?\d+)?|\.\d+|[\p{L}_@#][\w@#$]*|\[[^\]]*\]|""[^""]*""|<=|>=|<>|!=|\|\||.", RegexOptions.Singleline)
 
-    ''' Types that SQL Server compares as text: their columns get COLLATE NOCASE, and a CAST or
-    ''' CONVERT to one of them makes a + into a concatenation.
-    Private ReadOnly tipiTesto As String() = {"VARCHAR", "NVARCHAR", "CHAR", "NCHAR", "TEXT", "NTEXT"}
+    ''' Types that SQL Server compares as text: their columns get COLLATE NOCASE.
+    Private ReadOnly tipiTesto As String() = {"VARCHAR", "NVARCHAR", "NTEXT"}
 
-    ''' Functions whose result is text, for the same + rule.
-    Private ReadOnly funzioniTesto As String() = {"RIGHT", "LEFT", "SUBSTRING", "SUBSTR", "LTRIM", "RTRIM", "UPPER", "LOWER", "REPLACE", "STR", "SPACE", "REPLICATE"}
+    ''' Functions whose result is text, for the rule that makes a + into a concatenation.
+    Private ReadOnly funzioniTesto As String() = {"SUBSTRING"}
 
     ''' Words that start a new statement when T-SQL runs statements together without a semicolon.
-    Private ReadOnly inizioIstruzione As String() = {"SELECT", "INSERT", "UPDATE", "DELETE", "SET", "CREATE", "DROP", "ALTER", "EXEC", "EXECUTE", "DECLARE", "USE", "PRINT", "TRUNCATE"}
+    Private ReadOnly inizioIstruzione As String() = {"INSERT"}
 
 #Region "Letterali e token"
 
     ''' <summary>
-    ''' Replaces every 'literal' with a mark and drops -- and /* */ comments; the literals, with
-    ''' their quotes, go into letterali in order.
+    ''' Replaces every 'literal' with a mark and drops -- comments; the literals, with their quotes,
+    ''' go into letterali in order.
     ''' </summary>
     Public Function Proteggi(sql As String, letterali As List(Of String)) As String
         Dim sb As New StringBuilder
@@ -51,10 +52,6 @@ Public Module Traduttore
                 While i < sql.Length AndAlso sql(i) <> vbLf
                     i += 1
                 End While
-            ElseIf c = "/"c AndAlso i + 1 < sql.Length AndAlso sql(i + 1) = "*"c Then
-                Dim fine = sql.IndexOf("*/", i + 2)
-                i = If(fine < 0, sql.Length, fine + 2)
-                sb.Append(" "c)
             ElseIf c = "["c Then
                 ' A bracketed name is copied whole: a quote inside it is not a literal.
                 Dim fine = sql.IndexOf("]"c, i)
@@ -193,57 +190,37 @@ Public Module Traduttore
         Dim letterali As New List(Of String)
         Dim istruzioni As New List(Of String)
         Dim corrente As New StringBuilder
-        Dim primo = "", secondo = "", precedente = ""
+        Dim primo = "", secondo = ""
         Dim livello = 0
-        Dim haValori = False
         Dim chiudi = Sub()
                          Dim testo = Ripristina(corrente.ToString(), letterali).Trim()
                          If testo <> "" Then istruzioni.Add(testo)
                          corrente.Clear()
-                         primo = "" : secondo = "" : precedente = "" : haValori = False
+                         primo = "" : secondo = ""
                      End Sub
         For Each tk In Tokens(Proteggi(sql, letterali))
-            Dim procedura = primo = "CREATE" AndAlso (secondo = "PROC" OrElse secondo = "PROCEDURE")
+            Dim procedura = primo = "CREATE" AndAlso secondo = "PROCEDURE"
             If tk = ";" AndAlso livello = 0 AndAlso Not procedura Then
                 chiudi()
                 Continue For
             End If
             If Parola(tk) Then
                 Dim k = tk.ToUpperInvariant()
-                If livello = 0 AndAlso primo <> "" AndAlso Not procedura AndAlso NuovaIstruzione(k, primo, precedente, haValori) Then chiudi()
+                If livello = 0 AndAlso primo <> "" AndAlso Not procedura AndAlso inizioIstruzione.Contains(k) Then chiudi()
                 If primo = "" Then
                     primo = k
                 ElseIf secondo = "" Then
                     secondo = k
                 End If
-                If k = "SELECT" OrElse k = "VALUES" Then haValori = True
             ElseIf tk = "(" Then
                 livello += 1
             ElseIf tk = ")" Then
                 livello -= 1
             End If
-            If Not Spazio(tk) Then precedente = tk.ToUpperInvariant()
             corrente.Append(tk)
         Next
         chiudi()
         Return istruzioni
-    End Function
-
-    ''' <summary>Whether the word k, met outside parentheses, starts a new statement.</summary>
-    Private Function NuovaIstruzione(k As String, primo As String, precedente As String, haValori As Boolean) As Boolean
-        If Not inizioIstruzione.Contains(k) Then Return False
-        Select Case k
-            Case "SELECT"
-                ' INSERT ... SELECT, UNION SELECT and CREATE VIEW ... AS SELECT go on.
-                If {"UNION", "ALL", "EXCEPT", "INTERSECT", "AS"}.Contains(precedente) Then Return False
-                Return Not (primo = "INSERT" AndAlso Not haValori)
-            Case "INSERT", "UPDATE", "DELETE"
-                ' Not the ON DELETE / ON UPDATE of a foreign key.
-                Return Not (precedente = "ON" AndAlso (primo = "CREATE" OrElse primo = "ALTER"))
-            Case "SET"
-                Return primo <> "UPDATE"
-        End Select
-        Return True
     End Function
 
 #End Region
@@ -251,34 +228,17 @@ Public Module Traduttore
 #Region "Traduzione"
 
     ''' <summary>
-    ''' Rewrites one T-SQL statement for SQLite. catalogo is the connection's own catalog, whose name
-    ''' is dropped from qualified names (the others are attached under their names).
+    ''' Rewrites one T-SQL statement for SQLite. The other catalogs are attached under their names.
     ''' </summary>
-    Public Function Traduci(istruzione As String, catalogo As String) As String
+    Public Function Traduci(istruzione As String) As String
         Dim letterali As New List(Of String)
         Dim t = Tokens(Proteggi(istruzione, letterali))
-        Dim trigger As String = ""
 
-        ' N'...' is a plain literal; db..tabella, db.dbo.tabella and dbo.tabella lose dbo and,
-        ' for the own catalog, the catalog too.
+        ' db..tabella is db.tabella.
         Dim i = 0
         While i < t.Count
-            If Nome(t(i)) = "N" AndAlso i + 1 < t.Count AndAlso Letterale(t(i + 1)) Then
-                t.RemoveAt(i)
-                Continue While
-            End If
             If t(i) = "." AndAlso i + 1 < t.Count AndAlso t(i + 1) = "." Then
                 t.RemoveAt(i + 1)
-                Continue While
-            End If
-            If Nome(t(i)) = "DBO" AndAlso i + 1 < t.Count AndAlso t(i + 1) = "." Then
-                t.RemoveRange(i, 2)
-                If i > 0 AndAlso t(i - 1) = "." AndAlso i < t.Count AndAlso t(i) = "." Then t.RemoveAt(i)
-                Continue While
-            End If
-            If Nome(t(i)) = catalogo AndAlso i + 1 < t.Count AndAlso t(i + 1) = "." AndAlso (i = 0 OrElse t(i - 1) <> ".") Then
-                t.RemoveRange(i, 2)
-                If i < t.Count AndAlso t(i) = "." Then t.RemoveAt(i)
                 Continue While
             End If
             i += 1
@@ -287,44 +247,9 @@ Public Module Traduttore
         Concatenazioni(t)
         Funzioni(t)
 
-        ' SELECT TOP n ... becomes ... LIMIT n at the end of that SELECT; TOP 100 PERCENT goes.
-        i = 0
-        While i < t.Count
-            If Nome(t(i)) = "SELECT" Then
-                Dim n = Succ(t, i)
-                If n < t.Count AndAlso Nome(t(n)) = "DISTINCT" Then n = Succ(t, n)
-                If n < t.Count AndAlso Nome(t(n)) = "TOP" Then
-                    Dim v = Succ(t, n)
-                    Dim ultimo = v
-                    Dim limite As String
-                    If t(v) = "(" Then
-                        ultimo = Chiusa(t, v)
-                        limite = String.Concat(t.Skip(v + 1).Take(ultimo - v - 1))
-                    Else
-                        limite = t(v)
-                    End If
-                    Dim p = Succ(t, ultimo)
-                    Dim percento = p < t.Count AndAlso Nome(t(p)) = "PERCENT"
-                    t.RemoveRange(n, If(percento, p, ultimo) - n + 1)
-                    If Not percento Then
-                        Dim fine = i
-                        Dim livello = 0
-                        While fine < t.Count
-                            If t(fine) = "(" Then livello += 1
-                            If t(fine) = ")" Then livello -= 1
-                            If livello < 0 Then Exit While
-                            fine += 1
-                        End While
-                        t.InsertRange(fine, {" ", "LIMIT", " ", limite, " "})
-                    End If
-                End If
-            End If
-            i += 1
-        End While
-
         For i = 0 To t.Count - 1
             ' = ANY (subquery) is IN (subquery).
-            If (Nome(t(i)) = "ANY" OrElse Nome(t(i)) = "SOME") Then
+            If Nome(t(i)) = "ANY" Then
                 Dim p = Prec(t, i)
                 If p >= 0 AndAlso t(p) = "=" Then
                     t(p) = "IN"
@@ -341,15 +266,14 @@ Public Module Traduttore
             End If
         Next
 
-        If PrimaParola(istruzione) = "CREATE" Then trigger = Definizione(t)
+        If PrimaParola(istruzione) = "CREATE" Then Definizione(t)
 
-        Return Ripristina(String.Concat(t), letterali) & trigger
+        Return Ripristina(String.Concat(t), letterali)
     End Function
 
     ''' <summary>
-    ''' Turns the + of a chain of operands into || when one of the operands is text: a literal, a
-    ''' text function, a CAST/CONVERT to a text type, an ISNULL with a literal, or a parenthesis
-    ''' holding a literal. Example: RIGHT('0000' + CAST(x AS varchar), 4) + ' - ' + Devo.
+    ''' Turns the + of a chain of operands into || when one of the operands is text: a literal or a
+    ''' text function. Example: SUBSTRING(CAST(10000 + Covo AS varchar(5)), 2, 4) + ' - ' + Devo.
     ''' </summary>
     Private Sub Concatenazioni(t As List(Of String))
         Dim i = 0
@@ -386,18 +310,14 @@ Public Module Traduttore
         End While
     End Sub
 
-    ''' <summary>First token of the operand that ends at fine (a name before its parenthesis included).</summary>
+    ''' <summary>First token of the operand that ends at fine (the name of a call that ends there).</summary>
     Private Function InizioOperando(t As List(Of String), fine As Integer) As Integer
         If t(fine) <> ")" Then Return fine
-        Dim a = Aperta(t, fine)
-        Dim p = Prec(t, a)
-        If p >= 0 AndAlso Parola(t(p)) Then Return p
-        Return a
+        Return Prec(t, Aperta(t, fine))
     End Function
 
     ''' <summary>Last token of the operand that starts at inizio.</summary>
     Private Function FineOperando(t As List(Of String), inizio As Integer) As Integer
-        If t(inizio) = "(" Then Return Chiusa(t, inizio)
         If Parola(t(inizio)) Then
             Dim n = Succ(t, inizio)
             If n < t.Count AndAlso t(n) = "(" Then Return Chiusa(t, n)
@@ -408,32 +328,17 @@ Public Module Traduttore
     Private Function OperandoTesto(t As List(Of String), inizio As Integer, fine As Integer) As Boolean
         If Letterale(t(inizio)) Then Return True
         If fine = inizio Then Return False
-        Dim aperta = If(t(inizio) = "(", inizio, Succ(t, inizio))
-        Dim elenco = Argomenti(t, aperta)
-        If t(inizio) = "(" Then Return elenco.Any(Function(a) a.StartsWith(ChrW(1)))
-        Select Case Nome(t(inizio))
-            Case "CAST"
-                Dim m = Regex.Match(elenco(0), "\bAS\s+(\w+)\s*(\([^)]*\))?\s*$", RegexOptions.IgnoreCase)
-                Return m.Success AndAlso tipiTesto.Contains(m.Groups(1).Value.ToUpperInvariant())
-            Case "CONVERT"
-                Return tipiTesto.Contains(Regex.Replace(elenco(0), "\s*\(.*", "").ToUpperInvariant())
-            Case "ISNULL", "IFNULL", "COALESCE"
-                Return elenco.Any(Function(a) a.StartsWith(ChrW(1)))
-        End Select
         Return funzioniTesto.Contains(Nome(t(inizio)))
     End Function
 
     ''' <summary>
-    ''' Rewrites the T-SQL functions and variables that SQLite lacks: ISNULL, GETDATE, LEN,
-    ''' SUBSTRING, RIGHT, LEFT, CAST and CONVERT to SQL Server types, SCOPE_IDENTITY, @@IDENTITY,
-    ''' @@ROWCOUNT.
+    ''' Rewrites the T-SQL functions that SQLite lacks: ISNULL, GETDATE, SUBSTRING and CAST to a
+    ''' SQL Server type.
     ''' </summary>
     Private Sub Funzioni(t As List(Of String))
         Dim i = 0
         While i < t.Count
             Dim nomeT = Nome(t(i))
-            If nomeT = "@@IDENTITY" Then t(i) = "last_insert_rowid()"
-            If nomeT = "@@ROWCOUNT" Then t(i) = "changes()"
             Dim a = Succ(t, i)
             If Parola(t(i)) AndAlso a < t.Count AndAlso t(a) = "(" AndAlso (i = 0 OrElse t(i - 1) <> ".") Then
                 Dim c = Chiusa(t, a)
@@ -442,21 +347,8 @@ Public Module Traduttore
                         t(i) = "IFNULL"
                     Case "GETDATE"
                         Sostituisci(t, i, c, "strftime('%Y-%m-%d %H:%M:%f', 'now', 'localtime')")
-                    Case "SCOPE_IDENTITY", "IDENT_CURRENT"
-                        Sostituisci(t, i, c, "last_insert_rowid()")
-                    Case "LEN"
-                        Sostituisci(t, i, c, "length(rtrim(" & String.Join(", ", Argomenti(t, a)) & "))")
                     Case "SUBSTRING"
                         t(i) = "substr"
-                    Case "RIGHT"
-                        Dim arg = Argomenti(t, a)
-                        If arg.Count = 2 Then Sostituisci(t, i, c, "substr(" & arg(0) & ", -(" & arg(1) & "))")
-                    Case "LEFT"
-                        Dim arg = Argomenti(t, a)
-                        If arg.Count = 2 Then Sostituisci(t, i, c, "substr(" & arg(0) & ", 1, " & arg(1) & ")")
-                    Case "CONVERT"
-                        Dim arg = Argomenti(t, a)
-                        If arg.Count >= 2 Then Sostituisci(t, i, c, "CAST(" & arg(1) & " AS " & TipoSqlite(arg(0)) & ")")
                     Case "CAST"
                         Dim arg = Argomenti(t, a)
                         Dim m = Regex.Match(arg(0), "^(.*)\bAS\s+(\w+\s*(\([^)]*\))?)\s*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
@@ -469,87 +361,43 @@ Public Module Traduttore
         End While
     End Sub
 
-    ''' <summary>The SQLite type for a CAST to a SQL Server type, e.g. varchar(10) gives TEXT.</summary>
+    ''' <summary>The SQLite type for a CAST to a SQL Server type: varchar(10) gives TEXT.</summary>
     Private Function TipoSqlite(tipo As String) As String
         Select Case Regex.Replace(tipo, "\s*\(.*", "", RegexOptions.Singleline).Trim().ToUpperInvariant()
-            Case "VARCHAR", "NVARCHAR", "CHAR", "NCHAR", "TEXT", "NTEXT", "DATETIME", "DATE", "DATETIME2", "SMALLDATETIME"
+            Case "VARCHAR"
                 Return "TEXT"
-            Case "INT", "INTEGER", "SMALLINT", "TINYINT", "BIGINT", "BIT"
-                Return "INTEGER"
-            Case "FLOAT", "REAL", "MONEY", "DECIMAL", "NUMERIC"
-                Return "REAL"
         End Select
         Return tipo
     End Function
 
     ''' <summary>
-    ''' Cleans a CREATE TABLE or CREATE INDEX of what SQLite does not know (CLUSTERED, ON [PRIMARY],
-    ''' WITH (...), COLLATE x, (max)), gives the text columns COLLATE NOCASE and turns an IDENTITY
-    ''' column into INTEGER PRIMARY KEY AUTOINCREMENT. An IDENTITY column that is not the primary key
-    ''' is filled from the rowid by a trigger, whose statement is returned ("" when none).
+    ''' Rewrites the columns of a CREATE TABLE: the text columns get COLLATE NOCASE, and the IDENTITY
+    ''' column (the primary key in its own definition) becomes INTEGER PRIMARY KEY AUTOINCREMENT.
     ''' </summary>
-    Private Function Definizione(t As List(Of String)) As String
-        Dim i = 0
-        While i < t.Count
-            Dim n = Succ(t, i)
-            Dim nomeT = Nome(t(i))
-            If nomeT = "CLUSTERED" OrElse nomeT = "NONCLUSTERED" Then
-                t(i) = ""
-            ElseIf (nomeT = "ON" OrElse nomeT = "TEXTIMAGE_ON") AndAlso n < t.Count AndAlso Nome(t(n)) = "PRIMARY" Then
-                t(i) = "" : t(n) = ""
-            ElseIf nomeT = "COLLATE" AndAlso n < t.Count Then
-                t(i) = "" : t(n) = ""
-            ElseIf nomeT = "WITH" AndAlso n < t.Count AndAlso t(n) = "(" Then
-                t.RemoveRange(i, Chiusa(t, n) - i + 1)
-                Continue While
-            ElseIf t(i) = "(" AndAlso n < t.Count AndAlso Nome(t(n)) = "MAX" AndAlso Succ(t, n) < t.Count AndAlso t(Succ(t, n)) = ")" Then
-                t.RemoveRange(i, Succ(t, n) - i + 1)
-                Continue While
-            End If
-            i += 1
-        End While
-
+    Private Sub Definizione(t As List(Of String))
         Dim parole = t.Where(Function(x) Not Spazio(x) AndAlso x <> "").Select(Function(x) Nome(x)).ToList()
-        If parole.Count < 3 OrElse parole(1) <> "TABLE" Then Return ""
+        If parole.Count < 3 OrElse parole(1) <> "TABLE" Then Return
         Dim a = t.IndexOf("(")
-        If a < 0 Then Return ""
         Dim c = Chiusa(t, a)
-        Dim inizioNome = Succ(t, t.FindIndex(Function(x) Nome(x) = "TABLE"))
-        Dim tabella = String.Concat(t.Skip(inizioNome).Take(a - inizioNome)).Trim()
         Dim definizioni = Argomenti(t, a)
 
-        ' The IDENTITY column, and whether a table constraint makes it (alone) the primary key.
+        ' The IDENTITY column.
         Dim identita As String = Nothing
-        Dim chiaveIdentita = False
         For Each d In definizioni
             Dim dt = Tokens(d).Where(Function(x) Not Spazio(x)).ToList()
             If dt.Any(Function(x) Nome(x) = "IDENTITY") Then identita = dt(0)
         Next
-        For k = 0 To definizioni.Count - 1
-            Dim m = Regex.Match(definizioni(k), "^(CONSTRAINT\s+\S+\s+)?PRIMARY\s+KEY\s*\(\s*([^,)]+?)(\s+(ASC|DESC))?\s*\)\s*$", RegexOptions.IgnoreCase)
-            If identita IsNot Nothing AndAlso m.Success AndAlso Nome(m.Groups(2).Value) = Nome(identita) Then
-                chiaveIdentita = True
-                definizioni(k) = ""
-            End If
-        Next
 
         Dim nuove As New List(Of String)
         For Each d In definizioni
-            If d = "" Then Continue For
             Dim dt = Tokens(d)
             Dim primo = dt.FindIndex(Function(x) Not Spazio(x))
-            If {"CONSTRAINT", "PRIMARY", "UNIQUE", "FOREIGN", "CHECK"}.Contains(Nome(dt(primo))) Then
+            If Nome(dt(primo)) = "PRIMARY" Then
                 nuove.Add(d)
                 Continue For
             End If
             If identita IsNot Nothing AndAlso Nome(dt(primo)) = Nome(identita) Then
-                If chiaveIdentita OrElse Regex.IsMatch(d, "\bPRIMARY\s+KEY\b", RegexOptions.IgnoreCase) Then
-                    nuove.Add(identita & " INTEGER PRIMARY KEY AUTOINCREMENT")
-                Else
-                    ' Not the key: it may be left NULL by the INSERT, and the trigger fills it.
-                    Dim senza = Regex.Replace(d, "\bIDENTITY\s*\(\s*\d+\s*,\s*\d+\s*\)|\bNOT\s+NULL\b", "", RegexOptions.IgnoreCase)
-                    nuove.Add(senza)
-                End If
+                nuove.Add(identita & " INTEGER PRIMARY KEY AUTOINCREMENT")
                 Continue For
             End If
             Dim tipo = Succ(dt, primo)
@@ -563,13 +411,7 @@ Public Module Traduttore
         Next
         t.RemoveRange(a + 1, c - a - 1)
         t.Insert(a + 1, vbCrLf & "    " & String.Join("," & vbCrLf & "    ", nuove) & vbCrLf)
-
-        If identita Is Nothing OrElse chiaveIdentita OrElse nuove.Any(Function(x) x.EndsWith("AUTOINCREMENT")) Then Return ""
-        Dim nomeTrigger = "[" & Nome(tabella).Replace("[", "").Replace("]", "") & "_identita]"
-        Return ";" & vbCrLf & "CREATE TRIGGER " & nomeTrigger & " AFTER INSERT ON " & tabella &
-            " WHEN NEW." & identita & " IS NULL BEGIN UPDATE " & tabella & " SET " & identita &
-            " = NEW.rowid WHERE rowid = NEW.rowid; END"
-    End Function
+    End Sub
 
 #End Region
 
