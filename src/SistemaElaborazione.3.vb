@@ -571,11 +571,11 @@ Partial Public Class SistemaElaborazione
             Me.txtNuovaVoce.Text = dlgNuovaVoce.Nuova_Voce & " - " & dlgNuovaVoce.Nuova_Descr
             formGF.pulisciTestata()
             formGF.fctbCodice.Clear()
-            formGF.txtDescrizione.Text = dlgNuovaVoce.Nuova_Descr
             ' Covo and the editor's GFCovo both take the new item number. The assignment converts
             ' Nuova_Voce to Int32 implicitly, with Option Strict off.
             Covo = dlgNuovaVoce.Nuova_Voce
             formGF.GFCovo = Covo
+            formGF.txtDescrizione.Text = dlgNuovaVoce.Nuova_Descr
 
         End If
 

@@ -58,6 +58,10 @@ Partial Public Class SistemaElaborazione
                                         SelettoreCovDev1.Covo = codiceVoce
 
                                         Covo = codiceVoce
+                                        ' The editor leaves new-voce mode and takes the number, also
+                                        ' when the selector already showed it and raised no choice.
+                                        GF.p_NuovaVoceFlag = False
+                                        GF.GFCovo = codiceVoce
                                     Else
                                         ' No match, so the entry is treated as a new voce. The
                                         ' selector is hidden, txtNuovaVoce takes its place, and
@@ -75,11 +79,16 @@ Partial Public Class SistemaElaborazione
 
                                     ' Header and code editor are cleared before importaDaFile, so
                                     ' nothing from the previous entry remains in the editor when
-                                    ' the next one is saved.
+                                    ' the next one is saved. As in the single import, the flags stay
+                                    ' False meanwhile, so the line handlers don't renumber the code.
+                                    GF.p_textReady = False
+                                    GF.p_textLoaded = False
                                     GF.pulisciTestata()
                                     GF.fctbCodice.Clear()
 
                                     GF.importaDaFile(strFile)
+                                    GF.p_textReady = True
+                                    GF.p_textLoaded = True
 
                                     ' SalvaVociImportate asks once per entry: "n" leaves it
                                     ' unsaved, "s" saves it, "t" saves it and every following
@@ -597,8 +606,8 @@ Partial Public Class SistemaElaborazione
     ''' <summary>
     ''' Checks every voce of CodE. z_r lists the voci, z_t loads each voce's rows, ConvertR turns
     ''' each row into formula text, and check validates it. Each failing line is added to the form
-    ''' with the entries of Error_Warning and descrizioneErrori at index contaErrori. That index
-    ''' counts failures across all voci, so the third failure overall reads index 2.
+    ''' with the entries of Error_Warning and descrizioneErrori at index contaErrori, the first error
+    ''' that check recorded for that line (check also records warnings, for lines that pass too).
     ''' </summary>
     Private Sub caricaElencoErrori(f As ElencoErrori)
         Dim z_t As New Galrira.AppEroTableAdapters.Z_SCaRiTableAdapter
@@ -608,10 +617,6 @@ Partial Public Class SistemaElaborazione
         Dim formula As String
 
         Dim contaErrori As Integer = 0
-        ' Emptied first, as SyntaxHighlight does, so index 0 is this check's first failure.
-        descrizioneErrori.Clear()
-        Error_Warning.Clear()
-        posizioneErrori.Clear()
 
         z_t.Connection = GlobEro
         z_r.Connection = GlobEro
@@ -626,10 +631,11 @@ Partial Public Class SistemaElaborazione
             For ii = 0 To voceDt.Rows.Count - 1
                 formula = ConvertR(voceDt.Rows(ii))
 
+                contaErrori = Error_Warning.Count
                 If check(voceDt.Rows(ii).Item("Nuri"), formula, Covo) = False Then
+                    contaErrori = Error_Warning.IndexOf("E", contaErrori)
                     f.AggiungiRiga(voceDt.Rows(ii).Item("Covo"), voceDt.Rows(ii).Item("Nuri"),
                                    Error_Warning(contaErrori), formula, descrizioneErrori(contaErrori))
-                    contaErrori += 1
                 End If
             Next
         Next

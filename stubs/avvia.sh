@@ -20,4 +20,5 @@ mkdir -p "$cartella"
 printf '<values>\n<value name="Server" type="string">127.0.0.1,%s;Enlist=false</value>\n</values>\n' "$porta" > "$cartella/values.xml"
 sleep 2
 cd src/bin/Debug
-MONO_IOMAP=all mono Galrira.exe "${1:-1,1}"
+# Nella cultura italiana degli utenti del programma: date gg/mm/aaaa, virgola decimale.
+MONO_IOMAP=all LANG=it_IT.UTF-8 mono Galrira.exe "${1:-1,1}"

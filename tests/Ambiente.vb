@@ -76,8 +76,8 @@ Module Ambiente
     Public Sub QuandoSiApre(Of T As Form)(azione As Action(Of T))
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
-                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                   If f Is Nothing OrElse Not f.Visible Then Return
+                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                                   If f Is Nothing Then Return
                                    timer.Stop()
                                    azione(f)
                                End Sub
@@ -105,13 +105,25 @@ Module Ambiente
     End Sub
 
     ''' <summary>
-    ''' Esegue azione e dà i titoli delle finestre modali (MsgBox) apparse nel frattempo; a
-    ''' rispondere è Ambiente.Rispondi, chiamata prima.
+    ''' Esegue azione e dà i testi delle finestre di messaggio (MsgBox) e i titoli delle altre
+    ''' finestre modali apparse nel frattempo. A rispondere è Ambiente.Rispondi, chiamata prima, o
+    ''' con chiudi questa funzione stessa, che chiude ogni messaggio come l'utente che preme OK.
     ''' </summary>
-    Public Function MessaggiDurante(azione As Action) As List(Of String)
+    Public Function MessaggiDurante(azione As Action, Optional chiudi As Boolean = False) As List(Of String)
         Dim titoli As New List(Of String)
         Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub() titoli.AddRange(Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal).Select(Function(m) m.Text))
+        AddHandler timer.Tick, Sub()
+                                   For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                       ' Sotto Mono la MsgBox è un Form che tiene il suo testo in msgbox_text.
+                                       Dim testo = m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       If testo Is Nothing Then
+                                           titoli.Add(m.Text)
+                                       Else
+                                           titoli.Add(testo.GetValue(m))
+                                           If chiudi Then m.Close()
+                                       End If
+                                   Next
+                               End Sub
         timer.Start()
         Try
             azione()

@@ -6,17 +6,6 @@ Imports FastColoredTextBoxNS
 ''' </summary>
 Public Class ControlliTest
 
-    ''' <summary>
-    ''' Preme il pulsante del nastro con questa scritta, come l'utente.
-    ''' </summary>
-    Private Sub Premi(scritta As String)
-        Dim f = Ambiente.Principale()
-        Dim pulsante = f.C1Ribbon1.Controls.OfType(Of ToolStrip)().Where(Function(b) b.Dock = DockStyle.Fill).
-            SelectMany(Function(b) b.Items.Cast(Of ToolStripItem)()).First(Function(p) p.Text.Replace(vbLf, " ") = scritta)
-        pulsante.PerformClick()
-        Application.DoEvents()
-    End Sub
-
     Private Function Finestra(titolo As String) As Form
         Return Application.OpenForms.Cast(Of Form)().First(Function(d) d.Text = titolo AndAlso d.Visible)
     End Function
@@ -35,28 +24,21 @@ Public Class ControlliTest
         Application.DoEvents()
     End Sub
 
-    Private Function ApriVoce(covo As Integer) As GestioneFormule
-        Dim f = Ambiente.Principale()
-        Premi("Gestione Formule")
-        f.SelettoreCovDev1.Covo = covo
-        Application.DoEvents()
-        Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
-    End Function
-
     <Fact>
     Public Sub TrovaESostituisciCambianoIlCodiceEIlCursoreCambiaLoZoom()
         Dim f = Ambiente.Principale()
         Dim zoom = f.rbnGFdimensioniCodice.Value
         Try
-            Dim gf = ApriVoce(6)
-            Premi("Cerca nel codice")
+            Dim gf = ApriEditor(f, 6)
+            Premi(f, "OPERAZIONI SUL CODICE")
+            Premi(f, "Cerca nel codice")
             Dim trova = Finestra("Trova")
             trova.Controls.OfType(Of TextBox)().First().Text = "GOTO"
             Clicca(trova, "Trova successivo")
             Assert.Equal("GOTO", gf.fctbCodice.SelectedText)
 
             Dim prima = gf.fctbCodice.Text.Split({"KK(6)"}, StringSplitOptions.None).Length
-            Premi("Sostituisci nel codice")
+            Premi(f, "Sostituisci nel codice")
             Dim sostituisci = Finestra("Sostituisci")
             Dim campi = sostituisci.Controls.OfType(Of TextBox)().ToList()
             campi(0).Text = "KK(6)"
@@ -83,22 +65,33 @@ Public Class ControlliTest
         Return Enumerable.Range(1, g.Rows.Count - 1).Where(Function(r) CStr(g(r, 0)) = "6" AndAlso CStr(g(r, 1)) = "2").ToList()
     End Function
 
-    Private Function Controlla() As ElencoErrori
+    Private Function Controlla(f As SistemaElaborazione) As ElencoErrori
         Ambiente.Rispondi("Procedere con il controllo\?")
-        Premi("Controllo Voci")
-        Return Ambiente.Principale().MdiChildren.OfType(Of ElencoErrori)().Single()
+        Premi(f, "SISTEMA DI CALCOLO")
+        Premi(f, "Controllo Voci")
+        Return f.MdiChildren.OfType(Of ElencoErrori)().Single()
     End Function
 
+    ''' <summary>
+    ''' Con la voce 5 salvata con RV(9), una voce che non c'è (un avviso, e la riga resta buona), la
+    ''' riga sbagliata della voce 6 mostra il suo errore, non l'avviso della voce 5.
+    ''' </summary>
     <Fact>
     Public Sub ElencoErroriMostraLaRigaSbagliataAggiornaLaRimostraUnaVoltaEIlDoppioClickApreLaVoce()
         Dim f = Ambiente.Principale()
         Try
-            Dim el = Controlla()
+            Dim gf = ApriEditor(f, 5)
+            gf.fctbCodice.Text = gf.fctbCodice.Text.Replace("RV(5)", "RV(9)")
+            Premi(f, "Salva")
+            Assert.Contains("RV(9) = ST(4)", Righe(5))
+            Chiudi(f)
+
+            Dim el = Controlla(f)
             Dim riga = Assert.Single(RigheVoce6(el))
-            Assert.Equal("  La riga numero 050 non esiste", el.fgErroriMultiVoce(riga, 4))
+            Assert.Equal({"E", "  La riga numero 050 non esiste"}, {el.fgErroriMultiVoce(riga, 2), el.fgErroriMultiVoce(riga, 4)})
 
             Ambiente.Rispondi("Procedere con il controllo\?")
-            Premi("Aggiorna")
+            Premi(f, "Aggiorna")
             riga = Assert.Single(RigheVoce6(el))
 
             ' Il doppio click vero sulla riga, con la finestra principale attiva come la rende il
@@ -117,18 +110,10 @@ Public Class ControlliTest
             Assert.Contains("050", aperta.fctbCodice.Text)
         Finally
             Chiudi(f)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub ElencoErroriNonPrendeLeDescrizioniDegliErroriDellEditor()
-        Dim f = Ambiente.Principale()
-        Try
-            ApriVoce(3).fctbCodice.Text = "XX"
-            Dim el = Controlla()
-            Assert.Equal("  La riga numero 050 non esiste", el.fgErroriMultiVoce(Assert.Single(RigheVoce6(el)), 4))
-        Finally
-            Chiudi(f)
+            ' La riga 4 della voce 5 torna com'era, con la query con cui la salva il programma.
+            Dim ta As New AppEroTableAdapters.Z_SCaRiTableAdapter
+            ta.Connection.ConnectionString = GlobConnString
+            ta.UpdateQuery(1, 5, 4, "RV", "5", "ST", "4", "", "", "", "", "")
         End Try
     End Sub
 
@@ -154,8 +139,9 @@ Public Class ControlliTest
 
     Private Function Confronta(eroganteSel As Integer, voceSel As Integer, eroganteConf As Integer, voceConf As Integer) As ConfrontoVoci
         Dim f = Ambiente.Principale()
-        ApriVoce(voceSel)
-        Premi("Confronta")
+        ApriEditor(f, voceSel)
+        Premi(f, "OPERAZIONI SUL CODICE")
+        Premi(f, "Confronta")
         ' L'utente sceglie erogante e voce nelle due coppie di selettori.
         f.SelettoreErog_select.CodE = eroganteSel
         f.SelettoreVoce_select.Covo = voceSel
@@ -171,7 +157,7 @@ Public Class ControlliTest
         Try
             ' La voce 1 dell'erogante 1 e quella dell'erogante 2 hanno in comune solo ST(3) = KK(1).
             Dim cv = Confronta(1, 1, 2, 1)
-            Premi("Esegui Confronto")
+            Premi(f, "Esegui Confronto")
             Assert.Equal(cv.fctbSelezionata.GetLineText(3), cv.fctbConfronto.GetLineText(3))
             Assert.StartsWith("ST(3)", cv.fctbSelezionata.GetLineText(3))
             Assert.Equal({"rosso", "rosso", "", "", "rosso", ""}, Sfondi(cv.fctbSelezionata).Take(6))
@@ -187,7 +173,7 @@ Public Class ControlliTest
         Try
             Dim cv = Confronta(1, 6, 1, 6)
             Ambiente.Rispondi("Galrira")
-            Premi("Esegui Confronto")
+            Assert.Contains("Stai confrontando la stessa voce", MessaggiDurante(Sub() Premi(f, "Esegui Confronto")))
             Assert.Equal("", cv.fctbConfronto.Text)
         Finally
             Chiudi(f)

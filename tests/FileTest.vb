@@ -19,7 +19,7 @@ Public Class FileTest
     ''' </summary>
     Private Function Mostrata(gf As GestioneFormule) As String
         Dim valori As New List(Of Object) From {gf.cmbTipo.SelectedValue, gf.cmbINPS.SelectedValue, gf.cmbIRPEF.SelectedValue, gf.cmbTFR.SelectedValue,
-            gf.cmbDP1201.SelectedValue, gf.cmbDP1202.SelectedValue, gf.cmbDP1210.SelectedValue, gf.txtDataUltimaMod.Text, gf.txtUtenteUltimaMod.Text, gf.txtAnnotazioni.Text}
+            gf.cmbDP1201.SelectedValue, gf.cmbDP1202.SelectedValue, gf.cmbDP1210.SelectedValue, CDate(gf.txtDataUltimaMod.Text), gf.txtUtenteUltimaMod.Text, gf.txtAnnotazioni.Text}
         valori.AddRange(gf.clbQualifiche.CheckedIndices.Cast(Of Object))
         valori.Add("|")
         valori.AddRange(gf.clbVarie.CheckedIndices.Cast(Of Object))
@@ -107,7 +107,8 @@ Public Class FileTest
 
     ''' <summary>
     ''' Un file di gruppo fatto dal programma (creaFiledaEsportare) con le voci 1 e 2 rinumerate
-    ''' 301 e 302: "Salva tutte" alla prima le salva entrambe.
+    ''' 301 e 302: "Salva tutte" alla prima le salva entrambe, righe e salti come sono. In un secondo
+    ''' gruppo la voce nuova 303 lasciata non salvata non fa inserire la 302, che c'è: si aggiorna.
     ''' </summary>
     <Fact>
     Public Sub ImportaGruppoConSalvaTutteSalvaOgniVoce()
@@ -132,11 +133,28 @@ Public Class FileTest
 
             Assert.Equal("PAGA BASE", Testata(301))
             Assert.Equal("CONTRIBUTI DIPENDENTE", Testata(302))
-            Assert.Equal(5, Leggi("SELECT COUNT(*) FROM Z_SCaRi WHERE CodErogante = 1 AND CoVo = @covo", 302))
+            Assert.Equal(Righe(2), Righe(302))
+
+            IO.File.WriteAllText(file, "<Voci>" & v1.Replace("<CoVo>301</CoVo>", "<CoVo>303</CoVo>") & v2.Replace("0.0919", "0.0920") & "</Voci>")
+            Ambiente.QuandoSiApre(Of ImportaVoci)(Sub(d)
+                                                      d.btmSelAll.PerformClick()
+                                                      d.btmImporta.PerformClick()
+                                                  End Sub)
+            Ambiente.QuandoSiApre(Of SalvaVociImportate)(Sub(d)
+                                                             Ambiente.QuandoSiApre(Of SalvaVociImportate)(Sub(d2) d2.btnSalva.PerformClick())
+                                                             d.btnNonSalvare.PerformClick()
+                                                         End Sub)
+            ScegliFile("Seleziona un file da importare", file)
+            Dim messaggi = MessaggiDurante(Sub() Premi(f, "Importa Gruppo"), chiudi:=True)
+            Assert.DoesNotContain(messaggi, Function(m) m.EndsWith("Salva_Click"))
+            Assert.Null(Testata(303))
+            Assert.Contains("KK(2) = RV(1) X 0.0920 'quota a carico dipendente", Righe(302))
         Finally
+            ' "Chiudi" del nastro, come l'utente: la prossima Gestione Formule non riapre una voce tolta qui.
+            If f.MdiChildren.Any() Then Premi(f, "Chiudi")
             ChiudiFinestre(f)
             ' Le voci importate non restano per gli altri test, che cercano nelle voci d'esempio.
-            For Each covo In {301, 302}
+            For Each covo In {301, 302, 303}
                 Leggi("DELETE FROM Z_SCaRi WHERE CodErogante = 1 AND CoVo = @covo", covo)
                 Leggi("DELETE FROM Z_SCaTe WHERE CodErogante = 1 AND CoVo = @covo", covo)
             Next
@@ -165,7 +183,7 @@ Public Class FileTest
                                                Premi(f, "FILE")
                                                Premi(f, "Importa Gruppo")
                                            End Sub)
-            Assert.Contains("Galrira", finestre)
+            Assert.Contains("Codice Erogante non compatibile", finestre)
             Assert.DoesNotContain("Importazione voci", finestre)
             Assert.Null(Testata(303))
 
@@ -173,7 +191,7 @@ Public Class FileTest
             IO.File.WriteAllText(testo, "KK(9) = 1")
             ScegliFile("Seleziona un file da importare", testo)
             Ambiente.Rispondi("Galrira")
-            Assert.Contains("Galrira", MessaggiDurante(Sub() Premi(f, "Importa su voce corrente")))
+            Assert.Contains("Il File non contiene una Voce compatibile", MessaggiDurante(Sub() Premi(f, "Importa su voce corrente")))
             Assert.Equal(codice, gf.fctbCodice.Text)
         Finally
             ChiudiFinestre(f)

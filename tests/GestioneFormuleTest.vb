@@ -92,7 +92,7 @@ Public Class GestioneFormuleTest
             Assert.Equal("E", gf.fgErrori(1, 0))
 
             Ambiente.Rispondi("Galrira")
-            Assert.Contains("Galrira", Ambiente.MessaggiDurante(Sub() Ambiente.Premi(f, "Salva")))
+            Assert.Contains("Non puoi salvare una voce con errori nelle istruzioni", Ambiente.MessaggiDurante(Sub() Ambiente.Premi(f, "Salva")))
             Assert.Equal(prima, Righe(3))
         Finally
             Chiudi(f)

@@ -43,7 +43,7 @@ Public Class ReportTest
             Assert.Superset(New HashSet(Of String) From {"1", "2", "3", "4", "5", "6"}, New HashSet(Of String)(Voci(f)))
             Report(f).chiudi()
 
-            ApriDalNastro(f, "Elenco Testate", "01/02/2024")
+            ApriDalNastro(f, "Elenco Testate", "16/01/2024")
             Dim dallaData = Voci(f)
             Assert.Superset(New HashSet(Of String) From {"3", "4", "5", "6"}, New HashSet(Of String)(dallaData))
             Assert.DoesNotContain("1", dallaData)
@@ -51,7 +51,7 @@ Public Class ReportTest
             Report(f).chiudi()
 
             Ambiente.Rispondi("Galrira")
-            Assert.Contains("Galrira", Ambiente.MessaggiDurante(Sub() ApriDalNastro(f, "Elenco Testate", "31/31/2024")))
+            Assert.Contains("Parametro non valido!", Ambiente.MessaggiDurante(Sub() ApriDalNastro(f, "Elenco Testate", "31/31/2024")))
             Assert.Empty(f.MdiChildren)
         Finally
             For Each c In f.MdiChildren : c.Close() : Next

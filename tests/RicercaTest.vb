@@ -78,7 +78,7 @@ Public Class RicercaTest
             Assert.Equal("Nessuna voce trovata", rp.lblEsito.Text)
 
             Ambiente.Rispondi("Galrira")
-            Assert.Contains("Galrira", MessaggiDurante(Sub() Premi(f, "Lista Testate")))
+            Assert.Contains("Non è stata rilevata nessuna voce nella tabella di ricerca", MessaggiDurante(Sub() Premi(f, "Lista Testate")))
             Assert.Empty(f.MdiChildren.OfType(Of VisualizzaReport)())
         Finally
             For Each c In f.MdiChildren : c.Close() : Next

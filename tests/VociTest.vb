@@ -67,6 +67,7 @@ Public Class VociTest
             Dim gf = ApriEditor(f, 1)
             NuovaVoceDalDialogo(f, 150, "VOCE DI PROVA")
             Assert.Equal("150 - VOCE DI PROVA", f.txtNuovaVoce.Text)
+            Assert.Equal("0150 - VOCE DI PROVA", gf.Text)
             gf.cmbTipo.SelectedValue = "I"
             gf.clbQualifiche.SetItemChecked(1, True)
             gf.fctbCodice.Text = "KK(9) = RV(1) X 2"
@@ -126,14 +127,16 @@ Public Class VociTest
         Try
             ApriEditor(f, 1)
             Dim restaAperto As Boolean
+            Dim messaggi As List(Of String) = Nothing
             QuandoSiApre(Of NuovaVoce)(Sub(d)
                                                     d.txtDescrizione.Text = "SENZA NUMERO"
                                                     Ambiente.Rispondi("Galrira")
-                                                    d.btmOk.PerformClick()
+                                                    messaggi = MessaggiDurante(Sub() d.btmOk.PerformClick())
                                                     restaAperto = d.Visible
                                                     d.btmAnnulla.PerformClick()
                                                 End Sub)
             Premi(f, "Nuova Voce")
+            Assert.Contains("è necessario compilare entrambi i campi", messaggi)
             Assert.True(restaAperto)
             Assert.Equal("Elimina Voce", f.rbnGFeliminaV.Text)
             Assert.False(f.txtNuovaVoce.Visible)
@@ -245,13 +248,15 @@ Public Class VociTest
         Try
             ApriEditor(f, 2)
             Dim restaAperto As Boolean
+            Dim messaggi As List(Of String) = Nothing
             QuandoSiApre(Of SelezionaVoceLibera)(Sub(d)
                                                               Ambiente.Rispondi("Galrira")
-                                                              d.btnOK.PerformClick()
+                                                              messaggi = MessaggiDurante(Sub() d.btnOK.PerformClick())
                                                               restaAperto = d.Visible
                                                               d.btnClose.PerformClick()
                                                           End Sub)
             Premi(f, "Duplica Voce")
+            Assert.Contains("Per porter completare l'operazione di duplicazione è necessario selezionare un indice", messaggi)
             Assert.True(restaAperto)
             Assert.Empty(Righe(0))
             Assert.Empty(Testata(0).Rows)
