@@ -151,8 +151,11 @@ Public Class FileTest
             Assert.Contains("KK(2) = RV(1) X 0.0920 'quota a carico dipendente", Righe(302))
         Finally
             ' "Chiudi" del nastro, come l'utente: la prossima Gestione Formule non riapre una voce tolta qui.
-            If f.MdiChildren.Any() Then Premi(f, "Chiudi")
-            ChiudiFinestre(f)
+            ' Se il test è fallito, alle domande sulle modifiche rimaste risponde MessaggiDurante.
+            MessaggiDurante(Sub()
+                                If f.MdiChildren.Any() Then Premi(f, "Chiudi")
+                                ChiudiFinestre(f)
+                            End Sub, chiudi:=True)
             ' Le voci importate non restano per gli altri test, che cercano nelle voci d'esempio.
             For Each covo In {301, 302, 303}
                 Leggi("DELETE FROM Z_SCaRi WHERE CodErogante = 1 AND CoVo = @covo", covo)

@@ -43,7 +43,8 @@ Public Class ReportTest
             Assert.Superset(New HashSet(Of String) From {"1", "2", "3", "4", "5", "6"}, New HashSet(Of String)(Voci(f)))
             Report(f).chiudi()
 
-            ApriDalNastro(f, "Elenco Testate", "16/01/2024")
+            ' Un rifiuto della data si chiude, e il test fallisce sul report che manca.
+            Ambiente.MessaggiDurante(Sub() ApriDalNastro(f, "Elenco Testate", "16/01/2024"), chiudi:=True)
             Dim dallaData = Voci(f)
             Assert.Superset(New HashSet(Of String) From {"3", "4", "5", "6"}, New HashSet(Of String)(dallaData))
             Assert.DoesNotContain("1", dallaData)
