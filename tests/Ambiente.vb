@@ -151,6 +151,14 @@ Module Ambiente
         Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
     End Function
 
+    ''' <summary>
+    ''' Chiude le finestre aperte nella principale.
+    ''' </summary>
+    Public Sub ChiudiFinestre(f As SistemaElaborazione)
+        For Each c In f.MdiChildren : c.Close() : Next
+        Application.DoEvents()
+    End Sub
+
     Public Function Righe(voce As Integer) As String()
         Dim ta As New AppEroTableAdapters.Z_SCaRiTableAdapter
         ta.Connection.ConnectionString = GlobConnString

@@ -55,9 +55,14 @@ Public Class FileTest
         timer.Start()
     End Sub
 
-    Private Sub ChiudiFinestre(f As SistemaElaborazione)
-        For Each c In f.MdiChildren : c.Close() : Next
-        Application.DoEvents()
+    ''' <summary>
+    ''' Quando si apre la scelta delle voci dell'importazione di gruppo, l'utente le sceglie tutte e importa.
+    ''' </summary>
+    Private Sub ImportaTutteQuandoSiApre()
+        Ambiente.QuandoSiApre(Of ImportaVoci)(Sub(d)
+                                                  d.btmSelAll.PerformClick()
+                                                  d.btmImporta.PerformClick()
+                                              End Sub)
     End Sub
 
     <Fact>
@@ -122,10 +127,7 @@ Public Class FileTest
             Dim file = Path.Combine(cartella, "gruppo.lap")
             IO.File.WriteAllText(file, "<Voci>" & v1 & v2 & "</Voci>")
 
-            Ambiente.QuandoSiApre(Of ImportaVoci)(Sub(d)
-                                                      d.btmSelAll.PerformClick()
-                                                      d.btmImporta.PerformClick()
-                                                  End Sub)
+            ImportaTutteQuandoSiApre()
             Ambiente.QuandoSiApre(Of SalvaVociImportate)(Sub(d) d.btnSalvaTutte.PerformClick())
             ScegliFile("Seleziona un file da importare", file)
             Premi(f, "FILE")
@@ -136,10 +138,7 @@ Public Class FileTest
             Assert.Equal(Righe(2), Righe(302))
 
             IO.File.WriteAllText(file, "<Voci>" & v1.Replace("<CoVo>301</CoVo>", "<CoVo>303</CoVo>") & v2.Replace("0.0919", "0.0920") & "</Voci>")
-            Ambiente.QuandoSiApre(Of ImportaVoci)(Sub(d)
-                                                      d.btmSelAll.PerformClick()
-                                                      d.btmImporta.PerformClick()
-                                                  End Sub)
+            ImportaTutteQuandoSiApre()
             Ambiente.QuandoSiApre(Of SalvaVociImportate)(Sub(d)
                                                              Ambiente.QuandoSiApre(Of SalvaVociImportate)(Sub(d2) d2.btnSalva.PerformClick())
                                                              d.btnNonSalvare.PerformClick()
@@ -176,10 +175,7 @@ Public Class FileTest
             Dim codice = gf.fctbCodice.Text
             Dim file = Path.Combine(cartella, "erogante2.lap")
             IO.File.WriteAllText(file, gf.creaFiledaEsportare().Replace("<CodErogante>1</CodErogante><CoVo>2</CoVo>", "<CodErogante>2</CodErogante><CoVo>303</CoVo>"))
-            Ambiente.QuandoSiApre(Of ImportaVoci)(Sub(d)
-                                                      d.btmSelAll.PerformClick()
-                                                      d.btmImporta.PerformClick()
-                                                  End Sub)
+            ImportaTutteQuandoSiApre()
             ScegliFile("Seleziona un file da importare", file)
             Ambiente.Rispondi("Galrira")
             Dim finestre = MessaggiDurante(Sub()

@@ -8,11 +8,6 @@ Imports FastColoredTextBoxNS
 ''' </summary>
 Public Class GestioneFormuleTest
 
-    Private Sub Chiudi(f As SistemaElaborazione)
-        For Each c In f.MdiChildren : c.Close() : Next
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>
     ''' Un tasto premuto e lasciato nell'editor, come arriva dalla tastiera.
     ''' </summary>
@@ -52,7 +47,7 @@ Public Class GestioneFormuleTest
             Assert.StartsWith("Assegnamento", gf.fctbDescrizione.Text)
             Assert.Contains("CAMPO DI STAMPA (3)", gf.fctbDescrizione.Text)
         Finally
-            Chiudi(f)
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -77,7 +72,7 @@ Public Class GestioneFormuleTest
             ' L'editor resta sulla voce salvata.
             Assert.Equal({"GIORNI LAVORATI", "Sincronizzato con il database"}, {gf.txtDescrizione.Text, gf.ts_sincroDB.Text})
         Finally
-            Chiudi(f)
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -95,7 +90,7 @@ Public Class GestioneFormuleTest
             Assert.Contains("Non puoi salvare una voce con errori nelle istruzioni", Ambiente.MessaggiDurante(Sub() Ambiente.Premi(f, "Salva")))
             Assert.Equal(prima, Righe(3))
         Finally
-            Chiudi(f)
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -109,7 +104,7 @@ Public Class GestioneFormuleTest
             Tasto(gf, Keys.Enter)
             Assert.Equal("IF KK(1) = 1 GOTO 005", gf.fctbCodice.Lines(5))
         Finally
-            Chiudi(f)
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -125,7 +120,7 @@ Public Class GestioneFormuleTest
             Tasto(gf, Keys.Back)
             Assert.EndsWith("GOTO 004", gf.fctbCodice.Lines(1))
         Finally
-            Chiudi(f)
+            ChiudiFinestre(f)
         End Try
     End Sub
 
