@@ -578,6 +578,7 @@ Partial Public Class SistemaElaborazione
             formGF.txtDescrizione.Text = dlgNuovaVoce.Nuova_Descr
 
         End If
+        dlgNuovaVoce.Dispose()
 
     End Sub
 

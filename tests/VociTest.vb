@@ -119,16 +119,21 @@ Public Class VociTest
 
     ''' <summary>
     ''' Senza numero il dialogo avvisa e resta aperto; chi chiama guarda solo la descrizione, e
-    ''' senza il rifiuto aprirebbe una nuova voce 0.
+    ''' senza il rifiuto aprirebbe una nuova voce 0. Dopo, una voce nuova si scrive e si salva: il
+    ''' dialogo rifiutato, lasciato al finalizzatore, può far cadere il programma.
     ''' </summary>
     <Fact>
     Public Sub NuovaVoceSenzaNumeroVieneRifiutata()
         Dim f = Ambiente.Principale()
         Try
-            ApriEditor(f, 1)
+            Dim gf = ApriEditor(f, 1)
             Dim restaAperto As Boolean
             Dim messaggi As List(Of String) = Nothing
-            QuandoSiApre(Of NuovaVoce)(Sub(d)
+            ' Il test non tiene il dialogo, che resta al programma. Come l'utente vi clicca dentro:
+            ' il messaggio del rifiuto appartiene al dialogo.
+            Ambiente.QuandoSiApre(Of NuovaVoce)(Sub(d)
+                                                    Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --name ""^Nuova Voce$"" windowfocus --sync") With {.UseShellExecute = False}).WaitForExit()
+                                                    For i = 1 To 5 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
                                                     d.txtDescrizione.Text = "SENZA NUMERO"
                                                     Ambiente.Rispondi("Galrira")
                                                     messaggi = MessaggiDurante(Sub() d.btmOk.PerformClick())
@@ -140,8 +145,21 @@ Public Class VociTest
             Assert.True(restaAperto)
             Assert.Equal("Elimina Voce", f.rbnGFeliminaV.Text)
             Assert.False(f.txtNuovaVoce.Visible)
+
+            ' I finalizzatori dei dialoghi chiusi girano come quando Mono raccoglie mentre si scrive.
+            For i = 1 To 2
+                GC.Collect()
+                GC.WaitForPendingFinalizers()
+            Next
+            NuovaVoceDalDialogo(f, 152, "DOPO IL RIFIUTO")
+            gf.cmbTipo.SelectedValue = "I"
+            gf.clbQualifiche.SetItemChecked(1, True)
+            gf.fctbCodice.Text = "KK(9) = RV(1) X 2"
+            Premi(f, "Salva")
+            Assert.Equal({"KK(9) = RV(1) X 2"}, Righe(152))
         Finally
             Chiudi(f)
+            Cancella(152)
         End Try
     End Sub
 
