@@ -18,11 +18,6 @@ Public Class FinestreTest
         Return f.MdiChildren.OfType(Of GestioneFormule)().Single()
     End Function
 
-    Private Sub Chiudi(f As SistemaElaborazione)
-        For Each c In f.MdiChildren : c.Close() : Next
-        Application.DoEvents()
-    End Sub
-
     Private Function Esegui(comando As String) As String
         Dim p = Process.Start(New ProcessStartInfo("bash", "-c """ & comando & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim uscita = p.StandardOutput.ReadToEnd()
@@ -96,7 +91,7 @@ Public Class FinestreTest
             Assert.Equal(finestre(0).Left, finestre(1).Left)
             Assert.Equal(finestre(0).Bottom, finestre(1).Top)
         Finally
-            Chiudi(f)
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -143,7 +138,7 @@ Public Class FinestreTest
             Ambiente.Premi(f, "FILE")
             Ambiente.Premi(f, "Chiudi")
         Finally
-            Chiudi(f)
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -196,7 +191,7 @@ Public Class FinestreTest
             Assert.All(aperte, Sub(a) Assert.Equal(Guida & "arrotondamento_di_variabili.htm", a))
             Assert.Equal({Guida & "index.htm"}, PagineAperte({Guida & "index.htm"}, Sub() Ambiente.Premi(f, "Guida in linea")))
         Finally
-            Chiudi(f)
+            ChiudiFinestre(f)
         End Try
     End Sub
 

@@ -55,7 +55,7 @@ Public Class ReportTest
             Assert.Contains("Parametro non valido!", Ambiente.MessaggiDurante(Sub() ApriDalNastro(f, "Elenco Testate", "31/31/2024")))
             Assert.Empty(f.MdiChildren)
         Finally
-            For Each c In f.MdiChildren : c.Close() : Next
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -69,7 +69,7 @@ Public Class ReportTest
             Assert.Equal({"2/", "2/1", "2/2", "2/3", "2/4", "2/5"}, elenco.Skip(testata).Take(6))
             Assert.Equal("IF KK(2) > 0 GOTO 004", Righe(f, "2")(1))
         Finally
-            For Each c In f.MdiChildren : c.Close() : Next
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -103,7 +103,7 @@ Public Class ReportTest
             Assert.Equal({"2"}, Voci(f))
             Assert.Equal(editor, Righe(f, "2"))
         Finally
-            For Each c In f.MdiChildren : c.Close() : Next
+            ChiudiFinestre(f)
         End Try
     End Sub
 

@@ -40,7 +40,7 @@ Public Class RicercaTest
             Dim report = f.MdiChildren.OfType(Of VisualizzaReport)().Single()
             Assert.Equal({"1", "2", "5"}, report.dgvReport.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
         Finally
-            For Each c In f.MdiChildren : c.Close() : Next
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -64,7 +64,7 @@ Public Class RicercaTest
             Dim report = f.MdiChildren.OfType(Of VisualizzaReport)().Single()
             Assert.Equal({"1/", "1/1", "1/2", "1/3", "1/4"}, report.dgvReport.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "/" & CStr(r.Cells(1).Value)))
         Finally
-            For Each c In f.MdiChildren : c.Close() : Next
+            ChiudiFinestre(f)
         End Try
     End Sub
 
@@ -81,7 +81,7 @@ Public Class RicercaTest
             Assert.Contains("Non è stata rilevata nessuna voce nella tabella di ricerca", MessaggiDurante(Sub() Premi(f, "Lista Testate")))
             Assert.Empty(f.MdiChildren.OfType(Of VisualizzaReport)())
         Finally
-            For Each c In f.MdiChildren : c.Close() : Next
+            ChiudiFinestre(f)
         End Try
     End Sub
 
