@@ -112,9 +112,10 @@ Public Class ConfrontoVoci
 
             If ctrl2 <= confrontata.Count - 1 Then
 
-                ' selezionata must have an element at ctrl1 here, because it is indexed before its
-                ' length is checked.
-                If selezionata(ctrl1) = confrontata(ctrl2) Then
+                ' An empty selezionata is never indexed: the check below then prints every
+                ' compared line green.
+                If ctrl1 = selezionata.Count Then
+                ElseIf selezionata(ctrl1) = confrontata(ctrl2) Then
                     ' qua vuol dire che è la stessa identica linea
                     fctbSelezionata.AppendText(selezionata(ctrl1))
                     fctbConfronto.AppendText(confrontata(ctrl2))

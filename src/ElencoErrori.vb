@@ -93,8 +93,8 @@ Public Sub clear()
 
     Private Sub ElencoErrori_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         If eeLoaded = True Then
-            ' Resizes column 3, not column 4 as init does: at width 954 it becomes 604.
-            Me.fgErroriMultiVoce.Cols(3).Width = Me.Width - 350
+            ' Resizes column 4 as init does: at width 954 it becomes 534.
+            Me.fgErroriMultiVoce.Cols(4).Width = Me.Width - 420
         End If
 
     End Sub

@@ -25,7 +25,7 @@ Public Class ImportaVoci
             Me.lstVoci.Items.Add(codiciVoce.Item(i) & " - " & descrizioneVoce.Item(i))
         Next
 
-        Me.lstVoci.SelectedIndex = 0
+        If Me.lstVoci.Items.Count > 0 Then Me.lstVoci.SelectedIndex = 0
     End Sub
 
     Private Sub btmImporta_Click(sender As Object, e As EventArgs) Handles btmImporta.Click

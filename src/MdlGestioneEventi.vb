@@ -2,7 +2,7 @@ Module MdlGestioneEventi
 
     ''' <summary>
     ''' Builds one EXEC call to the IN_RegistroEventi stored procedure as SQL text and runs it
-    ''' through EseguiSQLNew with a command made from GlobGen. The arguments go in this order:
+    ''' through EseguiSQLNew with a command made from cn (or GlobGen). The arguments go in this order:
     ''' GlobU.IDUtente, the operation code, a description whose format depends on the operation, the
     ''' literal 100, Dettaglio, the error flag and a working-database code. Erogante and Percipiente
     ''' use -1 to mean "not given". Any runtime error after On Error is shown in a message box, and
@@ -14,7 +14,7 @@ Module MdlGestioneEventi
         Dim cmd As SqlClient.SqlCommand
 
         'Permette di registrare i vari eventi sul database
-        cmd = GlobGen.CreateCommand
+        cmd = If(cn, GlobGen).CreateCommand
         On Error GoTo Err_RegistraEvento
 
         If cn Is Nothing Then cn = GlobGen
@@ -43,9 +43,8 @@ Module MdlGestioneEventi
         condizione &= operazione & ", "
 
         ' The operation chooses the description format. VB runs only the first Case that matches.
-        ' An operation listed in two Case lists, such as Reg_EliminaRisultati, therefore gets the
-        ' earlier format. Reg_ArchiviaTabPer shares value 34 with Reg_ModOpzioniU, so it falls
-        ' into the empty-description Case.
+        ' Reg_ArchiviaTabPer shares value 34 with Reg_ModOpzioniU, so it falls into the
+        ' empty-description Case.
         Select Case operazione
             Case E_Eventi.Reg_ErrGenerico
                 ' Only the first 200 characters of stringa go into the description, with their
@@ -53,7 +52,7 @@ Module MdlGestioneEventi
                 ' stringa then replaces the caller's Dettaglio.
                 condizione &= "'" + MyInstr(Left(stringa, 200), "'") & " " & "'"
                 Dettaglio = stringa
-            Case E_Eventi.Reg_Avvio, E_Eventi.Reg_Chiudi, E_Eventi.Reg_DuplicaArchivi, E_Eventi.Reg_Elaborazione, E_Eventi.Reg_ModCollocamento, E_Eventi.Reg_InsSelettivo, E_Eventi.Reg_Inizializza, E_Eventi.Reg_StampaLU, E_Eventi.Reg_ArchiviaLU, E_Eventi.Reg_ForzaDuplicheAuto, E_Eventi.Reg_CreaProduzione, E_Eventi.Reg_ArchiviaModifiche, E_Eventi.Reg_RipristinoArchivi, E_Eventi.Reg_BackupDBSQL, E_Eventi.Reg_AzzeraDatiAP, E_Eventi.Reg_EliminaRisultati, E_Eventi.Reg_SbloccoLU, E_Eventi.Reg_Forza_ST_Uff, E_Eventi.Reg_ForzaStoricoMens, E_Eventi.Reg_ForzaAzzAP, E_Eventi.Reg_CambioDBLavoro, E_Eventi.Reg_AggiornaDB, E_Eventi.Reg_ModOpzioniU
+            Case E_Eventi.Reg_Avvio, E_Eventi.Reg_Chiudi, E_Eventi.Reg_DuplicaArchivi, E_Eventi.Reg_Elaborazione, E_Eventi.Reg_ModCollocamento, E_Eventi.Reg_InsSelettivo, E_Eventi.Reg_Inizializza, E_Eventi.Reg_StampaLU, E_Eventi.Reg_ArchiviaLU, E_Eventi.Reg_ForzaDuplicheAuto, E_Eventi.Reg_CreaProduzione, E_Eventi.Reg_ArchiviaModifiche, E_Eventi.Reg_RipristinoArchivi, E_Eventi.Reg_BackupDBSQL, E_Eventi.Reg_AzzeraDatiAP, E_Eventi.Reg_Forza_ST_Uff, E_Eventi.Reg_ForzaStoricoMens, E_Eventi.Reg_ForzaAzzAP, E_Eventi.Reg_AggiornaDB, E_Eventi.Reg_ModOpzioniU
                 condizione &= "''"
             Case E_Eventi.Reg_ModOpzioni, E_Eventi.Reg_CreaErogante, E_Eventi.Reg_ModErogante, E_Eventi.Reg_CancErogante, E_Eventi.Reg_ModTabella, E_Eventi.Reg_CreaPercipiente, E_Eventi.Reg_CreaSC, E_Eventi.Reg_EliminaSC
                 condizione &= "'Erogante: " & errore_str & "'"

@@ -126,9 +126,10 @@ Public Class clsStampeTemporanee
     End Sub
 End Class
 Public Class clsToolTip
+    Private ToolTip1 As New C1.Win.C1SuperTooltip.C1SuperTooltip()
     ''' <summary>
-    ''' Builds the same markup as CreateToolTip and attaches it through a new C1SuperTooltip on
-    ''' every call. Null or empty text leaves the control unchanged.
+    ''' Builds the same markup as CreateToolTip and attaches it through the one C1SuperTooltip of
+    ''' this object. Null or empty text leaves the control unchanged.
     ''' </summary>
     Public Sub SetToolTip(oggetto As System.Windows.Forms.Control, testo As String)
         Dim s1 As String = ""
@@ -151,7 +152,6 @@ Public Class clsToolTip
                 Next
             End If
             ' Assegna il tooltip al C1SuperTooltip
-            Dim ToolTip1 As New C1.Win.C1SuperTooltip.C1SuperTooltip()
             ToolTip1.IsBalloon = True
             ToolTip1.RoundedCorners = True
             ToolTip1.SetToolTip(oggetto, str.ToString())

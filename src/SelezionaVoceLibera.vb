@@ -88,6 +88,7 @@ Public Class SelezionaVoceLibera
                 MsgBox("Duplicazione completata, l'assegnazione del risultato voce viene aggiornata automaticamente con l'indice della nuova voce." & vbCrLf &
                        "Le varianti mensili (VM) e altri indici relativi alla voce da cui è stata effettuata la duplicazione non sono stati modificati.", MsgBoxStyle.Exclamation)
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
             ' Runs after success and after a caught exception, so the dialog closes whenever an
             ' index was chosen.

@@ -312,32 +312,32 @@ Partial Public Class SistemaElaborazione
                 End If
             End If
 
-            ' The two report checks are independent and don't look at which report calledForm is.
-            ' For example, with a list report open and a detail report requested, this block
-            ' focuses the open list window and the next block shows the new detail window.
+            ' The list block focuses an open list only for a list report, and the detail block an
+            ' open detail only for a detail report. Each block shows a new report unless it is the
+            ' kind the other block handles, so a list report asked again is only focused.
             If ch_VisualReportElencoVoci > 0 Then
-                If calledForm.GetType().ToString = "Galrira.VisualizzaReport" Then
+                If calledForm.GetType().ToString = "Galrira.VisualizzaReport" AndAlso calledForm.Name = "Visualizza Report - Elenco testate voci di calcolo" Then
                     With children(ch_VisualReportElencoVoci - 1)
                         .WindowState = FormWindowState.Maximized
                         .Focus()
                     End With
                 End If
             Else
-                If calledForm.GetType().ToString = "Galrira.VisualizzaReport" Then
+                If calledForm.GetType().ToString = "Galrira.VisualizzaReport" AndAlso calledForm.Name <> "Visualizza Report - Dettaglio voci di calcolo" Then
                     calledForm.MdiParent = Me
                     calledForm.WindowState = FormWindowState.Maximized
                     calledForm.Show()
                 End If
             End If
             If ch_VisualReportDettagliataAnalitica > 0 Then
-                If calledForm.GetType().ToString = "Galrira.VisualizzaReport" Then
+                If calledForm.GetType().ToString = "Galrira.VisualizzaReport" AndAlso calledForm.Name = "Visualizza Report - Dettaglio voci di calcolo" Then
                     With children(ch_VisualReportDettagliataAnalitica - 1)
                         .WindowState = FormWindowState.Maximized
                         .Focus()
                     End With
                 End If
             Else
-                If calledForm.GetType().ToString = "Galrira.VisualizzaReport" Then
+                If calledForm.GetType().ToString = "Galrira.VisualizzaReport" AndAlso calledForm.Name <> "Visualizza Report - Elenco testate voci di calcolo" Then
                     calledForm.MdiParent = Me
                     calledForm.WindowState = FormWindowState.Maximized
                     calledForm.Show()

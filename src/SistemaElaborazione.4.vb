@@ -18,7 +18,9 @@ Partial Public Class SistemaElaborazione
 
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
             Try
-                If OpenFileDialog1.OpenFile() IsNot Nothing Then
+                Dim flusso As System.IO.Stream = OpenFileDialog1.OpenFile()
+                If flusso IsNot Nothing Then
+                    flusso.Close()
                     Dim strFile As String = My.Computer.FileSystem.ReadAllText(OpenFileDialog1.FileName)
 
                     ' Only the first six characters are compared, so the file must start exactly

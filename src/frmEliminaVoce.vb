@@ -69,9 +69,11 @@ Public Class frmEliminaVoce
     End Sub
 
     Private Sub fgRiferimenti_Click(sender As Object, e As EventArgs) Handles fgRiferimenti.DoubleClick
-        ' MouseRow is the row under the pointer. Column 0 holds the zero-padded number, so the
-        ' caller gets, e.g., "007" instead of "Si" or "No".
+        ' MouseRow is the row under the pointer, 0 on the header and negative outside any row, so
+        ' both are skipped. Column 0 holds the zero-padded number, so the caller gets, e.g., "007"
+        ' instead of "Si" or "No".
         Dim Mur As Integer = fgRiferimenti.MouseRow
+        If Mur < 1 Then Return
         ritornoEliminaDialog = CStr(fgRiferimenti(Mur, 0))
         Me.Close()
     End Sub

@@ -84,6 +84,7 @@ Public Class selettoreCovDev
         m_codErogante = CodErogante
         Z_SCaTe1TableAdapter.Connection.ConnectionString = GlobConnString
         Z_SCaTe1TableAdapter.FillCod_Dev(AppEro.Z_SCaTe1, m_codErogante)
+        C1Button1.Text = "C"
         Tooltip1.RemoveAll()
         Tooltip1.SetToolTip(C1Button1, Tips.CreateToolTip("Passa ad un ordinamento Alfabetico"))
     End Sub

@@ -89,6 +89,10 @@ Public Class ControlliTest
             Dim el = Controlla(f)
             Dim riga = Assert.Single(RigheVoce6(el))
             Assert.Equal({"E", "  La riga numero 050 non esiste"}, {el.fgErroriMultiVoce(riga, 2), el.fgErroriMultiVoce(riga, 4)})
+            ' Ridimensionata, la finestra allarga la descrizione; il codice resta largo 300.
+            el.WindowState = FormWindowState.Normal
+            el.Width = 800
+            Assert.Equal({300, el.Width - 420}, {el.fgErroriMultiVoce.Cols(3).Width, el.fgErroriMultiVoce.Cols(4).Width})
 
             Ambiente.Rispondi("Procedere con il controllo\?")
             Premi(f, "Aggiorna")
@@ -154,6 +158,8 @@ Public Class ControlliTest
     <Fact>
     Public Sub ConfrontoDiDueVociColoraLeRigheCheStannoInUnaSola()
         Dim f = Ambiente.Principale()
+        Dim testate As New AppEroTableAdapters.Z_SCaTeTableAdapter
+        testate.Connection.ConnectionString = GlobConnString
         Try
             ' La voce 1 dell'erogante 1 e quella dell'erogante 2 hanno in comune solo ST(3) = KK(1).
             Dim cv = Confronta(1, 1, 2, 1)
@@ -162,8 +168,17 @@ Public Class ControlliTest
             Assert.StartsWith("ST(3)", cv.fctbSelezionata.GetLineText(3))
             Assert.Equal({"rosso", "rosso", "", "", "rosso", ""}, Sfondi(cv.fctbSelezionata).Take(6))
             Assert.Equal({"", "", "verde", "", "", "verde"}, Sfondi(cv.fctbConfronto).Take(6))
+            Chiudi(f)
+
+            ' Una voce ancora senza righe (la testata della voce 1 copiata nella 153 con la query
+            ' del programma) contro la voce 1: tutte le righe della voce 1 sono verdi.
+            testate.DuplicaVoce(153, 1, 1)
+            cv = Confronta(1, 153, 1, 1)
+            Premi(f, "Esegui Confronto")
+            Assert.Equal({"verde", "verde", "verde", "verde"}, Sfondi(cv.fctbConfronto).Take(4))
         Finally
             Chiudi(f)
+            testate.DeleteRiga(1, 153)
         End Try
     End Sub
 

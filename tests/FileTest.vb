@@ -192,6 +192,19 @@ Public Class FileTest
             Ambiente.Rispondi("Galrira")
             Assert.Contains("Il File non contiene una Voce compatibile", MessaggiDurante(Sub() Premi(f, "Importa su voce corrente")))
             Assert.Equal(codice, gf.fctbCodice.Text)
+
+            ' Un gruppo senza voci apre la scelta vuota, che l'utente annulla, senza errori.
+            Dim vuoto = Path.Combine(cartella, "vuoto.lap")
+            IO.File.WriteAllText(vuoto, "<Voci></Voci>")
+            Dim scelte = -1
+            Ambiente.QuandoSiApre(Of ImportaVoci)(Sub(d)
+                                                      scelte = d.lstVoci.Items.Count
+                                                      d.btmAnnulla.PerformClick()
+                                                  End Sub)
+            ScegliFile("Seleziona un file da importare", vuoto)
+            Assert.DoesNotContain(MessaggiDurante(Sub() Premi(f, "Importa Gruppo"), chiudi:=True), Function(m) m.EndsWith("ImportaGruppoDaFile_Click"))
+            Assert.Equal(0, scelte)
+            Assert.Equal(codice, gf.fctbCodice.Text)
         Finally
             ChiudiFinestre(f)
         End Try

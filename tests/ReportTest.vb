@@ -41,6 +41,9 @@ Public Class ReportTest
         Try
             ApriDalNastro(f, "Elenco Testate", "Tutte")
             Assert.Superset(New HashSet(Of String) From {"1", "2", "3", "4", "5", "6"}, New HashSet(Of String)(Voci(f)))
+            ' Chiesto di nuovo, l'elenco aperto torna davanti e non se ne apre un secondo.
+            ApriDalNastro(f, "Elenco Testate", "Tutte")
+            Assert.Single(f.MdiChildren.OfType(Of VisualizzaReport)())
             Report(f).chiudi()
 
             ' Un rifiuto della data si chiude, e il test fallisce sul report che manca.

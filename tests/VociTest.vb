@@ -198,18 +198,26 @@ Public Class VociTest
         Dim f = Ambiente.Principale()
         Try
             Dim voci As New List(Of String)
-            Dim domanda As Boolean
+            Dim domanda, aperto As Boolean
             ApriEditor(f, 1)
             QuandoSiApre(Of frmEliminaVoce)(Sub(d)
                                                          For i = 1 To d.fgRiferimenti.Rows.Count - 1
                                                              voci.Add(d.fgRiferimenti(i, 0))
                                                          Next
                                                          domanda = d.Label1.Visible
-                                                         d.btmNo.PerformClick()
+                                                         ' Il doppio click sull'intestazione non sceglie una voce.
+                                                         Dim griglia As DataGridView = d.fgRiferimenti.Controls(0)
+                                                         Dim cella = griglia.GetCellDisplayRectangle(0, -1, False)
+                                                         Dim punto = griglia.PointToScreen(New Point(cella.X + 5, cella.Y + cella.Height \ 2))
+                                                         Process.Start("xdotool", String.Format("mousemove --sync {0} {1}", punto.X, punto.Y)).WaitForExit()
+                                                         d.GetType().GetMethod("fgRiferimenti_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, {griglia, EventArgs.Empty})
+                                                         aperto = d.Visible
+                                                         If aperto Then d.btmNo.PerformClick()
                                                      End Sub)
             Premi(f, "Elimina Voce")
             Assert.Equal({"002", "005"}, voci)
             Assert.False(domanda)
+            Assert.True(aperto)
 
             f.SelettoreCovDev1.Covo = 4
             Application.DoEvents()
