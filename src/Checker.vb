@@ -141,7 +141,7 @@ Module Checker
         ' Rounding: destination = a rounding function such as Arrotonda, ArrotondaSup or
         ' ArrotondaInf, with a step of 1, 0.1, 0.01 and so on, and a value that is a number or a
         ' two-letter reference, e.g. DP(350) = ArrotondaSup(0.01, KK(12)).
-        Dim arrotondamento1 = destype1 & " = [Arrotonda|ArrotondaSup|ArrotondaInf]+\((0\.(0)*1|1), ([A-Z]{2}\(([0-9]+(\.?[0-9]*)|[0-9]{1,4})\)|[0-9]+(\.?[0-9]*))\)" & goTo1 & "{0,1}" & comm1
+        Dim arrotondamento1 = destype1 & " = (Arrotonda|ArrotondaSup|ArrotondaInf)\((0\.(0)*1|1), ([A-Z]{2}\(([0-9]+(\.?[0-9]*)|[0-9]{1,4})\)|[0-9]+(\.?[0-9]*))\)" & goTo1 & "{0,1}" & comm1
         ' Assignment: destination = op1 with an optional single step (+, -, X, x, :, %) and op2,
         ' or destination = one of the function forms. Tokens are separated by single spaces, which
         ' semantic_String relies on when it splits the line by position.
@@ -280,8 +280,9 @@ Module Checker
         Dim goTo1 = ""
         Dim comment1 = ""
         Try
-            ' Everything after the first apostrophe becomes the note; r2(0) is the statement.
-            Dim r2 = riga.Split("'")
+            ' Everything after the first apostrophe outside a quoted literal becomes the note; r2(0)
+            ' is the statement.
+            Dim r2 = Regex.Split(riga, "(?<=^(?:[^""]|""[^""]*"")*)'")
             r2(0) = r2(0).Trim()
             Dim spazio = False
             ' InStr positions are 1-based while Substring is 0-based, so Substring(prima, seconda
@@ -405,7 +406,7 @@ Module Checker
                     If r1.Length > 4 Then
                         If Regex.IsMatch(r1(3), "GOTO") Then
                             goTo1 = r1(4)
-                        ElseIf Regex.IsMatch(r1(4), "(OUT|REP)") Then
+                        ElseIf Regex.IsMatch(r1(4), "^(OUT|REP)$") Then
                             goTo1 = r1(4)
                         ElseIf operatore = "" Then
                             operatore = r1(3)
@@ -415,7 +416,7 @@ Module Checker
                     If r1.Length > 5 Then
                         If Regex.IsMatch(r1(5), "(OUT|REP)") Then
                             goTo1 = r1(5)
-                        ElseIf Regex.IsMatch(r1(4), "GoTo") Then
+                        ElseIf Regex.IsMatch(r1(4), "GOTO") Then
                             goTo1 = r1(5)
                         End If
                     End If
@@ -443,7 +444,7 @@ Module Checker
                         End If
                     End If
                     If r1.Length > 2 Then
-                        If r1(1) = "GoTo" Then
+                        If r1(1) = "GOTO" Then
                             goTo1 = r1(2)
                         Else
                             operando2 = operando1
@@ -641,7 +642,8 @@ Module Checker
                 operando2 = "CN"
                 operando2i = operatore1
             End If
-            ' The note comes from the text after the first apostrophe for every kind of line.
+            ' The note comes from the text after the first apostrophe outside a literal for every
+            ' kind of line.
             If r2.Length > 1 Then
                 comment1 = r2(1)
             End If
@@ -673,6 +675,7 @@ Module Checker
     ''' </summary>
     Public Function semantic(ByVal indice As Integer, ByVal riga As String, ByVal tipo As String, Optional ByVal Covo As Integer = 0) As Boolean
         Dim output() = semantic_String(riga, tipo)
+        If output Is Nothing Then Return False
         Dim destPa = output(0)
         Dim destIndice = output(1)
         Dim destType = output(2)
@@ -713,8 +716,8 @@ Module Checker
                     esisteData = True
                 End If
             End If
-            ' The same rule applied to the second operand's value.
-            If Regex.IsMatch(operando2i, "[0-9]{2}\/[0-9]{2}\/[0-9]{4}") Then
+            ' The same rule applied to the second operand's value when the first one is acceptable.
+            If esisteData And Regex.IsMatch(operando2i, "[0-9]{2}\/[0-9]{2}\/[0-9]{4}") Then
                 esisteData = False
                 If Regex.IsMatch(operando2i, "00\/00\/0000") Then
                     esisteData = True
@@ -980,9 +983,6 @@ Module Checker
                     riga1 = False
                 Else
                     If nota.Length > 50 Then
-                        Error_Warning.Add("E")
-                        posizioneErrori.Add(indice)
-                        descrizioneErrori.Add("Nota troppo lunga")
                         riga1 = False
                     Else
                         riga1 = True

@@ -24,7 +24,9 @@ Public Class CheckerTest
     ''' finire con fine; fine vuoto vuol dire nessuna voce.
     ''' </summary>
     Private Sub Verifica(riga As String, covo As Integer, esito As Boolean, voce As String, fine As String)
-        Assert.Equal(esito, Checker.check(4, riga, covo))
+        Dim risultato As Boolean
+        Assert.Empty(MessaggiDurante(Sub() risultato = Checker.check(4, riga, covo), chiudi:=True))
+        Assert.Equal(esito, risultato)
         If fine = "" Then
             Assert.Empty(descrizioneErrori)
         Else
@@ -66,6 +68,9 @@ Public Class CheckerTest
     <InlineData("KK(1) = KA(2) + 3", False, "Incompatibilità di tipo ----   Destinazione: Numero Operando 1: Caratteri, Operando 2: Numero")>
     <InlineData("KA(1) = GGCalendario(TD(1), TD(2))", False, "Destinazione: Caratteri, Operando 1: Data, Operando 2: Data")>
     <InlineData("KA(1) = Arrotonda(1, KK(2))", False, "Destinazione: Caratteri, Operando 1: Numero, Operando 2: Numero")>
+    <InlineData("IF KA(1) = ""L'ALBA"" OUT 'nota", True, "")>
+    <InlineData("KA(1) = KA(2) + ""ROUTE""", True, "")>
+    <InlineData("IF ""31/04/2020"" = ""01/05/2020"" OUT", False, "Non è stata inserita una data valida")>
     Public Sub ControlloTipiDegliOperandi(riga As String, esito As Boolean, fine As String)
         Verifica(riga, 0, esito, "E", fine)
     End Sub
@@ -73,8 +78,9 @@ Public Class CheckerTest
     <Theory>
     <InlineData("050", True, "")>
     <InlineData("120", False, "La riga numero 120 non esiste")>
-    Public Sub SaltoOltreNumeroRigaEErrore(bersaglio As String, esito As Boolean, fine As String)
-        Verifica("IF KK(5) >= 10 GOTO " & bersaglio, 0, esito, "E", fine)
+    <InlineData("120", False, "La riga numero 120 non esiste", "KK(1) = GGCalendario(TD(1), TD(2))")>
+    Public Sub SaltoOltreNumeroRigaEErrore(bersaglio As String, esito As Boolean, fine As String, Optional istruzione As String = "IF KK(5) >= 10")
+        Verifica(istruzione & " GOTO " & bersaglio, 0, esito, "E", fine)
     End Sub
 
     <Theory>
