@@ -211,7 +211,7 @@ Module Operation
         Dim riga As Integer
         Dim colonna As Integer
         For riga = 0 To tabella.GetLength(0) - 1
-            For colonna = 0 To tabella.Rank
+            For colonna = 0 To tabella.GetLength(1) - 1
                 If tabella(riga, colonna).ToString = valore.ToString Then
                     Return tabella(riga, (colonnaValore))
                 End If

@@ -311,12 +311,12 @@ Module Parser
                 dentro = dentro.Replace(")", "")
                 tipoopC = "Z"
 
-                ' A second token is either a jump marker or a second argument with the same code
-                ' c, so "20)" gives opA "20".
+                ' A second token is a jump marker, the GOTO before a label, or a second argument
+                ' with the same code c, so "20)" gives opA "20".
                 If array.Length > 1 Then
                     If Text.RegularExpressions.Regex.IsMatch(array(1), "(OUT|REP)") Then
                         parsedGoto = array(1)
-                    Else
+                    ElseIf array(1) <> "GOTO" Then
                         tipoopA = c
                         opA = array(1)
                         opA = opA.Replace(")", "")
@@ -541,28 +541,28 @@ Module Parser
         If Text.RegularExpressions.Regex.IsMatch(parsedOutput, "AddComunaleA\([A-Z]{2}\([0-9]{1,4}\)\)") Then
 
             tipoopA = parsedOutput.Substring(13, 2)
-            opA = parsedOutput.Substring(17)
+            opA = parsedOutput.Substring(16)
             'rimuovo la parentesi
             opA = opA.Replace(")", "")
             tipoopC = "&"
         Else
             If Text.RegularExpressions.Regex.IsMatch(parsedOutput, "AddComunaleS\([A-Z]{2}\([0-9]{1,4}\)\)") Then
                 tipoopA = parsedOutput.Substring(13, 2)
-                opA = parsedOutput.Substring(17)
+                opA = parsedOutput.Substring(16)
                 'rimuovo la parentesi
                 opA = opA.Replace(")", "")
                 tipoopC = "£"
             Else
                 If Text.RegularExpressions.Regex.IsMatch(parsedOutput, "ImpostaAnno\([A-Z]{2}\([0-9]{1,4}\)\)") Then
                     tipoopA = parsedOutput.Substring(12, 2)
-                    opA = parsedOutput.Substring(16)
+                    opA = parsedOutput.Substring(15)
                     'rimuovo la parentesi
                     opA = opA.Replace(")", "")
                     tipoopC = "!"
                 Else
                     If Text.RegularExpressions.Regex.IsMatch(parsedOutput, "ImpostaMese\([A-Z]{2}\([0-9]{1,4}\)\)") Then
                         tipoopA = parsedOutput.Substring(12, 2)
-                        opA = parsedOutput.Substring(16)
+                        opA = parsedOutput.Substring(15)
                         'rimuovo la parentesi
                         opA = opA.Replace(")", "")
                         tipoopC = "$"

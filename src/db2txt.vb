@@ -149,8 +149,8 @@ Module db2txt
 
         Try
 
-            ' An empty grid makes these reads throw, so the Catch shows the message and the caller
-            ' receives Nothing.
+            ' An empty grid returns the empty list here, since these reads would throw on it.
+            If matrice.GetLength(0) = 0 Then Return istruzioni
             Dim rigaist As Integer = matrice(i, 0)
             Dim numero As Integer = matrice(i, 1)
 
@@ -203,9 +203,9 @@ Module db2txt
 
 
     ''' <summary>
-    ''' Unlike the DataRow overload, there is no null normalisation and no all-empty test. Cells
-    ''' left as Nothing compare equal to "" under Visual Basic string comparison, so they take the
-    ''' same branches as empty text.
+    ''' Unlike the DataRow overload, there is no null normalisation. Cells left as Nothing compare
+    ''' equal to "" under Visual Basic string comparison, so they take the same branches as empty
+    ''' text, the all-empty test included.
     ''' </summary>
     Public Function ConvertR(ByVal matrice As Object(,), ByVal i As Integer) As String
         '  0      1        2     3         4         5           6         7       8         9        10          11
@@ -226,7 +226,9 @@ Module db2txt
         Dim comm As String = "#|<|>|=<|=>|="
 
         Try
-            If DEST = "AZ" Then
+            If (DEST = "" And IndDEST = "" And Oper1 = "" And Ind1 = "" And Oper2 = "" And Ind2 = "" And opinter1 = "" And oper3 = "") Then
+
+            ElseIf DEST = "AZ" Then
                 stringa = "Azzera(" & Oper1
                 If (opinter1 = "" Or IsNothing(opinter1)) Then
                     stringa = stringa & "(" & Ind1 & "))"
@@ -398,9 +400,10 @@ Module db2txt
                     End If
                 Case "S" 'storico
                     ' ST indexes are padded to four decimals, so "12.5" splits into "12" and "5",
-                    ' x is 3, and the result is "12.5000". An index without a dot has no second
-                    ' part, so the Split access throws and the Catch reports it.
+                    ' x is 3, and the result is "12.5000". An index without a dot gets one first,
+                    ' so "3" becomes "3.0000".
                     If (operando1 = "ST") Then 'vedo se ho il 4 decimale
+                        If (operando1i.IndexOf(".") = -1) Then operando1i = operando1i & "."
                         If (operando1i.Split(".")(1).Length < 4) Then
                             Dim x As Integer = 4 - operando1i.Split(".")(1).Length
                             operando1i = operando1i.Split(".")(0) & "." & operando1i.Split(".")(1) & New String("0"c, x)

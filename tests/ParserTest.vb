@@ -9,6 +9,11 @@ Public Class ParserTest
     <InlineData("KK(1) = Storico(DP(350), ""00/00/2020"")", "Assegnamento", "KK|1|DP|350|S|DA|00/00/2020||")>
     <InlineData("DP(350) = NumeroSettimana(TD(3))", "Assegnamento", "DP|350|TD|3|NS||||")>
     <InlineData("Azzera(DP(301, 303)) GOTO 050", "Azzera", "||DP|301|Z|DP|303|050|")>
+    <InlineData("Azzera(DP(301)) GOTO 050", "Azzera", "||DP|301|Z|||050|")>
+    <InlineData("KK(1) = KK(2) + AddComunaleA(DP(12))", "Assegnamento", "KK|1|KK|2|&|DP|12||")>
+    <InlineData("KK(1) = KK(2) + AddComunaleS(DP(12))", "Assegnamento", "KK|1|KK|2|£|DP|12||")>
+    <InlineData("KK(1) = KK(2) + ImpostaAnno(DP(12))", "Assegnamento", "KK|1|KK|2|!|DP|12||")>
+    <InlineData("KK(1) = KK(2) + ImpostaMese(DP(12))", "Assegnamento", "KK|1|KK|2|$|DP|12||")>
     <InlineData("DP(350) = ArrotondaInf(0.1, 5)", "Arrotonda", "DP|350|AR|0.1|-|CN|5||")>
     <InlineData("' solo una nota", "RigaVuota_Commento", "|||||||| solo una nota")>
     Public Sub ParsaRigaDaINoveCampi(riga As String, tipo As String, campi As String)

@@ -30,4 +30,14 @@ Public Class db2txtTest
         Assert.Equal(riga, db2txt.ConvertV(tabella)(0))
     End Sub
 
+    ''' <summary>
+    ''' Un indice ST senza punto decimale nei campi della riga si scrive con quattro decimali.
+    ''' </summary>
+    <Fact>
+    Public Sub IndiceSTInteroSiScriveConQuattroDecimali()
+        Dim riga As String = Nothing
+        Assert.Empty(Ambiente.MessaggiDurante(Sub() riga = db2txt.ConvertR({"KK", "1", "ST", "3", "S", "DA", "00/00/2020", "", ""}), True))
+        Assert.Equal("KK(1) = Storico(ST(3.0000), ""00/00/2020"")", riga)
+    End Sub
+
 End Class
