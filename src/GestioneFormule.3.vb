@@ -193,7 +193,7 @@ Partial Public Class GestioneFormule
 				If IsNothing(righe(x)) Then
 					righe(x) = ""
 				End If
-				spl = righe(x).split("'")
+				spl = righe(x).split({"'"c}, 2)
 				s = spl(0)
 				' Example with a distance of 12: "A=1 GOTO 5" splits into "A=1 " and " 5" and
 				' becomes "A=1" plus spaces up to 12 characters, then "GOTO 5". PadRight never
@@ -282,7 +282,7 @@ Partial Public Class GestioneFormule
 			e.ChangedRange.ClearStyle(New Style() {commandStyleD})
 
 			'comment highlighting
-			e.ChangedRange.SetStyle(commentStyle, "\[(.)*\]")
+			e.ChangedRange.SetStyle(commentStyleD, "\[(.)*\]")
 			'indici commento fctbDescrizione
 
 			e.ChangedRange.SetStyle(descrStyleD, "\-\s(.)*")
@@ -376,11 +376,13 @@ Partial Public Class GestioneFormule
 
 			Dim scan As Integer
 
-			' Each failing line is used as a regex, so its ( ) + - : / are escaped first. Any
-			' identical text in the changed range then gets the error background, including copies
-			' of the line elsewhere.
+			' Each failing line is used as a regex, so its \ * . ? [ ] { } ^ $ | and ( ) + - : / are
+			' escaped first. Any identical text in the changed range then gets the error background,
+			' including copies of the line elsewhere.
 			For scan = 0 To err.Count - 1
 				If err.Item(scan) <> "" Then
+
+					err.Item(scan) = Regex.Replace(err.Item(scan), "[\\*.?\[\]{}^$|]", "\$&")
 
 					err.Item(scan) = err.Item(scan).replace("(", "\(")
 
@@ -450,7 +452,7 @@ Partial Public Class GestioneFormule
 			fctbDescrizione.Text = traduci(arrStr, testo)
 
 		Catch ex As Exception
-			MsgBox(ex, MsgBoxStyle.Exclamation)
+			MsgBox(ex.Message + " GestioneFormule - fctbCodice_KeyDown", MsgBoxStyle.Exclamation)
 		End Try
 
 	End Sub
@@ -472,7 +474,7 @@ Partial Public Class GestioneFormule
 			arrStr = Parser.parsa_riga(testo, syntax)
 			fctbDescrizione.Text = traduci(arrStr, testo)
 		Catch ex As Exception
-			MsgBox(ex, MsgBoxStyle.Exclamation)
+			MsgBox(ex.Message + " GestioneFormule - fctbCodice_Click", MsgBoxStyle.Exclamation)
 		End Try
 	End Sub
 

@@ -548,7 +548,8 @@ Partial Public Class GestioneFormule
                 End If
             End If
         Catch ex As Exception
-            MsgBox(ex, MsgBoxStyle.Exclamation)
+            textReady = True
+            MsgBox(ex.Message & " GestioneFormule - lineInsertedRemoved", MsgBoxStyle.Exclamation)
         End Try
     End Function
 End Class

@@ -124,4 +124,88 @@ Public Class GestioneFormuleTest
         End Try
     End Sub
 
+    <Fact>
+    Public Sub UnaRigaInErroreConUnaParentesiQuadraSiElencaSenzaMessaggi()
+        Dim f = Ambiente.Principale()
+        Try
+            Dim gf = ApriEditor(f, 3)
+            gf.fctbCodice.Selection.Start = New Place(0, gf.fctbCodice.LinesCount - 1)
+            ' La costante non è ancora chiusa: la riga è in errore a ogni tasto.
+            Assert.Empty(Ambiente.MessaggiDurante(Sub() Scrivi(gf, "KA(1) = ""[A"), chiudi:=True))
+            Assert.Equal("E", gf.fgErrori(1, 0))
+        Finally
+            ChiudiFinestre(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UnCommentoConUnApostrofoSiCaricaIntero()
+        Dim f = Ambiente.Principale()
+        Using cmd As New SqlClient.SqlCommand("UPDATE Z_SCaRi SET Comm = @c WHERE CodErogante = 1 AND CoVo = 1 AND Nuri = 4", New SqlClient.SqlConnection(GlobConnString))
+            cmd.Connection.Open()
+            Try
+                cmd.Parameters.AddWithValue("@c", "risultato dell'anno")
+                cmd.ExecuteNonQuery()
+                Dim gf = ApriEditor(f, 1)
+                Assert.EndsWith("'risultato dell'anno", gf.fctbCodice.Lines(3))
+            Finally
+                ChiudiFinestre(f)
+                cmd.Parameters("@c").Value = "risultato voce"
+                cmd.ExecuteNonQuery()
+                cmd.Connection.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnaRigaCheLaLegendaNonDescriveNonFaCadereLEditor()
+        Dim f = Ambiente.Principale()
+        Try
+            Dim gf = ApriEditor(f, 3)
+            Dim riga = gf.fctbCodice.LinesCount - 1
+            gf.fctbCodice.Selection.Start = New Place(0, riga)
+            ' Una costante con un apostrofo, sul tasto lasciato e sul clic: la Legenda può fallire
+            ' con il suo messaggio, ma nessuna eccezione esce dall'editor.
+            Ambiente.MessaggiDurante(Sub()
+                                         Scrivi(gf, "ST(3) = ""DELL'ANNO""")
+                                         Tasto(gf, Keys.Left)
+                                         Evento(gf.fctbCodice, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 60, gf.fctbCodice.CharHeight * riga + 2, 0))
+                                     End Sub, chiudi:=True)
+        Finally
+            ChiudiFinestre(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DopoUnSaltoCheNonSiRinumeraLeRigheSiControllanoAncora()
+        Dim f = Ambiente.Principale()
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "salto.txt")
+        Try
+            Dim gf = ApriEditor(f, 2)
+            ' Un file di testo scritto a mano, con una tabulazione dopo GOTO, aperto nell'editor.
+            IO.File.WriteAllText(file, "IF KK(2) > 0 GOTO" & vbTab & "002" & vbCrLf & "KK(2) = 0")
+            ' Il dialogo dei file (sotto Mono un Form) riceve il percorso come dall'utente.
+            Dim timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Text = "Select a text File" AndAlso x.Visible)
+                                       If d Is Nothing Then Return
+                                       timer.Stop()
+                                       d.ActiveControl.Text = file
+                                       CType(d.AcceptButton, Button).PerformClick()
+                                   End Sub
+            timer.Start()
+            Premi(f, "OPERAZIONI SUL CODICE")
+            Premi(f, "Apri da file")
+            ' Con l'Invio i salti non si rinumerano: il messaggio lo dice.
+            gf.fctbCodice.Selection.Start = New Place(gf.fctbCodice.Lines(1).Length, 1)
+            Ambiente.MessaggiDurante(Sub() Tasto(gf, Keys.Enter), chiudi:=True)
+            Scrivi(gf, "KK(2) = 1 GOTO 5")
+            ' La riga scritta, la terza, è tra quelle in errore.
+            Assert.Contains(3, Enumerable.Range(1, gf.fgErrori.Rows.Count - 1).Select(Function(i) CInt(gf.fgErrori(i, 1))))
+        Finally
+            ChiudiFinestre(f)
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class
