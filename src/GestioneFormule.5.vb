@@ -238,8 +238,7 @@ Partial Public Class GestioneFormule
         ' as False for the newly chosen voice.
         textLoaded = False
 
-        ' The header refresh runs before the code reload. Both run only from this selector, not
-        ' from cbDescVoce's handler.
+        ' The header refresh runs before the code reload, here and in cbDescVoce's handler.
         aggiornaTestata()
         caricaCodiceDS()
     End Sub
@@ -252,9 +251,10 @@ Partial Public Class GestioneFormule
         If Not cbNumVoce.SelectedItem.ToString = "" Then
             Covo = CInt(cbNumVoce.SelectedItem)
         End If
-        ' Unlike the number selector's handler, this one stops after clearing the flag.
-        ' aggiornaTestata and caricaCodiceDS are not called here.
+        ' As in the number selector's handler, the chosen voice is then loaded.
         textLoaded = False
+        aggiornaTestata()
+        caricaCodiceDS()
     End Sub
 
     Private Sub cmbTipo_SelectedValueChanged(sender As Object, e As EventArgs) Handles cmbTipo.SelectionChangeCommitted

@@ -316,6 +316,7 @@ Partial Public Class GestioneFormule
     ''' looking each value up by tag name through xmlExtractorData.
     ''' </summary>
     Public Sub importaDaFile(temp As String)
+        txtDescrizione.Text = xmlExtractorData(temp, "Descrizione")
         cmbTipo.SelectedValue = xmlExtractorData(temp, "Tipo")
         cmbINPS.SelectedValue = xmlExtractorData(temp, "INPS")
         cmbIRPEF.SelectedValue = xmlExtractorData(temp, "IRPE")
@@ -390,9 +391,9 @@ Partial Public Class GestioneFormule
         ' CDate.
         txtDataUltimaMod.Text = xmlExtractorData(temp, "Modificata")
         txtUtenteUltimaMod.Text = xmlExtractorData(temp, "Utente")
-        ' The tag holds the number written by convertiTipoModifica, and it is placed in the text
-        ' box as that number.
-        txtTipoMod.Text = xmlExtractorData(temp, "T_Modifica")
+        ' The tag holds the number written by convertiTipoModifica; it is shown as its label, as in
+        ' aggiornaTestata, so that convertiTipoModifica reads it back.
+        txtTipoMod.Text = Choose(Val(xmlExtractorData(temp, "T_Modifica")) + 1, "Manuale", "Duplica", "Sostituzione")
         txtEroganteOrigine.Text = xmlExtractorData(temp, "Origine")
 
         txtAnnotazioni.Text = xmlExtractorData(temp, "Annotazioni")

@@ -28,9 +28,10 @@ Partial Public Class GestioneFormule
         ' becomes "FS_MO".
         Dim keywordMaiuscoli As String = "FS_MO|FS_SG"
 
-        ' Regex fragments, escaped where needed and matched ignoring case; the backslashes are
-        ' stripped before an operator is written back as replacement text.
-        Dim operatori As String = "\#|\=|\>|\<|\<\=|\>\=|\+|\-|X|\:|\%"
+        ' Regex fragments, escaped where needed and matched ignoring case; "=", ">" and "<" are not
+        ' matched inside "<=" or ">=". The lookarounds and backslashes are stripped before an
+        ' operator is written back as replacement text.
+        Dim operatori As String = "\#|(?<![<>])\=|\>(?!\=)|\<(?!\=)|\<\=|\>\=|\+|\-|X|\:|\%"
 
         Try
 
@@ -65,19 +66,19 @@ Partial Public Class GestioneFormule
                 While strOriginaleWork.IndexOf("""") <> -1
 
                     ' Takes the text after the first remaining quote, which needs a closing quote
-                    ' at index 2 or later. For `"ab" X 1` this gives `ab" X 1`, with the closing
-                    ' quote at 2, so "ab" is collected. For `"a"` the closing quote is at 1 and
+                    ' at index 1 or later. For `"ab" X 1` this gives `ab" X 1`, with the closing
+                    ' quote at 2, so "ab" is collected. For `""` the closing quote is at 0 and
                     ' collection stops. A missing closing quote stops it too, and that text and
                     ' any later quoted text are then not protected.
                     strAppoggio = strOriginaleWork.Substring(strOriginaleWork.IndexOf("""") + 1)
 
-                    If (strAppoggio.IndexOf("""") - 1) > 0 Then
+                    If (strAppoggio.IndexOf("""") - 1) >= 0 Then
 
                         strAppoggio = strAppoggio.Substring(0, strAppoggio.IndexOf(""""))
                         lista.Add(strAppoggio)
 
                         'sfolto la stringa originale
-                        strOriginaleWork = strOriginaleWork.Substring(strOriginaleWork.IndexOf(strAppoggio) + strAppoggio.Length + 1)
+                        strOriginaleWork = strOriginaleWork.Substring(strOriginaleWork.IndexOf("""") + 1 + strAppoggio.Length + 1)
 
                     Else
 
@@ -123,27 +124,27 @@ Partial Public Class GestioneFormule
 
                         ' The operator touches characters on both sides somewhere in the line, so
                         ' every occurrence gets one space added on each side.
-                        varCodice = Regex.Replace(varCodice, operatore, " " & operatore.Replace("\", "") & " ", RegexOptions.IgnoreCase)
+                        varCodice = Regex.Replace(varCodice, operatore, " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
                         'caso originale: "SE R1 =AA"
                     ElseIf Regex.IsMatch(varCodice, "\s+" & operatore & "\s+", RegexOptions.IgnoreCase) Then
 
                         ' Spaces on both sides: each run of whitespace around the operator
                         ' collapses to a single space.
-                        varCodice = Regex.Replace(varCodice, "\s+" & operatore & "\s+", " " & operatore.Replace("\", "") & " ", RegexOptions.IgnoreCase)
+                        varCodice = Regex.Replace(varCodice, "\s+" & operatore & "\s+", " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
                     ElseIf Regex.IsMatch(varCodice, "\S" & operatore & "\s+", RegexOptions.IgnoreCase) Then
 
                         ' Only trailing whitespace present: the operator and its trailing
                         ' whitespace become the operator padded by one space each side, adding the
                         ' missing leading space.
-                        varCodice = Regex.Replace(varCodice, operatore & "\s+", " " & operatore.Replace("\", "") & " ", RegexOptions.IgnoreCase)
+                        varCodice = Regex.Replace(varCodice, operatore & "\s+", " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
                     ElseIf Regex.IsMatch(varCodice, "\s+" & operatore & "\S", RegexOptions.IgnoreCase) Then
 
                         ' Mirror case: the leading whitespace is collapsed to one space and a
                         ' trailing space is added.
-                        varCodice = Regex.Replace(varCodice, "\s+" & operatore, " " & operatore.Replace("\", "") & " ", RegexOptions.IgnoreCase)
+                        varCodice = Regex.Replace(varCodice, "\s+" & operatore, " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
                     End If
 
@@ -265,8 +266,11 @@ Partial Public Class GestioneFormule
 
         Catch ex As Exception
 
-            ' Any exception is shown in a message box with its full text and is not rethrown.
+            ' Any exception is shown in a message box with its full text and is not rethrown;
+            ' correction and highlighting then run again on the next change.
             MsgBox("Errore Autocorrettore - " & ex.ToString)
+            textReady = True
+            CorrezioneInCorso = False
 
         End Try
 
@@ -280,7 +284,7 @@ Partial Public Class GestioneFormule
     ''' </summary>
     Private Sub autoCorrezione_ACAPO()
         Dim keywordCorrette As String = "IF|GOTO|OUT|REP|CodCategoria|CodPercipiente|TFRcoeff|TFRriduz"
-        Dim operatori As String = "\#|\=|\>|\<|\<\=|\>\=|\+|\-|X|\:|\%"
+        Dim operatori As String = "\#|(?<![<>])\=|\>(?!\=)|\<(?!\=)|\<\=|\>\=|\+|\-|X|\:|\%"
         Dim strAppoggio As String
         Dim correzione As Integer = 0
         Dim myPlace As Place
@@ -307,14 +311,14 @@ Partial Public Class GestioneFormule
 
             While strOriginaleWork.IndexOf("""") <> -1
                 strAppoggio = strOriginaleWork.Substring(strOriginaleWork.IndexOf("""") + 1)
-                ' Same rule as in autoCorrezione: quoted contents need at least two characters and
+                ' Same rule as in autoCorrezione: quoted contents need at least one character and
                 ' a closing quote, otherwise collection stops.
-                If (strAppoggio.IndexOf("""") - 1) > 0 Then
+                If (strAppoggio.IndexOf("""") - 1) >= 0 Then
                     strAppoggio = strAppoggio.Substring(0, strAppoggio.IndexOf(""""))
                     'aggiungo a lista l'elemento trovato
                     lista.Add(strAppoggio)
                     'sfolto la stringa originale
-                    strOriginaleWork = strOriginaleWork.Substring(strOriginaleWork.IndexOf(strAppoggio) + strAppoggio.Length + 1)
+                    strOriginaleWork = strOriginaleWork.Substring(strOriginaleWork.IndexOf("""") + 1 + strAppoggio.Length + 1)
                 Else
                     Exit While
                 End If
@@ -345,19 +349,19 @@ Partial Public Class GestioneFormule
 
                 If Regex.IsMatch(strCodice, "\S" & operatore & "\S", RegexOptions.IgnoreCase) Then
 
-                    strCodice = Regex.Replace(strCodice, operatore, " " & operatore.Replace("\", "") & " ", RegexOptions.IgnoreCase)
+                    strCodice = Regex.Replace(strCodice, operatore, " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
                 ElseIf Regex.IsMatch(strCodice, "\s+" & operatore & "\s+", RegexOptions.IgnoreCase) Then
 
-                    strCodice = Regex.Replace(strCodice, "\s+" & operatore & "\s+", " " & operatore.Replace("\", "") & " ", RegexOptions.IgnoreCase)
+                    strCodice = Regex.Replace(strCodice, "\s+" & operatore & "\s+", " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
                 ElseIf Regex.IsMatch(strCodice, "\S" & operatore & "\s+", RegexOptions.IgnoreCase) Then
 
-                    strCodice = Regex.Replace(strCodice, operatore & "\s+", " " & operatore.Replace("\", "") & " ", RegexOptions.IgnoreCase)
+                    strCodice = Regex.Replace(strCodice, operatore & "\s+", " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
                 ElseIf Regex.IsMatch(strCodice, "\s+" & operatore & "\S", RegexOptions.IgnoreCase) Then
 
-                    strCodice = Regex.Replace(strCodice, "\s+" & operatore, " " & operatore.Replace("\", "") & " ", RegexOptions.IgnoreCase)
+                    strCodice = Regex.Replace(strCodice, "\s+" & operatore, " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
                 End If
 
@@ -413,9 +417,9 @@ Partial Public Class GestioneFormule
             End If
 
             'sposto il cursore
-            Dim myPlace1 As New Place(myPlace.iChar + correzione, myPlace.iLine)
+            Dim myPlace1 As New Place(Math.Max(0, myPlace.iChar + correzione), myPlace.iLine)
             ' The caret keeps its line and moves right by the length change, e.g. two added spaces
-            ' move column 5 to 7.
+            ' move column 5 to 7; a shift past the line start stops at column 0.
             fctbCodice.Selection.Start = myPlace1
 
             ' As in autoCorrezione, textReady is set True only when the line was not empty.
@@ -573,10 +577,11 @@ Partial Public Class GestioneFormule
     End Sub
 
     ''' <summary>
-    ''' Reacts to a selection change, not to ItemCheck, reading the check state of item 3 at that
-    ''' moment.
+    ''' Reacts to a selection change or a released key (the space bar checks the selected item
+    ''' without changing the selection), not to ItemCheck, reading the check state of item 3 at
+    ''' that moment.
     ''' </summary>
-    Private Sub clbVarie_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles clbVarie.SelectedIndexChanged
+    Private Sub clbVarie_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles clbVarie.SelectedIndexChanged, clbVarie.KeyUp
 
         showProtezione()
 

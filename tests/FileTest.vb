@@ -19,7 +19,7 @@ Public Class FileTest
     ''' </summary>
     Private Function Mostrata(gf As GestioneFormule) As String
         Dim valori As New List(Of Object) From {gf.cmbTipo.SelectedValue, gf.cmbINPS.SelectedValue, gf.cmbIRPEF.SelectedValue, gf.cmbTFR.SelectedValue,
-            gf.cmbDP1201.SelectedValue, gf.cmbDP1202.SelectedValue, gf.cmbDP1210.SelectedValue, CDate(gf.txtDataUltimaMod.Text), gf.txtUtenteUltimaMod.Text, gf.txtAnnotazioni.Text}
+            gf.cmbDP1201.SelectedValue, gf.cmbDP1202.SelectedValue, gf.cmbDP1210.SelectedValue, CDate(gf.txtDataUltimaMod.Text), gf.txtUtenteUltimaMod.Text, gf.txtTipoMod.Text, gf.txtAnnotazioni.Text}
         valori.AddRange(gf.clbQualifiche.CheckedIndices.Cast(Of Object))
         valori.Add("|")
         valori.AddRange(gf.clbVarie.CheckedIndices.Cast(Of Object))

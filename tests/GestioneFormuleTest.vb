@@ -103,6 +103,12 @@ Public Class GestioneFormuleTest
             Scrivi(gf, "if kk(1)=1 goto 5")
             Tasto(gf, Keys.Enter)
             Assert.Equal("IF KK(1) = 1 GOTO 005", gf.fctbCodice.Lines(5))
+            ' Il testo tra virgolette resta intero anche se compare prima nella riga; "<=" resta unito.
+            Scrivi(gf, "KA(10)=""10""")
+            Tasto(gf, Keys.Enter)
+            Scrivi(gf, "IF KK(1)<=1 GOTO 005")
+            Tasto(gf, Keys.Enter)
+            Assert.Equal({"KA(10) = ""10""", "IF KK(1) <= 1 GOTO 005"}, {gf.fctbCodice.Lines(6), gf.fctbCodice.Lines(7)})
         Finally
             ChiudiFinestre(f)
         End Try
