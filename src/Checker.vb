@@ -282,7 +282,7 @@ Module Checker
         Try
             ' Everything after the first apostrophe outside a quoted literal becomes the note; r2(0)
             ' is the statement.
-            Dim r2 = Regex.Split(riga, "(?<=^(?:[^""]|""[^""]*"")*)'")
+            Dim r2 = New Regex("(?<=^(?:[^""]|""[^""]*"")*)'").Split(riga, 2)
             r2(0) = r2(0).Trim()
             Dim spazio = False
             ' InStr positions are 1-based while Substring is 0-based, so Substring(prima, seconda
@@ -983,6 +983,9 @@ Module Checker
                     riga1 = False
                 Else
                     If nota.Length > 50 Then
+                        Error_Warning.Add("E")
+                        posizioneErrori.Add(indice)
+                        descrizioneErrori.Add("Nota troppo lunga")
                         riga1 = False
                     Else
                         riga1 = True

@@ -179,8 +179,9 @@ Partial Public Class GestioneFormule
 	''' <summary>
 	''' Lays out the rule lines in columns and puts them into the editor. codice becomes the same
 	''' list that was passed in, and empty entries are changed to "" inside it. In each line, the
-	''' text before the first apostrophe is code. The first of GOTO, OUT or REP found in it starts a
-	''' second column at distanzaGOTO, and any comment starts at distanzaCommenti.
+	''' text before the first apostrophe outside a literal is code. The first of GOTO, OUT or REP
+	''' found in it starts a second column at distanzaGOTO, and any comment starts at
+	''' distanzaCommenti.
 	''' </summary>
 	Private Sub caricaCodice(righe As ArrayList)
 		Try
@@ -193,7 +194,7 @@ Partial Public Class GestioneFormule
 				If IsNothing(righe(x)) Then
 					righe(x) = ""
 				End If
-				spl = righe(x).split({"'"c}, 2)
+				spl = New Regex("(?<=^(?:[^""]|""[^""]*"")*)'").Split(righe(x), 2)
 				s = spl(0)
 				' Example with a distance of 12: "A=1 GOTO 5" splits into "A=1 " and " 5" and
 				' becomes "A=1" plus spaces up to 12 characters, then "GOTO 5". PadRight never

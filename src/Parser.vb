@@ -44,9 +44,9 @@ Module Parser
 
         'I commenti iniziano con odopo un Apice
         'Da questa RegEx mi elaboro la Condizione estrapolando Commento e Azione
-        Dim riga_divisa() As String = riga.Split(New Char() {"'"c})
+        Dim riga_divisa() As String = New Text.RegularExpressions.Regex("(?<=^(?:[^""]|""[^""]*"")*)'").Split(riga, 2)
 
-        'se c'è più di un apice non fa nulla
+        'un apice dentro le virgolette non apre il commento, e quelli dopo il primo restano nel commento
         riga_divisa(0) = riga_divisa(0).Trim
 
 

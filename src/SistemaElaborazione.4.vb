@@ -311,9 +311,9 @@ Partial Public Class SistemaElaborazione
         Covo = SelettoreCovDev1.Covo
         For i = 0 To tmpPar.Length - 1
             If tmpPar(i).IndexOf("'") <> -1 Then
-                ' Param becomes the pieces between apostrophes: the text before the first
-                ' apostrophe is stored as code, and the next piece as the comment.
-                Param = tmpPar(i).Split("'")
+                ' The text before the first apostrophe is stored as code, and all the rest as
+                ' the comment.
+                Param = tmpPar(i).Split({"'"c}, 2)
             Else
                 Param(0) = tmpPar(i)
                 Param(1) = ""

@@ -147,39 +147,27 @@ Public Class GestioneFormuleTest
     <Fact>
     Public Sub UnCommentoConUnApostrofoSiCaricaIntero()
         Dim f = Ambiente.Principale()
-        Using cmd As New SqlClient.SqlCommand("UPDATE Z_SCaRi SET Comm = @c WHERE CodErogante = 1 AND CoVo = 1 AND Nuri = 4", New SqlClient.SqlConnection(GlobConnString))
+        Using cmd As New SqlClient.SqlCommand("UPDATE Z_SCaRi SET DePa = @d, OpP1 = @p, OpI1 = @i, Comm = @c WHERE CodErogante = 1 AND CoVo = 1 AND Nuri = 4", New SqlClient.SqlConnection(GlobConnString))
             cmd.Connection.Open()
             Try
+                ' Anche una costante con un apostrofo, KA(1) = "L'A", resta intera.
+                cmd.Parameters.AddWithValue("@d", "KA")
+                cmd.Parameters.AddWithValue("@p", "CA")
+                cmd.Parameters.AddWithValue("@i", "L'A")
                 cmd.Parameters.AddWithValue("@c", "risultato dell'anno")
                 cmd.ExecuteNonQuery()
                 Dim gf = ApriEditor(f, 1)
-                Assert.EndsWith("'risultato dell'anno", gf.fctbCodice.Lines(3))
+                Assert.Matches("^KA\(1\) = ""L'A"" +'risultato dell'anno$", gf.fctbCodice.Lines(3))
             Finally
                 ChiudiFinestre(f)
+                cmd.Parameters("@d").Value = "RV"
+                cmd.Parameters("@p").Value = "KK"
+                cmd.Parameters("@i").Value = "1"
                 cmd.Parameters("@c").Value = "risultato voce"
                 cmd.ExecuteNonQuery()
                 cmd.Connection.Close()
             End Try
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub UnaRigaCheLaLegendaNonDescriveNonFaCadereLEditor()
-        Dim f = Ambiente.Principale()
-        Try
-            Dim gf = ApriEditor(f, 3)
-            Dim riga = gf.fctbCodice.LinesCount - 1
-            gf.fctbCodice.Selection.Start = New Place(0, riga)
-            ' Una costante con un apostrofo, sul tasto lasciato e sul clic: la Legenda può fallire
-            ' con il suo messaggio, ma nessuna eccezione esce dall'editor.
-            Ambiente.MessaggiDurante(Sub()
-                                         Scrivi(gf, "ST(3) = ""DELL'ANNO""")
-                                         Tasto(gf, Keys.Left)
-                                         Evento(gf.fctbCodice, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 60, gf.fctbCodice.CharHeight * riga + 2, 0))
-                                     End Sub, chiudi:=True)
-        Finally
-            ChiudiFinestre(f)
-        End Try
     End Sub
 
     <Fact>

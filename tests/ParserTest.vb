@@ -16,6 +16,7 @@ Public Class ParserTest
     <InlineData("KK(1) = KK(2) + ImpostaMese(DP(12))", "Assegnamento", "KK|1|KK|2|$|DP|12||")>
     <InlineData("DP(350) = ArrotondaInf(0.1, 5)", "Arrotonda", "DP|350|AR|0.1|-|CN|5||")>
     <InlineData("' solo una nota", "RigaVuota_Commento", "|||||||| solo una nota")>
+    <InlineData("KA(1) = ""L'ALBA"" 'dell'anno", "Assegnamento", "KA|1|CA|L'ALBA|||||dell'anno")>
     Public Sub ParsaRigaDaINoveCampi(riga As String, tipo As String, campi As String)
         Assert.Equal(campi, String.Join("|", Parser.parsa_riga(riga, tipo).Take(9)))
     End Sub
