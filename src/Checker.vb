@@ -983,9 +983,6 @@ Module Checker
                     riga1 = False
                 Else
                     If nota.Length > 50 Then
-                        Error_Warning.Add("E")
-                        posizioneErrori.Add(indice)
-                        descrizioneErrori.Add("Nota troppo lunga")
                         riga1 = False
                     Else
                         riga1 = True
