@@ -11,6 +11,11 @@ Imports System.Text.RegularExpressions
 Module Checker
     Public vociusate As New ArrayList
     ''' <summary>
+    ''' The first apostrophe outside a quoted literal, where a line's note starts; Split(riga, 2)
+    ''' gives the statement and the whole note. Parser and the editor split lines with it too.
+    ''' </summary>
+    Public inizioNota As New Regex("(?<=^(?:[^""]|""[^""]*"")*)'")
+    ''' <summary>
     ''' Text of each recorded problem; entry k belongs with entry k of posizioneErrori and of
     ''' Error_Warning.
     ''' </summary>
@@ -282,7 +287,7 @@ Module Checker
         Try
             ' Everything after the first apostrophe outside a quoted literal becomes the note; r2(0)
             ' is the statement.
-            Dim r2 = New Regex("(?<=^(?:[^""]|""[^""]*"")*)'").Split(riga, 2)
+            Dim r2 = inizioNota.Split(riga, 2)
             r2(0) = r2(0).Trim()
             Dim spazio = False
             ' InStr positions are 1-based while Substring is 0-based, so Substring(prima, seconda

@@ -194,7 +194,7 @@ Partial Public Class GestioneFormule
 				If IsNothing(righe(x)) Then
 					righe(x) = ""
 				End If
-				spl = New Regex("(?<=^(?:[^""]|""[^""]*"")*)'").Split(righe(x), 2)
+				spl = Checker.inizioNota.Split(righe(x), 2)
 				s = spl(0)
 				' Example with a distance of 12: "A=1 GOTO 5" splits into "A=1 " and " 5" and
 				' becomes "A=1" plus spaces up to 12 characters, then "GOTO 5". PadRight never

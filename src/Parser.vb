@@ -44,7 +44,7 @@ Module Parser
 
         'I commenti iniziano con odopo un Apice
         'Da questa RegEx mi elaboro la Condizione estrapolando Commento e Azione
-        Dim riga_divisa() As String = New Text.RegularExpressions.Regex("(?<=^(?:[^""]|""[^""]*"")*)'").Split(riga, 2)
+        Dim riga_divisa() As String = Checker.inizioNota.Split(riga, 2)
 
         'un apice dentro le virgolette non apre il commento, e quelli dopo il primo restano nel commento
         riga_divisa(0) = riga_divisa(0).Trim

@@ -40,22 +40,6 @@ Public Class FileTest
     End Function
 
     ''' <summary>
-    ''' Quando si apre il dialogo dei file con quel titolo (sotto Mono è un Form), scrive il percorso
-    ''' nel nome del file, dove sta il cursore, e preme il pulsante predefinito, come l'utente.
-    ''' </summary>
-    Private Sub ScegliFile(titolo As String, percorso As String)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Text = titolo AndAlso x.Visible)
-                                   If d Is Nothing Then Return
-                                   timer.Stop()
-                                   d.ActiveControl.Text = percorso
-                                   CType(d.AcceptButton, Button).PerformClick()
-                               End Sub
-        timer.Start()
-    End Sub
-
-    ''' <summary>
     ''' Quando si apre la scelta delle voci dell'importazione di gruppo, l'utente le sceglie tutte e importa.
     ''' </summary>
     Private Sub ImportaTutteQuandoSiApre()

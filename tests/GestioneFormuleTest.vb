@@ -178,16 +178,7 @@ Public Class GestioneFormuleTest
             Dim gf = ApriEditor(f, 2)
             ' Un file di testo scritto a mano, con una tabulazione dopo GOTO, aperto nell'editor.
             IO.File.WriteAllText(file, "IF KK(2) > 0 GOTO" & vbTab & "002" & vbCrLf & "KK(2) = 0")
-            ' Il dialogo dei file (sotto Mono un Form) riceve il percorso come dall'utente.
-            Dim timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Text = "Select a text File" AndAlso x.Visible)
-                                       If d Is Nothing Then Return
-                                       timer.Stop()
-                                       d.ActiveControl.Text = file
-                                       CType(d.AcceptButton, Button).PerformClick()
-                                   End Sub
-            timer.Start()
+            ScegliFile("Select a text File", file)
             Premi(f, "OPERAZIONI SUL CODICE")
             Premi(f, "Apri da file")
             ' Con l'Invio i salti non si rinumerano: il messaggio lo dice.
