@@ -14,10 +14,9 @@ Module MdlGestioneEventi
         Dim cmd As SqlClient.SqlCommand
 
         'Permette di registrare i vari eventi sul database
-        cmd = If(cn, GlobGen).CreateCommand
-        On Error GoTo Err_RegistraEvento
-
         If cn Is Nothing Then cn = GlobGen
+        cmd = cn.CreateCommand
+        On Error GoTo Err_RegistraEvento
 
         Dim errore_str As String
         Dim errStringa As String
