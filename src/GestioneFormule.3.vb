@@ -255,8 +255,7 @@ Partial Public Class GestioneFormule
 			Z_SCaRiTableAdapter.Connection.ConnectionString = GlobConnString
 			'--- Connessione su ConnectionString Eroganti ---
 
-			Dim Z_SCaRiDS As DataTable = Z_SCaRiTableAdapter.GetDataBy11(SistemaElaborazioneStart.CodE, Covo)
-			caricaCodice(db2txt.ConvertV(Z_SCaRiDS))
+			caricaCodice(db2txt.ConvertV(Z_SCaRiTableAdapter.GetDataBy11(SistemaElaborazioneStart.CodE, Covo)))
 		Catch ex As Exception
 			MsgBox(ex.Message + " GestioneFormule - caricaCodiceDS", MsgBoxStyle.Exclamation)
 		End Try
@@ -344,20 +343,17 @@ Partial Public Class GestioneFormule
 			fgErrori.Rows.RemoveRange(1, fgErrori.Rows.Count - 1)
 			' Splitting on carriage return alone leaves the line feed at the start of each later
 			' piece; the Trim below removes it along with tabs and spaces.
-			Dim Lines As String() = fctbCodice.Text.Split(Chr(13))
+			Dim Lines As String() = fctbCodice.Text.Split(ControlChars.Cr)
 
 			For i = 0 To Lines.Count - 1
-				Lines(i) = Lines(i).Replace(Chr(9), "")
+				Lines(i) = Lines(i).Replace(vbTab, "")
 				Lines(i) = Lines(i).Trim
 
 				' Line numbers given to check are 1-based. A False result puts the trimmed line
 				' text into err.
-				Dim rslt As Boolean = Not check(i + 1, Lines(i), Covo)
-				If rslt = True Then err.Add(Lines(i))
-				Dim rz As Boolean = i > codice.Count - 1
-				If rz = True Then codice.Add(Lines(i))
-				Dim u As Boolean = ((Lines.Count > 0) And (Lines(i) <> codice(i)))
-				If u = True Then codice(i) = Lines(i)
+				If Not check(i + 1, Lines(i), Covo) Then err.Add(Lines(i))
+				If i > codice.Count - 1 Then codice.Add(Lines(i))
+				If (Lines.Count > 0) And (Lines(i) <> codice(i)) Then codice(i) = Lines(i)
 			Next
 
 			'comment highlighting, stringhe, etc. zzz
@@ -439,18 +435,16 @@ Partial Public Class GestioneFormule
 	''' Checker.syntax, Parser.parsa_riga and traduci. Setting fctbDescrizione.Text then fires
 	''' SyntaxHighlightDesc.
 	''' </summary>
-	Private Sub fctbCodice_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles fctbCodice.KeyUp
+	Private Sub fctbCodice_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles fctbCodice.KeyUp
 
 		Try
-			Dim arrStr() As String
 			Dim riga As Integer = fctbCodice.Selection.Start.iLine
 
-			Dim testo As String = fctbCodice.GetLineText(riga).ToString
+			Dim testo As String = fctbCodice.GetLineText(riga)
 
 			Dim syntax As String = Checker.syntax(riga, testo)
 
-			arrStr = Parser.parsa_riga(testo, syntax)
-			fctbDescrizione.Text = traduci(arrStr, testo)
+			fctbDescrizione.Text = traduci(Parser.parsa_riga(testo, syntax), testo)
 
 		Catch ex As Exception
 			MsgBox(ex.Message + " GestioneFormule - fctbCodice_KeyDown", MsgBoxStyle.Exclamation)
@@ -464,16 +458,13 @@ Partial Public Class GestioneFormule
 	''' </summary>
 	Private Sub fctbCodice_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles fctbCodice.Click
 		Try
-			Dim arrStr() As String
-			Dim posizione As Place = fctbCodice.PointToPlace(e.Location)
-			Dim riga As Integer = posizione.iLine
+			Dim riga As Integer = fctbCodice.PointToPlace(e.Location).iLine
 
-			Dim testo As String = fctbCodice.GetLineText(riga).ToString
+			Dim testo As String = fctbCodice.GetLineText(riga)
 
 			Dim syntax As String = Checker.syntax(riga, testo)
 
-			arrStr = Parser.parsa_riga(testo, syntax)
-			fctbDescrizione.Text = traduci(arrStr, testo)
+			fctbDescrizione.Text = traduci(Parser.parsa_riga(testo, syntax), testo)
 		Catch ex As Exception
 			MsgBox(ex.Message + " GestioneFormule - fctbCodice_Click", MsgBoxStyle.Exclamation)
 		End Try

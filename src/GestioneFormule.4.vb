@@ -14,7 +14,7 @@ Partial Public Class GestioneFormule
             ' The caret line is kept because EliminaRigheVuote replaces the whole text. Navigate
             ' uses this line after the commit.
             Dim posizione As New FastColoredTextBoxNS.Place
-            Dim liste As New List(Of Integer)
+            Dim righeConErrore As New List(Of Integer)
             posizione = fctbCodice.Selection.Start
 
             ' A single error row blocks the save. Warning rows do not.
@@ -23,7 +23,7 @@ Partial Public Class GestioneFormule
 
                     If fgErrori(i, 0) = "E" Then
                         'se [i, 0] = "E" allora è un errore e lo devo correggere, altrimenti è un avviso (quindi lasciare)
-                        liste.Add(fgErrori(i, 1))                           'salva la posizione dell'errore
+                        righeConErrore.Add(fgErrori(i, 1))                           'salva la posizione dell'errore
 
                     End If
 
@@ -32,10 +32,10 @@ Partial Public Class GestioneFormule
 
             'Prima di salvare verifichiamo che non ci siano errori nelle istruzioni
             Dim esitoTestata As Boolean
-            ' The header check runs even when errors were found, because both results decide
-            ' whether the message below is shown.
+            ' The header check runs even when errors were found, so its own message is shown
+            ' as well.
             esitoTestata = TestataChecked()
-            If liste.Count = 0 And esitoTestata = True Then
+            If righeConErrore.Count = 0 And esitoTestata = True Then
 
                 ' Database line numbers are 1-based: editor line index 0 is stored as row 1.
                 Dim row As Integer = 1
@@ -69,7 +69,7 @@ Partial Public Class GestioneFormule
                         Next
                         ' Event 40 is logged inside the scope. Event 39 is logged after the commit
                         ' for every save, so a new item gets both.
-                        RegistraEvento(40, SistemaElaborazioneStart.CodE, -1, "Voce: " & Covo, "Creata voce")
+                        RegistraEvento(E_Eventi.Reg_CreaSC, SistemaElaborazioneStart.CodE, -1, "Voce: " & Covo, "Creata voce")
                     Else
                         Dim nRigheDatabase As Integer
                         ' Stored and editor line counts decide which rows are updated, inserted or
@@ -105,7 +105,7 @@ Partial Public Class GestioneFormule
                                     'aggiornamento delle righe già presenti
                                     Z_SCaRiTableAdapter.UpdateQuery(SistemaElaborazioneStart.CodE, CShort(Covo), CShort(row), risultatoParser(0), risultatoParser(1), risultatoParser(2), risultatoParser(3), risultatoParser(4), risultatoParser(5), risultatoParser(6), risultatoParser(7), risultatoParser(8))
                                 ElseIf row = nRigheFctb Then
-                                    'aggiorno tutte le righe precedenti
+                                    'aggiorno l'ultima riga dell'editor
                                     Z_SCaRiTableAdapter.UpdateQuery(SistemaElaborazioneStart.CodE, CShort(Covo), CShort(row), risultatoParser(0), risultatoParser(1), risultatoParser(2), risultatoParser(3), risultatoParser(4), risultatoParser(5), risultatoParser(6), risultatoParser(7), risultatoParser(8))
                                     ' Advancing here makes the delete loop start just after the
                                     ' last kept row. The second advance at the end of the loop has
@@ -275,12 +275,12 @@ Partial Public Class GestioneFormule
                     ' Marks the scope to commit when End Using disposes it.
                     sc.Complete()
                 End Using
-                RegistraEvento(39, SistemaElaborazioneStart.CodE, -1, "Voce: " & Covo, "Modificata voce")
+                RegistraEvento(E_Eventi.Reg_ModificaSC, SistemaElaborazioneStart.CodE, -1, "Voce: " & Covo, "Modificata voce")
                 ' Returns the view to the caret line recorded before the text was rebuilt.
                 fctbCodice.Navigate(posizione.iLine)
             Else
                 ' A broken header rule has already shown its own message in TestataChecked.
-                If liste.Count <> 0 Then
+                If righeConErrore.Count <> 0 Then
                     MsgBox("Non puoi salvare una voce con errori nelle istruzioni", MsgBoxStyle.Exclamation)
                 End If
             End If
@@ -375,7 +375,7 @@ Partial Public Class GestioneFormule
     ''' <summary>
     ''' The export text is built before the dialog opens, so it is built even when the user cancels.
     ''' </summary>
-    Public Sub EsportaVoceDaFile_Click(sender As System.Object, e As System.EventArgs) Handles tsi_esportaInFile.Click
+    Public Sub EsportaVoceInFile_Click(sender As System.Object, e As System.EventArgs) Handles tsi_esportaInFile.Click
         Try
             Dim myStream As StreamWriter
 
@@ -391,17 +391,14 @@ Partial Public Class GestioneFormule
             If saveFileDialog1.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 Dim nomeFileDaSalvare As String
 
-                Dim testoDaScrivere As String
-
                 nomeFileDaSalvare = saveFileDialog1.FileName
-                testoDaScrivere = saveFileDialog1.FileName
                 Try
                     ' Any existing file is removed first, and a failure is ignored. In that case
                     ' the append-mode writer adds to the old content.
-                    File.Delete(testoDaScrivere)
+                    File.Delete(nomeFileDaSalvare)
                 Catch
                 End Try
-                myStream = New StreamWriter(testoDaScrivere, True)
+                myStream = New StreamWriter(nomeFileDaSalvare, True)
                 ' WriteLine adds a line break after the exported text.
                 myStream.WriteLine(testoDaEsportare)
                 myStream.Close()
@@ -412,7 +409,7 @@ Partial Public Class GestioneFormule
         End Try
 
     End Sub
-    Public Sub EsportaGruppoDaFile_Click(sender As System.Object, e As System.EventArgs) Handles tsi_EsportaGruppoInFile.Click
+    Public Sub EsportaGruppoInFile_Click(sender As System.Object, e As System.EventArgs) Handles tsi_EsportaGruppoInFile.Click
 
     End Sub
     Public Sub ImportaGruppoDaFile_Click(sender As System.Object, e As System.EventArgs) Handles tsi_ImportaGruppoDaFile.Click
@@ -449,9 +446,8 @@ Partial Public Class GestioneFormule
             ' The highlight range ends at column 30 of the last line.
             Dim rangeS As New FastColoredTextBoxNS.Range(fctbCodice)
             rangeS.End = pS
-            Dim eS As New FastColoredTextBoxNS.TextChangedEventArgs(rangeS)
 
-            SyntaxHighlight(eS)
+            SyntaxHighlight(New FastColoredTextBoxNS.TextChangedEventArgs(rangeS))
             ' Stored after renumbering so the next removal measures against the current count.
             numRighe = newLinesNumber
         End If
@@ -470,9 +466,8 @@ Partial Public Class GestioneFormule
             Dim pS As New FastColoredTextBoxNS.Place(30, fctbCodice.LinesCount - 1)
             Dim rangeS As New FastColoredTextBoxNS.Range(fctbCodice)
             rangeS.End = pS
-            Dim eS As New FastColoredTextBoxNS.TextChangedEventArgs(rangeS)
 
-            SyntaxHighlight(eS)
+            SyntaxHighlight(New FastColoredTextBoxNS.TextChangedEventArgs(rangeS))
             numRighe = fctbCodice.Lines.Count
         End If
 
@@ -490,7 +485,7 @@ Partial Public Class GestioneFormule
                 If fctbCodice.Lines.Count <> numeroRighefctb Then
                     textReady = False
                     Dim posizione As FastColoredTextBoxNS.Place = fctbCodice.Selection.Start
-                    Dim Testore As String = ""
+                    Dim testoRinumerato As String = ""
                     Dim i As Integer = 0
 
                     Dim TestoCorrente As String
@@ -528,16 +523,16 @@ Partial Public Class GestioneFormule
 
                         ' Lines are rejoined with CrLf except after the last line, so no extra
                         ' line is added.
-                        Testore = Testore & line
+                        testoRinumerato = testoRinumerato & line
                         If i < fctbCodice.Lines.Count - 1 Then
-                            Testore = Testore & vbCrLf
+                            testoRinumerato = testoRinumerato & vbCrLf
                         End If
                         i += 1
 
                     Next
                     ' The replacement raises line events. textReady is False here, so they are
                     ' ignored.
-                    fctbCodice.Text = Testore
+                    fctbCodice.Text = testoRinumerato
                     textReady = True
 
                     ' Recording the new count makes the next event with an unchanged count return

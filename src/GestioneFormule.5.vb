@@ -27,68 +27,52 @@ Partial Public Class GestioneFormule
                     ' Tooltip text uses vbCrLf for new lines and vbTab to indent examples. Doubled
                     ' quotes inside the literal appear as single quote characters, so the user
                     ' sees SIimponibile("01/01/2015").
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Imponibile Sala Incisione", "Restituisce l'imponibile convenzionale applicato ai brani per i quali devono ancora essere versati i contributi " & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "SIimponibile(KD(n))," & vbCrLf & "Esempio:" & vbCrLf & vbTab & "SIimponibile(""01/01/2015"")" & vbCrLf & vbTab & "SIimponibile(KD(3))")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Imponibile Sala Incisione", "Restituisce l'imponibile convenzionale applicato ai brani per i quali devono ancora essere versati i contributi " & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "SIimponibile(KD(n))," & vbCrLf & "Esempio:" & vbCrLf & vbTab & "SIimponibile(""01/01/2015"")" & vbCrLf & vbTab & "SIimponibile(KD(3))"))
                 Case "SIcontributi"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Contributi Sala Incisione", "Restituisce il valore dell'importo calcolato sull'imponibile convenzionale e applicato ai brani ancora da versare" & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "SIcontributi(KD(n))," & vbCrLf & "Esempio:" & vbCrLf & vbTab & "SIcontributi(""01/01/2015"")" & vbCrLf & vbTab & "SIcontributi(KD(3))")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Contributi Sala Incisione", "Restituisce il valore dell'importo calcolato sull'imponibile convenzionale e applicato ai brani ancora da versare" & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "SIcontributi(KD(n))," & vbCrLf & "Esempio:" & vbCrLf & vbTab & "SIcontributi(""01/01/2015"")" & vbCrLf & vbTab & "SIcontributi(KD(3))"))
                 Case "SIgiorni"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Numero giorni Contribuiti Sala Incisione", "Restituisce il numero dei giorni su cui pagare i contribuiti" & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "SIgiorni(KD(n))," & vbCrLf & "Esempio:" & vbCrLf & vbTab & "SIgiorni(""01/01/2015"")" & vbCrLf & vbTab & "SIgiorni(KD(3))")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Numero giorni Contribuiti Sala Incisione", "Restituisce il numero dei giorni su cui pagare i contribuiti" & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "SIgiorni(KD(n))," & vbCrLf & "Esempio:" & vbCrLf & vbTab & "SIgiorni(""01/01/2015"")" & vbCrLf & vbTab & "SIgiorni(KD(3))"))
                 'Tabella / Sangue / Storico
                 Case "Storico"
                     ' As in every function Case, only the bare name is inserted. The user types
                     ' the opening bracket and the arguments after picking it.
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Storico", "Restituisce un valore proveniente dallo storico. E' necessario specificare il periodo di riferimento." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "Storico(DP(n), variabileData)," & vbCrLf & vbTab & "Storico(RV(n), variabileData)," & vbCrLf & vbTab & "Storico(ST(n), variabileData)," & vbCrLf & vbTab & "Storico(VM(n), variabileData)" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "Storico(DP(255), ""01/01/2015"")" & vbCrLf & vbTab & "Storico(RV(200), KD(1))")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Storico", "Restituisce un valore proveniente dallo storico. E' necessario specificare il periodo di riferimento." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "Storico(DP(n), variabileData)," & vbCrLf & vbTab & "Storico(RV(n), variabileData)," & vbCrLf & vbTab & "Storico(ST(n), variabileData)," & vbCrLf & vbTab & "Storico(VM(n), variabileData)" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "Storico(DP(255), ""01/01/2015"")" & vbCrLf & vbTab & "Storico(RV(200), KD(1))"))
 
                 Case "Arrotonda"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Arrotonda", "Consente di arrotondare un dato numerico ad un numero di cifre decimali pari a quelle indicate nel primo parametro." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "Arrotonda(n.n, DP(n))" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "Arrotonda(1, DP(2500)) -> arrotonda all'unità" & vbCrLf & vbTab & "Arrotonda(0.01, DP(2500)) -> arrotonda alla seconda cifra decimale")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Arrotonda", "Consente di arrotondare un dato numerico ad un numero di cifre decimali pari a quelle indicate nel primo parametro." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "Arrotonda(n.n, DP(n))" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "Arrotonda(1, DP(2500)) -> arrotonda all'unità" & vbCrLf & vbTab & "Arrotonda(0.01, DP(2500)) -> arrotonda alla seconda cifra decimale"))
                 Case "ArrotondaSup"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Arrotonda Superiore", "Consente di arrotondare un dato numerico per eccesso ad un numero di cifre decimali pari a quelle indicate nel primo parametro." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "ArrotondaSup(n.n, DP(n))" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "ArrotondaSup(1, DP(2500)) -> arrotonda all'unità" & vbCrLf & vbTab & "ArrotondaSup(0.01, DP(2500)) -> arrotonda alla seconda cifra decimale")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Arrotonda Superiore", "Consente di arrotondare un dato numerico per eccesso ad un numero di cifre decimali pari a quelle indicate nel primo parametro." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "ArrotondaSup(n.n, DP(n))" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "ArrotondaSup(1, DP(2500)) -> arrotonda all'unità" & vbCrLf & vbTab & "ArrotondaSup(0.01, DP(2500)) -> arrotonda alla seconda cifra decimale"))
                 Case "ArrotondaInf"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Arrotonda Inferiore", "Consente di arrotondare un dato numerico per difetto ad un numero di cifre decimali pari a quelle indicate nel primo parametro." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "ArrotondaInf(n.n, DP(n))" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "ArrotondaInf(1, DP(2500)) -> arrotonda all'unità" & vbCrLf & vbTab & "ArrotondaInf(0.01, DP(2500)) -> arrotonda alla seconda cifra decimale")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Arrotonda Inferiore", "Consente di arrotondare un dato numerico per difetto ad un numero di cifre decimali pari a quelle indicate nel primo parametro." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "ArrotondaInf(n.n, DP(n))" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "ArrotondaInf(1, DP(2500)) -> arrotonda all'unità" & vbCrLf & vbTab & "ArrotondaInf(0.01, DP(2500)) -> arrotonda alla seconda cifra decimale"))
                 Case "Azzera"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Azzera", "Consente di azzerare una variabile singola o un insieme di variabili contigue all'interno di una tabella." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "Azzera(DP(n))" & vbCrLf & vbTab & "Azzera(KK(n))" & vbCrLf & vbTab & "Azzera(KD(n))" & vbCrLf & vbTab & "Azzera(DP(n, n))" & vbCrLf & vbTab & "Azzera(KK(n, n))" & vbCrLf & vbTab & "Azzera(KD(n, n))")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Azzera", "Consente di azzerare una variabile singola o un insieme di variabili contigue all'interno di una tabella." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "Azzera(DP(n))" & vbCrLf & vbTab & "Azzera(KK(n))" & vbCrLf & vbTab & "Azzera(KD(n))" & vbCrLf & vbTab & "Azzera(DP(n, n))" & vbCrLf & vbTab & "Azzera(KK(n, n))" & vbCrLf & vbTab & "Azzera(KD(n, n))"))
                 Case "Converti"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: Converti", "Consente di convertire un valore di tipo numerico o data in caratteri." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "Converti(DP(n))" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "Converti(1) -> trasforma il numero 1 nel carattere ""1""" & vbCrLf & vbTab & "Converti(DP(256)) -> trasforma il contenuto del DP(256) in un insieme di caratteri")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: Converti", "Consente di convertire un valore di tipo numerico o data in caratteri." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "Converti(DP(n))" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "Converti(1) -> trasforma il numero 1 nel carattere ""1""" & vbCrLf & vbTab & "Converti(DP(256)) -> trasforma il contenuto del DP(256) in un insieme di caratteri"))
                 Case "GGCalendario"
                     ' The underscore continues the statement onto the next line. This tooltip ends
                     ' after the second input form, without an example block.
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: GGCalendario", "Calcola il numero di giorni intercorrenti tra due date." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "GGCalendario(KD(nnnn), ""gg/mm/aaaa"")," & vbCrLf & vbTab & _
-                                       "GGCalendario(""gg/mm/aaaa"", DP(nnnn))")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: GGCalendario", "Calcola il numero di giorni intercorrenti tra due date." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "GGCalendario(KD(nnnn), ""gg/mm/aaaa"")," & vbCrLf & vbTab & _
+                                       "GGCalendario(""gg/mm/aaaa"", DP(nnnn))"))
 
                 Case "GGCalendarioInfraSet"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: GGCalendarioInfraSet", "Calcola il numero di giorni intercorrenti tra due date, escludendo le domeniche." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "GGCalendarioInfraSet(KD(nnnn), ""gg/mm/aaaa"")," & vbCrLf & vbTab & _
-                                       "GGCalendarioInfraSet(""gg/mm/aaaa"", DP(nnnn))")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: GGCalendarioInfraSet", "Calcola il numero di giorni intercorrenti tra due date, escludendo le domeniche." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "GGCalendarioInfraSet(KD(nnnn), ""gg/mm/aaaa"")," & vbCrLf & vbTab & _
+                                       "GGCalendarioInfraSet(""gg/mm/aaaa"", DP(nnnn))"))
 
                 Case "NumeroSettimana"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: NumeroSettimana", "Calcola il numero della settimana in cui cade il giorno indicato." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "NumeroSettimana(""gg/mm/aaaa"")," & vbCrLf & vbTab & _
-                                       "NumeroSettimana(DP(nnnn))")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: NumeroSettimana", "Calcola il numero della settimana in cui cade il giorno indicato." & vbCrLf & "Possibili input:" & vbCrLf & vbTab & "NumeroSettimana(""gg/mm/aaaa"")," & vbCrLf & vbTab & _
+                                       "NumeroSettimana(DP(nnnn))"))
 
                 Case "ImpostaMese"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: ImpostaMese", "???")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: ImpostaMese", "???"))
 
                 Case "ImpostaAnno"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: ImpostaAnno", "???")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: ImpostaAnno", "???"))
 
                 Case "AddComunaleA"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: AddComunaleA", "???")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: AddComunaleA", "???"))
 
                 Case "AddComunaleS"
-                    Dim item1 As New AutocompleteItem(item, 0, item, "Funzione: AddComunaleS", "???")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 0, item, "Funzione: AddComunaleS", "???"))
 
             End Select
         Next
@@ -99,68 +83,51 @@ Partial Public Class GestioneFormule
                 Case "DP("
                     ' Table words end with an opening bracket, so choosing DP( leaves the caret
                     ' ready for the index. For example, typing 255) afterwards gives DP(255).
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Dati Percipienti", "una tabella contenente 3000 valori che possono essere di 3 tipi:" & vbCrLf & vbCrLf & vbTab & "Numeri" & vbCrLf & vbTab & "Testo (massimo 10 Caratteri)" & vbCrLf & vbTab & "Date" & vbCrLf & "Vi è poi una seconda divisione formale" & vbCrLf & vbTab & "1-100: Dati non formattati (possono non seguire i 3 tipi citati sopra)" & vbCrLf & vbTab & "101-250: Testo" & vbCrLf & vbTab & "251-300: Date" & vbCrLf & vbTab & "301-2000: Numeri" & vbCrLf & vbTab & "2001-3000: Liberi e modificabili sia in tipo che in contenuto dall’utente")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Dati Percipienti", "una tabella contenente 3000 valori che possono essere di 3 tipi:" & vbCrLf & vbCrLf & vbTab & "Numeri" & vbCrLf & vbTab & "Testo (massimo 10 Caratteri)" & vbCrLf & vbTab & "Date" & vbCrLf & "Vi è poi una seconda divisione formale" & vbCrLf & vbTab & "1-100: Dati non formattati (possono non seguire i 3 tipi citati sopra)" & vbCrLf & vbTab & "101-250: Testo" & vbCrLf & vbTab & "251-300: Date" & vbCrLf & vbTab & "301-2000: Numeri" & vbCrLf & vbTab & "2001-3000: Liberi e modificabili sia in tipo che in contenuto dall’utente"))
                 'Tabella / Sangue / DatiAusiliarioMese
                 Case "AM("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Ausiliaria Mese", "Utilizza i dati dell'omonima tabella, è divisa come segue" & vbCrLf & vbCrLf & vbTab & "1 - Carattere" & vbCrLf & vbTab & "2-5 - Data" & vbCrLf & vbTab & "6-40 - Numeri")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Ausiliaria Mese", "Utilizza i dati dell'omonima tabella, è divisa come segue" & vbCrLf & vbCrLf & vbTab & "1 - Carattere" & vbCrLf & vbTab & "2-5 - Data" & vbCrLf & vbTab & "6-40 - Numeri"))
                 'Tabella / Sangue / DatiEroganti
                 Case "ER(""FS_SG"")"
                     ' These two items insert a complete call, ER("FS_SG") or ER("FS_MO"), because
                     ' the doubled quotes in the Case literal become single quote characters. The
                     ' source array must hold exactly that text for the Case to match.
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Dati Eroganti", "Fondo solidarietà Soggetto, a seconda del valore della media occupazionale otteniamo:" & vbCrLf & vbCrLf & vbTab & "Media Occupazionale > 15 -> S" & vbCrLf & vbTab & "Media Occupazionale > 5 e <= 15 -> SC" & vbCrLf & vbTab & "In tutti gli altri casi -> N")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Dati Eroganti", "Fondo solidarietà Soggetto, a seconda del valore della media occupazionale otteniamo:" & vbCrLf & vbCrLf & vbTab & "Media Occupazionale > 15 -> S" & vbCrLf & vbTab & "Media Occupazionale > 5 e <= 15 -> SC" & vbCrLf & vbTab & "In tutti gli altri casi -> N"))
                 Case "ER(""FS_MO"")"
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Dati Eroganti", "Fondo solidarietà Media Occupazionale, indica la forza lavoro nei sei mesi precedenti")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Dati Eroganti", "Fondo solidarietà Media Occupazionale, indica la forza lavoro nei sei mesi precedenti"))
                 'Tabella / Sangue / VariabilePerGestioneFormule
                 Case "KD("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Variabile interna Data", "Variabile contenente una data" & vbCrLf & "Ammette valori da 1 a 999")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Variabile interna Data", "Variabile contenente una data" & vbCrLf & "Ammette valori da 1 a 999"))
                 Case "KK("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Variabile interna Numero", "Variabile contenente un numero" & vbCrLf & "Ammette valori da 1 a 999")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Variabile interna Numero", "Variabile contenente un numero" & vbCrLf & "Ammette valori da 1 a 999"))
                 Case "KA("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Variabile interna Caratteri", "Variabile contenente dei caratteri" & vbCrLf & "Ammette valori da 1 a 999")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Variabile interna Caratteri", "Variabile contenente dei caratteri" & vbCrLf & "Ammette valori da 1 a 999"))
                 'Tabella / Sangue / RisultatiResidenza
-                Case "RC(" & Chr(34)
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Residenza Comune", "Restituisce il codice comune di residenza alla data specificata")
-                    items.Add(item1)
-                Case "RR(" & Chr(34)
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Residenza Regione", "Restituisce il codice regione di residenza alla data specificata")
-                    items.Add(item1)
-                Case "RS(" & Chr(34)
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Residenza Regione (sigla)", "Restituisce la sigla della regione di residenza alla data specificata")
-                    items.Add(item1)
+                Case "RC(" & ControlChars.Quote
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Residenza Comune", "Restituisce il codice comune di residenza alla data specificata"))
+                Case "RR(" & ControlChars.Quote
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Residenza Regione", "Restituisce il codice regione di residenza alla data specificata"))
+                Case "RS(" & ControlChars.Quote
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Residenza Regione (sigla)", "Restituisce la sigla della regione di residenza alla data specificata"))
                 'Tabella / Sangue / RisultatiVoce
                 Case "RV("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Risultati Voce", "Restituisce il risultato di una voce")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Risultati Voce", "Restituisce il risultato di una voce"))
                 'Tabella / Sangue / Stampa
                 Case "ST("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Campo Stampa", "Restituisce il valore del campo stampa specificato. come segue:" & vbCrLf & vbCrLf & vbTab & "0-4 - Numeri" & vbCrLf & vbTab & "5 - Carattere")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Campo Stampa", "Restituisce il valore del campo stampa specificato. come segue:" & vbCrLf & vbCrLf & vbTab & "0-4 - Numeri" & vbCrLf & vbTab & "5 - Carattere"))
                 'Tabella / Sangue / TabellaCategoria
                 Case "TC("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella Categoria", "Restituisce un numero dalla tabella Categoria" & vbCrLf & "Ammette valori da 1 a 40")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella Categoria", "Restituisce un numero dalla tabella Categoria" & vbCrLf & "Ammette valori da 1 a 40"))
                 Case "TD("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella Date", "Restituisce una data dalla tabella Date" & vbCrLf & "Ammette valori da 1 a 20")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella Date", "Restituisce una data dalla tabella Date" & vbCrLf & "Ammette valori da 1 a 20"))
                 Case "TS("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella Servizio", "Restituisce un numero dalla tabella Servizio" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "TS(44.05) -> restituisce il valore numerico della della tabella di servizio 44 alla riga 5")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella Servizio", "Restituisce un numero dalla tabella Servizio" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "TS(44.05) -> restituisce il valore numerico della della tabella di servizio 44 alla riga 5"))
                 'Tabella / Sangue / VarianteMensile
                 Case "VM("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Varianti Mensili", "Restituisce il valore della tabella Varianti Mensili")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Varianti Mensili", "Restituisce il valore della tabella Varianti Mensili"))
                 'Tabella / Sangue / VociPrecedenti
                 Case "VP("
-                    Dim item1 As New AutocompleteItem(item, 1, item, "Tabella: Voce precedente", "Restituisce i valore ST della voce indicata" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "VP(1.2) -> restituisce il valore numerico della voce 1, ST(2)" & vbCrLf & vbTab & "VP(51.5) -> restituisce i caratteri della voce 51, ST(5)")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 1, item, "Tabella: Voce precedente", "Restituisce i valore ST della voce indicata" & vbCrLf & "Esempio:" & vbCrLf & vbTab & "VP(1.2) -> restituisce il valore numerico della voce 1, ST(2)" & vbCrLf & vbTab & "VP(51.5) -> restituisce i caratteri della voce 51, ST(5)"))
 
                 ' Any other table word still gets an entry: a SnippetAutocompleteItem with the
                 ' table image index and no custom tooltip text.
@@ -175,17 +142,13 @@ Partial Public Class GestioneFormule
             ' snipData never reaches the menu.
             Select Case item
                 Case "CodCategoria"
-                    Dim item1 As New AutocompleteItem(item, 2, item, "Valore: Codice Categoria", "Restituisce il codice categoria")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 2, item, "Valore: Codice Categoria", "Restituisce il codice categoria"))
                 Case "CodPercipiente"
-                    Dim item1 As New AutocompleteItem(item, 2, item, "Valore: Codice Percipiente", "Restituisce il codice del percipiente")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 2, item, "Valore: Codice Percipiente", "Restituisce il codice del percipiente"))
                 Case "TFRcoeff"
-                    Dim item1 As New AutocompleteItem(item, 2, item, "Valore: Coefficiente TFR", "Restituisce il coefficiente in rapporto alla frazione di anzianità maturata nell’anno di lavoro corrente (calcolando l’anno da quando è stato assunto il dipendente in questione)")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 2, item, "Valore: Coefficiente TFR", "Restituisce il coefficiente in rapporto alla frazione di anzianità maturata nell’anno di lavoro corrente (calcolando l’anno da quando è stato assunto il dipendente in questione)"))
                 Case "TFRriduz"
-                    Dim item1 As New AutocompleteItem(item, 2, item, "Valore: Riduzione TFR", "Restituisce la riduzione in rapporto alla frazione di anzianità maturata nell’anno di lavoro corrente (calcolando l’anno da quando è stato assunto il dipendente in questione)")
-                    items.Add(item1)
+                    items.Add(New AutocompleteItem(item, 2, item, "Valore: Riduzione TFR", "Restituisce la riduzione in rapporto alla frazione di anzianità maturata nell’anno di lavoro corrente (calcolando l’anno da quando è stato assunto il dipendente in questione)"))
 
             End Select
         Next
@@ -195,10 +158,10 @@ Partial Public Class GestioneFormule
     End Sub
 
     ''' <summary>
-    ''' Runs on KeyUp of fctbCodice despite the KeyDown name. Passing True forces the menu open even
+    ''' Runs on KeyUp of fctbCodice. Passing True forces the menu open even
     ''' when the text before the caret would not trigger it on its own.
     ''' </summary>
-    Private Sub fctb_KeyDown(sender As Object, e As KeyEventArgs) Handles fctbCodice.KeyUp
+    Private Sub fctbCodice_KeyUpCtrlK(sender As Object, e As KeyEventArgs) Handles fctbCodice.KeyUp
         ' KeyData combines the key with its modifiers, so the equality holds only for Ctrl+K
         ' itself. K alone or Ctrl+Shift+K do not open the menu.
         If e.KeyData = (Keys.K Or Keys.Control) Then
@@ -226,7 +189,7 @@ Partial Public Class GestioneFormule
     ''' commits a choice. Because of this, the mirror assignment on the next line does not re-enter
     ''' cbDescVoce's handler.
     ''' </summary>
-    Private Sub cbNumVoce_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbNumVoce.SelectionChangeCommitted
+    Private Sub cbNumVoce_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cbNumVoce.SelectionChangeCommitted
         cbDescVoce.SelectedIndex = cbNumVoce.SelectedIndex
         ' If the item's text is empty, Covo keeps its previous value, so the refresh calls below
         ' run for the last valid voice number.
@@ -243,7 +206,7 @@ Partial Public Class GestioneFormule
         caricaCodiceDS()
     End Sub
 
-    Private Sub cbDescVoce_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbDescVoce.SelectionChangeCommitted
+    Private Sub cbDescVoce_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cbDescVoce.SelectionChangeCommitted
         ' Mirrors the index in the opposite direction, then reads Covo from cbNumVoce. The voice
         ' number therefore always comes from the number list, even when the user chose by
         ' description.
@@ -257,7 +220,7 @@ Partial Public Class GestioneFormule
         caricaCodiceDS()
     End Sub
 
-    Private Sub cmbTipo_SelectedValueChanged(sender As Object, e As EventArgs) Handles cmbTipo.SelectionChangeCommitted
+    Private Sub cmbTipo_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cmbTipo.SelectionChangeCommitted
         Try
             ' Positions 2 and 4 disable all three selectors. Every other position, including -1
             ' when nothing is selected, enables them; for example, choosing the item at index 3

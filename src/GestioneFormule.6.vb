@@ -492,7 +492,7 @@ Partial Public Class GestioneFormule
     ''' When the form closes, re-enables the GF button on SistemaElaborazione and then calls
     ''' ConnectionCloseDB.
     ''' </summary>
-    Private Sub PowerfulSample_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+    Private Sub GestioneFormule_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         SistemaElaborazione.btnGF.Enabled = True
 
         Call ConnectionCloseDB()

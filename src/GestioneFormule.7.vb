@@ -22,7 +22,7 @@ Partial Public Class GestioneFormule
 
         ' Keywords that get this spelling and exactly one following space wherever they occur in
         ' the line, even when no space followed them, e.g. "goto5" becomes "GOTO 5".
-        Dim keywordMinuscoliInizioRiga As String = "IF|GOTO|OUT|REP|CodCategoria|CodPercipiente|TFRcoeff|TFRriduz"
+        Dim keywordSeguiteDaSpazio As String = "IF|GOTO|OUT|REP|CodCategoria|CodPercipiente|TFRcoeff|TFRriduz"
 
         ' Matched anywhere without regard to case and rewritten in upper case, e.g. "fs_mo"
         ' becomes "FS_MO".
@@ -36,7 +36,7 @@ Partial Public Class GestioneFormule
         Try
 
             'memorizzo numero che indicherà se verrà aggiunto o eliminato un cursore e per quanti spazi
-            Dim varMio As Integer = 0
+            Dim correzione As Integer = 0
 
             'Individua riga corrente e memorizza il numero
             Dim rigaPlace As Place
@@ -50,7 +50,7 @@ Partial Public Class GestioneFormule
             'memorizza codice della riga corrente
             Dim varCodice As String = rigaRange.Text
 
-            'inizializza lista di anditurbanto 
+            'inizializza la lista dei testi tra virgolette
             Dim lista As New List(Of String)
 
             'inizializzo variabile di controllo di ciclo
@@ -109,7 +109,7 @@ Partial Public Class GestioneFormule
                 'correggo maiuscole e minuscole delle keyword seguite da parentesi
                 For Each keyword As String In keywordCorrette.Split("|")
 
-                    'sotituisce alla ricerca caseInsensitive in FunzioneteBasic del covev
+                    'sostituisce con la ricerca case insensitive
                     varCodice = Regex.Replace(varCodice, keyword & "\(", keyword & "(", RegexOptions.IgnoreCase)
 
                 Next
@@ -119,14 +119,14 @@ Partial Public Class GestioneFormule
                 ' AA" becomes "R1 = AA".
                 For Each operatore As String In operatori.Split("|")
 
-                    'caso originale: "SE R1 = AA"
+                    'caso originale: "SE R1=AA"
                     If Regex.IsMatch(varCodice, "\S" & operatore & "\S", RegexOptions.IgnoreCase) Then
 
                         ' The operator touches characters on both sides somewhere in the line, so
                         ' every occurrence gets one space added on each side.
                         varCodice = Regex.Replace(varCodice, operatore, " " & Regex.Replace(operatore, "\(.*?\)|\\", "") & " ", RegexOptions.IgnoreCase)
 
-                        'caso originale: "SE R1 =AA"
+                        'caso originale: "SE R1   =   AA"
                     ElseIf Regex.IsMatch(varCodice, "\s+" & operatore & "\s+", RegexOptions.IgnoreCase) Then
 
                         ' Spaces on both sides: each run of whitespace around the operator
@@ -169,7 +169,7 @@ Partial Public Class GestioneFormule
 
                 Next
 
-                For Each keyword As String In keywordMinuscoliInizioRiga.Split("|")
+                For Each keyword As String In keywordSeguiteDaSpazio.Split("|")
 
                     varCodice = Regex.Replace(varCodice, keyword & "(\s*)", keyword & " ", RegexOptions.IgnoreCase)
 
@@ -193,7 +193,7 @@ Partial Public Class GestioneFormule
                 End If
 
                 'riordono 
-                varMio = varCodice.Length - strOriginaleWork.Length
+                correzione = varCodice.Length - strOriginaleWork.Length
 
                 ' Matches an empty quote pair; each Replace with a count of one fills the first
                 ' remaining pair, so the saved texts go back in their original order.
@@ -233,11 +233,11 @@ Partial Public Class GestioneFormule
 
                 'Posiziono il cursore
                 Dim posizionePlace As Place
-                ' The caret column moves by varMio. That length change was measured before the
+                ' The caret column moves by correzione. That length change was measured before the
                 ' quoted texts were put back, so their lengths cancel out: a caret at column 5 of
                 ' "R1=AA" moves to column 7 of "R1 = AA". If the shift would go below zero, the
                 ' old column is kept, or the last character if the new line is shorter.
-                If rigaPlace.iChar + varMio < 0 Then
+                If rigaPlace.iChar + correzione < 0 Then
 
                     If rigaPlace.iChar > varCodice.Length Then
 
@@ -251,7 +251,7 @@ Partial Public Class GestioneFormule
 
                 Else
 
-                    posizionePlace = New Place(rigaPlace.iChar + varMio, rigaPlace.iLine)
+                    posizionePlace = New Place(rigaPlace.iChar + correzione, rigaPlace.iLine)
 
                 End If
 
@@ -417,10 +417,9 @@ Partial Public Class GestioneFormule
             End If
 
             'sposto il cursore
-            Dim myPlace1 As New Place(Math.Max(0, myPlace.iChar + correzione), myPlace.iLine)
             ' The caret keeps its line and moves right by the length change, e.g. two added spaces
             ' move column 5 to 7; a shift past the line start stops at column 0.
-            fctbCodice.Selection.Start = myPlace1
+            fctbCodice.Selection.Start = New Place(Math.Max(0, myPlace.iChar + correzione), myPlace.iLine)
 
             ' As in autoCorrezione, textReady is set True only when the line was not empty.
             textReady = True
@@ -676,14 +675,14 @@ Partial Public Class GestioneFormule
     ''' only when textReady is True. Backspace or the other listed character mark a deletion; every
     ''' other key, Enter included, clears the mark.
     ''' </summary>
-    Private Sub fctbCodice_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles fctbCodice.KeyPressing
+    Private Sub fctbCodice_KeyPressing(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles fctbCodice.KeyPressing
 
         If e.KeyChar = vbCr And textReady Then
 
             autoCorrezione_ACAPO()
             deleteFromUtente = False
 
-        ElseIf e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Back) Or e.KeyChar = "ÿ" Then
+        ElseIf e.KeyChar = ControlChars.Back Or e.KeyChar = "ÿ" Then
 
             deleteFromUtente = True
 
@@ -701,7 +700,7 @@ Partial Public Class GestioneFormule
     ''' text to guidaInLinea.guida. For Up/Down, autoCorrezione runs on the caret's line at each
     ''' event: the line being left on KeyDown and the line reached on KeyUp.
     ''' </summary>
-    Private Sub fctbCodice_KeyPre2ss(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles fctbCodice.KeyUp, fctbCodice.KeyDown
+    Private Sub fctbCodice_KeyDownKeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles fctbCodice.KeyUp, fctbCodice.KeyDown
 
         numRighe = fctbCodice.Lines.Count
 
@@ -720,8 +719,7 @@ Partial Public Class GestioneFormule
             Dim finePlace As New Place(30, fctbCodice.LinesCount - 1)
             Dim tuttoRange As New FastColoredTextBoxNS.Range(fctbCodice)
             tuttoRange.End = finePlace
-            Dim argomenti As New FastColoredTextBoxNS.TextChangedEventArgs(tuttoRange)
-            SyntaxHighlight(argomenti)
+            SyntaxHighlight(New FastColoredTextBoxNS.TextChangedEventArgs(tuttoRange))
 
         End If
 

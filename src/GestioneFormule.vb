@@ -92,13 +92,8 @@ Partial Public Class GestioneFormule
     Dim Covo As Integer
     Dim numeroRighefctb As Integer
 
-    'per ricordare il numero originale del testo su formulab
+    'per ricordare il testo originale caricato in fctbCodice
     Dim TestoOriginale As String
-
-
-    'indica se il testo è caricato o no
-
-    ' indica se è stato aggiunto ma non salvato
 
     Dim numRighe As Integer
     ''' <summary>

@@ -597,7 +597,7 @@ Partial Public Class SistemaElaborazione
     Private Sub rbnGFesportaV_Click(sender As Object, e As EventArgs) Handles rbnGFesportaV.Click
         Dim formGF As GestioneFormule
         formGF = Me.ActiveMdiChild
-        formGF.EsportaVoceDaFile_Click(sender, e)
+        formGF.EsportaVoceInFile_Click(sender, e)
     End Sub
 
     ''' <summary>

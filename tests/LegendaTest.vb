@@ -1,5 +1,5 @@
 ''' <summary>
-''' La descrizione di una riga nel pannello di Gestione Formule, costruita come fctbCodice_KeyDown:
+''' La descrizione di una riga nel pannello di Gestione Formule, costruita come fctbCodice_KeyUp:
 ''' syntax, parsa_riga e traduci. Nel testo atteso "|" sta per a capo e "»" per tabulazione.
 ''' </summary>
 Public Class LegendaTest
