@@ -222,8 +222,7 @@ Module Checker
         Dim error1 = ""
         ' Matches IF anywhere in the line, including inside a literal.
         If Regex.IsMatch(riga, "IF") Then
-            Dim reg = Regex.IsMatch(riga, "(.)*(GOTO [0-9]{3}|OUT|REP)[\s*\'(.)*]$")
-            If reg = False Then
+            If Not Regex.IsMatch(riga, "(.)*(GOTO [0-9]{3}|OUT|REP)[\s*\'(.)*]$") Then
                 error1 = "La particella IF prevede un GOTO, un REP o un OUT"
             End If
         End If
@@ -322,16 +321,16 @@ Module Checker
                 Next
             End If
             Dim destype1 = ""
-            Dim destIndice1 = ""
-            Dim operatore1 = ""
+            Dim testoOperando1 = ""
+            Dim testoOperando2 = ""
             Select Case tipo
                 ' Tokens: IF, op1, comparison, op2, then either GOTO and a number or OUT/REP. The
                 ' comparison goes straight into operatore; op1 and op2 are classified further down
-                ' from destIndice1 and operatore1.
+                ' from testoOperando1 and testoOperando2.
                 Case "Confronto"
-                    destIndice1 = r1(1)
+                    testoOperando1 = r1(1)
                     operatore = r1(2)
-                    operatore1 = r1(3)
+                    testoOperando2 = r1(3)
                     If r1(4) = "GOTO" Then
                         goTo1 = r1(5)
                     Else
@@ -346,26 +345,26 @@ Module Checker
                 ' NumeroSettimana(TD(3)) gives TD(3) and code NS.
                 Case "Assegnamento"
                     destype1 = r1(0)
-                    destIndice1 = r1(2)
-                    If Regex.IsMatch(destIndice1, "NumeroSettimana\(") Then
-                        destIndice1 = destIndice1.Substring(16)
-                        destIndice1 = destIndice1.Substring(0, destIndice1.Length - 1)
+                    testoOperando1 = r1(2)
+                    If Regex.IsMatch(testoOperando1, "NumeroSettimana\(") Then
+                        testoOperando1 = testoOperando1.Substring(16)
+                        testoOperando1 = testoOperando1.Substring(0, testoOperando1.Length - 1)
                         operatore = "NS"
-                    ElseIf Regex.IsMatch(destIndice1, "Converti\(") Then
-                        destIndice1 = destIndice1.Substring(9)
-                        destIndice1 = destIndice1.Substring(0, destIndice1.Length - 1)
+                    ElseIf Regex.IsMatch(testoOperando1, "Converti\(") Then
+                        testoOperando1 = testoOperando1.Substring(9)
+                        testoOperando1 = testoOperando1.Substring(0, testoOperando1.Length - 1)
                         operatore = "CT"
-                    ElseIf Regex.IsMatch(destIndice1, "SIimponibile\(") Then
-                        destIndice1 = destIndice1.Substring(13)
-                        destIndice1 = destIndice1.Substring(0, destIndice1.Length - 1)
+                    ElseIf Regex.IsMatch(testoOperando1, "SIimponibile\(") Then
+                        testoOperando1 = testoOperando1.Substring(13)
+                        testoOperando1 = testoOperando1.Substring(0, testoOperando1.Length - 1)
                         operatore = "II"
-                    ElseIf Regex.IsMatch(destIndice1, "SIcontributi\(") Then
-                        destIndice1 = destIndice1.Substring(13)
-                        destIndice1 = destIndice1.Substring(0, destIndice1.Length - 1)
+                    ElseIf Regex.IsMatch(testoOperando1, "SIcontributi\(") Then
+                        testoOperando1 = testoOperando1.Substring(13)
+                        testoOperando1 = testoOperando1.Substring(0, testoOperando1.Length - 1)
                         operatore = "IC"
-                    ElseIf Regex.IsMatch(destIndice1, "SIgiorni\(") Then
-                        destIndice1 = destIndice1.Substring(9)
-                        destIndice1 = destIndice1.Substring(0, destIndice1.Length - 1)
+                    ElseIf Regex.IsMatch(testoOperando1, "SIgiorni\(") Then
+                        testoOperando1 = testoOperando1.Substring(9)
+                        testoOperando1 = testoOperando1.Substring(0, testoOperando1.Length - 1)
                         operatore = "IG"
                     End If
                     ' Token 3, when present, is a jump word, the second argument of a two-argument
@@ -376,38 +375,38 @@ Module Checker
                     If r1.Length > 3 Then
                         If Regex.IsMatch(r1(3), "(OUT|REP)") Then
                             goTo1 = r1(3)
-                        ElseIf Regex.IsMatch(destIndice1, "Storico\(((DP|KA|KK|KD|RV)\([0-9]{1,4}\)|ST\([0-9]\.[0-9]{4}\))") Then
-                            ' destIndice1 keeps the Storico( prefix here; the reference inside it
+                        ElseIf Regex.IsMatch(testoOperando1, "Storico\(((DP|KA|KK|KD|RV)\([0-9]{1,4}\)|ST\([0-9]\.[0-9]{4}\))") Then
+                            ' testoOperando1 keeps the Storico( prefix here; the reference inside it
                             ' is parsed further down.
-                            operatore1 = r1(3).Substring(0, r1(3).Length - 1)
+                            testoOperando2 = r1(3).Substring(0, r1(3).Length - 1)
                             operatore = "S"
-                        ElseIf Regex.IsMatch(destIndice1, "GGCalendarioInfraSet\(") Then
-                            destIndice1 = destIndice1.Substring(21)
-                            destIndice1 = destIndice1.Replace(",", "")
-                            operatore1 = r1(3).Substring(0, r1(3).Length - 1)
+                        ElseIf Regex.IsMatch(testoOperando1, "GGCalendarioInfraSet\(") Then
+                            testoOperando1 = testoOperando1.Substring(21)
+                            testoOperando1 = testoOperando1.Replace(",", "")
+                            testoOperando2 = r1(3).Substring(0, r1(3).Length - 1)
                             operatore = "GF"
-                        ElseIf Regex.IsMatch(destIndice1, "GGCalendario\(") Then
-                            destIndice1 = destIndice1.Substring(13)
-                            destIndice1 = destIndice1.Replace(",", "")
-                            operatore1 = r1(3).Substring(0, r1(3).Length - 1)
+                        ElseIf Regex.IsMatch(testoOperando1, "GGCalendario\(") Then
+                            testoOperando1 = testoOperando1.Substring(13)
+                            testoOperando1 = testoOperando1.Replace(",", "")
+                            testoOperando2 = r1(3).Substring(0, r1(3).Length - 1)
                             operatore = "GC"
-                        ElseIf Regex.IsMatch(destIndice1, "SIimponibile\(") Then
-                            destIndice1 = destIndice1.Substring(13)
-                            destIndice1 = destIndice1.Replace(",", "")
+                        ElseIf Regex.IsMatch(testoOperando1, "SIimponibile\(") Then
+                            testoOperando1 = testoOperando1.Substring(13)
+                            testoOperando1 = testoOperando1.Replace(",", "")
                             operatore = "II"
-                        ElseIf Regex.IsMatch(destIndice1, "SIcontributi\(") Then
-                            destIndice1 = destIndice1.Substring(13)
-                            destIndice1 = destIndice1.Replace(",", "")
+                        ElseIf Regex.IsMatch(testoOperando1, "SIcontributi\(") Then
+                            testoOperando1 = testoOperando1.Substring(13)
+                            testoOperando1 = testoOperando1.Replace(",", "")
                             operatore = "IC"
-                        ElseIf Regex.IsMatch(destIndice1, "SIgiorni\(") Then
-                            destIndice1 = destIndice1.Substring(9)
-                            destIndice1 = destIndice1.Replace(",", "")
+                        ElseIf Regex.IsMatch(testoOperando1, "SIgiorni\(") Then
+                            testoOperando1 = testoOperando1.Substring(9)
+                            testoOperando1 = testoOperando1.Replace(",", "")
                             operatore = "IG"
                         End If
                     End If
                     ' With five or more tokens: after GOTO the number is token 4. Otherwise, when
                     ' no function code was set, tokens 3 and 4 are the operator and op2, so
-                    ' DP(350) = KK(12) + 5 gives operator + and operatore1 5.
+                    ' DP(350) = KK(12) + 5 gives operator + and testoOperando2 5.
                     If r1.Length > 4 Then
                         If Regex.IsMatch(r1(3), "GOTO") Then
                             goTo1 = r1(4)
@@ -415,7 +414,7 @@ Module Checker
                             goTo1 = r1(4)
                         ElseIf operatore = "" Then
                             operatore = r1(3)
-                            operatore1 = r1(4)
+                            testoOperando2 = r1(4)
                         End If
                     End If
                     If r1.Length > 5 Then
@@ -488,7 +487,7 @@ Module Checker
                     End If
                     ' The value token loses the function's closing parenthesis, so KK(12)) becomes
                     ' KK(12).
-                    operatore1 = r1(3).Substring(0, r1(3).Length - 1)
+                    testoOperando2 = r1(3).Substring(0, r1(3).Length - 1)
                     If r1.Length > 4 Then
                         If r1(4) = "GOTO" Then
                             goTo1 = r1(5)
@@ -507,145 +506,145 @@ Module Checker
             ' Classifies the first source token, testing the function forms before the general
             ' reference pattern. AddComunaleA( is 13 characters, so AddComunaleA(DP(301)) yields
             ' kind DP and, after removing parentheses from the text at 16, value 301.
-            If Regex.IsMatch(destIndice1, "AddComunaleA\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                operando1 = destIndice1.Substring(13, 2)
-                operando1i = destIndice1.Substring(16)
+            If Regex.IsMatch(testoOperando1, "AddComunaleA\([A-Z]{2}\([0-9]{1,4}\)\)") Then
+                operando1 = testoOperando1.Substring(13, 2)
+                operando1i = testoOperando1.Substring(16)
                 operando1i = operando1i.Replace(")", "")
                 operatore = "&"
-            ElseIf Regex.IsMatch(destIndice1, "Storico\(((DP|KA|KK|KD|RV)\([0-9]{1,4}\)|ST\([0-9]\.[0-9]{4}\))") Then
-                operando1 = destIndice1.Substring(8, 2)
-                operando1i = destIndice1.Substring(11)
+            ElseIf Regex.IsMatch(testoOperando1, "Storico\(((DP|KA|KK|KD|RV)\([0-9]{1,4}\)|ST\([0-9]\.[0-9]{4}\))") Then
+                operando1 = testoOperando1.Substring(8, 2)
+                operando1i = testoOperando1.Substring(11)
                 operando1i = operando1i.Replace(")", "")
                 operando1i = operando1i.Replace(",", "")
                 operatore = "S"
-            ElseIf Regex.IsMatch(destIndice1, "AddComunaleS\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                operando1 = destIndice1.Substring(13, 2)
-                operando1i = destIndice1.Substring(16)
+            ElseIf Regex.IsMatch(testoOperando1, "AddComunaleS\([A-Z]{2}\([0-9]{1,4}\)\)") Then
+                operando1 = testoOperando1.Substring(13, 2)
+                operando1i = testoOperando1.Substring(16)
                 operando1i = operando1i.Replace(")", "")
                 operatore = "£"
-            ElseIf Regex.IsMatch(destIndice1, "ImpostaAnno\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                operando1 = destIndice1.Substring(12, 2)
-                operando1i = destIndice1.Substring(15)
+            ElseIf Regex.IsMatch(testoOperando1, "ImpostaAnno\([A-Z]{2}\([0-9]{1,4}\)\)") Then
+                operando1 = testoOperando1.Substring(12, 2)
+                operando1i = testoOperando1.Substring(15)
                 operando1i = operando1i.Replace(")", "")
                 operatore = "!"
-            ElseIf Regex.IsMatch(destIndice1, "ImpostaMese\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                operando1 = destIndice1.Substring(12, 2)
-                operando1i = destIndice1.Substring(15)
+            ElseIf Regex.IsMatch(testoOperando1, "ImpostaMese\([A-Z]{2}\([0-9]{1,4}\)\)") Then
+                operando1 = testoOperando1.Substring(12, 2)
+                operando1i = testoOperando1.Substring(15)
                 operando1i = operando1i.Replace(")", "")
                 operatore = "$"
-            ElseIf Regex.IsMatch(destIndice1, "^(AM|DP|KD|KA|KK|RV|ST|TC|TD|VM)\([0-9]{1,10}\)$") Then
-                operando1 = destIndice1.Substring(0, 2)
-                operando1i = destIndice1.Substring(3)
+            ElseIf Regex.IsMatch(testoOperando1, "^(AM|DP|KD|KA|KK|RV|ST|TC|TD|VM)\([0-9]{1,10}\)$") Then
+                operando1 = testoOperando1.Substring(0, 2)
+                operando1i = testoOperando1.Substring(3)
                 operando1i = operando1i.Replace(")", "")
-            ElseIf Regex.IsMatch(destIndice1, "VP\([0-9]+\.[0-5]{1}\)") Then
+            ElseIf Regex.IsMatch(testoOperando1, "VP\([0-9]+\.[0-5]{1}\)") Then
                 operando1 = "VP"
-                operando1i = destIndice1.Substring(3)
+                operando1i = testoOperando1.Substring(3)
                 operando1i = operando1i.Replace("""", "")
                 operando1i = operando1i.Replace(")", "")
-            ElseIf Regex.IsMatch(destIndice1, "TS\([0-9]+\.?[0-9]*\)") Then
+            ElseIf Regex.IsMatch(testoOperando1, "TS\([0-9]+\.?[0-9]*\)") Then
                 operando1 = "TS"
-                operando1i = destIndice1.Substring(3)
+                operando1i = testoOperando1.Substring(3)
                 operando1i = operando1i.Replace("""", "")
                 operando1i = operando1i.Replace(")", "")
-            ElseIf Regex.IsMatch(destIndice1, "(RC|RR|RS)\(\""[0-9]{2}\/[0-9]{2}\/[0-9]{4}\""\)") Then
-                operando1 = destIndice1.Substring(0, 2)
-                operando1i = destIndice1.Substring(3)
+            ElseIf Regex.IsMatch(testoOperando1, "(RC|RR|RS)\(\""[0-9]{2}\/[0-9]{2}\/[0-9]{4}\""\)") Then
+                operando1 = testoOperando1.Substring(0, 2)
+                operando1i = testoOperando1.Substring(3)
                 operando1i = operando1i.Replace("""", "")
                 operando1i = operando1i.Replace(")", "")
-            ElseIf Regex.IsMatch(destIndice1, "CodCategoria") Then
+            ElseIf Regex.IsMatch(testoOperando1, "CodCategoria") Then
                 operando1 = "CC"
                 operando1i = ""
-            ElseIf Regex.IsMatch(destIndice1, "CodPercipiente") Then
+            ElseIf Regex.IsMatch(testoOperando1, "CodPercipiente") Then
                 operando1 = "CD"
                 operando1i = ""
-            ElseIf Regex.IsMatch(destIndice1, "TFRcoeff") Then
+            ElseIf Regex.IsMatch(testoOperando1, "TFRcoeff") Then
                 operando1 = "CO"
                 operando1i = ""
-            ElseIf Regex.IsMatch(destIndice1, "TFRriduz") Then
+            ElseIf Regex.IsMatch(testoOperando1, "TFRriduz") Then
                 operando1 = "RI"
                 operando1i = ""
-            ElseIf Regex.IsMatch(destIndice1, "ER\(\""(FS_SG|FS_MO)\""\)") Then
+            ElseIf Regex.IsMatch(testoOperando1, "ER\(\""(FS_SG|FS_MO)\""\)") Then
                 operando1 = "ER"
-                operando1i = destIndice1.Substring(3)
+                operando1i = testoOperando1.Substring(3)
                 operando1i = operando1i.Replace(")", "")
                 operando1i = operando1i.Replace("""", "")
-            ElseIf Regex.IsMatch(destIndice1, "\""[0-9]{2}\/[0-9]{2}\/[0-9]{4}\""") Then
+            ElseIf Regex.IsMatch(testoOperando1, "\""[0-9]{2}\/[0-9]{2}\/[0-9]{4}\""") Then
                 operando1 = "DA"
-                operando1i = destIndice1
+                operando1i = testoOperando1
                 operando1i = operando1i.Replace("""", "")
-            ElseIf Regex.IsMatch(destIndice1, "\""([A-Z a-z 0-9 \* \s \] \< \> \[ \( \) \! \£ \$ \% \& \/ \= \' \? \^ \@ \§ \; \: \, \.]{1,10}|)\""") Then
+            ElseIf Regex.IsMatch(testoOperando1, "\""([A-Z a-z 0-9 \* \s \] \< \> \[ \( \) \! \£ \$ \% \& \/ \= \' \? \^ \@ \§ \; \: \, \.]{1,10}|)\""") Then
                 operando1 = "CA"
-                operando1i = destIndice1
+                operando1i = testoOperando1
                 operando1i = operando1i.Replace("""", "")
                 If operando1i = "" Then
                     operando1i = "*"
                 End If
-            ElseIf Regex.IsMatch(destIndice1, "-?[0-9]{1,10}|-?[0-9]+\.?[0-9]*") Then
+            ElseIf Regex.IsMatch(testoOperando1, "-?[0-9]{1,10}|-?[0-9]+\.?[0-9]*") Then
                 operando1 = "CN"
-                operando1i = destIndice1
+                operando1i = testoOperando1
             End If
-            ' The same classification for operatore1, filling the second operand; a function form
+            ' The same classification for testoOperando2, filling the second operand; a function form
             ' here also replaces the operator code.
-            If Regex.IsMatch(operatore1, "AddComunaleA\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                operando2 = operatore1.Substring(13, 2)
-                operando2i = operatore1.Substring(17)
+            If Regex.IsMatch(testoOperando2, "AddComunaleA\([A-Z]{2}\([0-9]{1,4}\)\)") Then
+                operando2 = testoOperando2.Substring(13, 2)
+                operando2i = testoOperando2.Substring(17)
                 operando2i = operando2i.Replace(")", "")
                 operatore = "&"
-            ElseIf Regex.IsMatch(operatore1, "AddComunaleS\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                operando2 = operatore1.Substring(13, 2)
-                operando2i = operatore1.Substring(17)
+            ElseIf Regex.IsMatch(testoOperando2, "AddComunaleS\([A-Z]{2}\([0-9]{1,4}\)\)") Then
+                operando2 = testoOperando2.Substring(13, 2)
+                operando2i = testoOperando2.Substring(17)
                 operando2i = operando2i.Replace(")", "")
                 operatore = "£"
-            ElseIf Regex.IsMatch(operatore1, "ImpostaAnno\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                operando2 = operatore1.Substring(12, 2)
-                operando2i = operatore1.Substring(16)
+            ElseIf Regex.IsMatch(testoOperando2, "ImpostaAnno\([A-Z]{2}\([0-9]{1,4}\)\)") Then
+                operando2 = testoOperando2.Substring(12, 2)
+                operando2i = testoOperando2.Substring(16)
                 operando2i = operando2i.Replace(")", "")
                 operatore = "!"
-            ElseIf Regex.IsMatch(operatore1, "ImpostaMese\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                operando2 = operatore1.Substring(12, 2)
-                operando2i = operatore1.Substring(16)
+            ElseIf Regex.IsMatch(testoOperando2, "ImpostaMese\([A-Z]{2}\([0-9]{1,4}\)\)") Then
+                operando2 = testoOperando2.Substring(12, 2)
+                operando2i = testoOperando2.Substring(16)
                 operando2i = operando2i.Replace(")", "")
                 operatore = "$"
-            ElseIf Regex.IsMatch(operatore1, "(AM|DP|KD|KA|KK|RV|ST|TC|TD|VM)\([0-9]{1,10}\)") Then
-                operando2 = operatore1.Substring(0, 2)
-                operando2i = operatore1.Substring(3)
+            ElseIf Regex.IsMatch(testoOperando2, "(AM|DP|KD|KA|KK|RV|ST|TC|TD|VM)\([0-9]{1,10}\)") Then
+                operando2 = testoOperando2.Substring(0, 2)
+                operando2i = testoOperando2.Substring(3)
                 operando2i = operando2i.Replace(")", "")
-            ElseIf Regex.IsMatch(operatore1, "VP\([0-9]+\.[0-5]{1}\)") Then
+            ElseIf Regex.IsMatch(testoOperando2, "VP\([0-9]+\.[0-5]{1}\)") Then
                 operando2 = "VP"
-                operando2i = operatore1.Substring(3)
+                operando2i = testoOperando2.Substring(3)
                 operando2i = operando2i.Replace("""", "")
                 operando2i = operando2i.Replace(")", "")
-            ElseIf Regex.IsMatch(operatore1, "TS\([0-9]+\.?[0-9]*\)") Then
+            ElseIf Regex.IsMatch(testoOperando2, "TS\([0-9]+\.?[0-9]*\)") Then
                 operando2 = "TS"
-                operando2i = operatore1.Substring(3)
+                operando2i = testoOperando2.Substring(3)
                 operando2i = operando2i.Replace("""", "")
                 operando2i = operando2i.Replace(")", "")
-            ElseIf Regex.IsMatch(operatore1, "CodCategoria") Then
+            ElseIf Regex.IsMatch(testoOperando2, "CodCategoria") Then
                 operando2 = "CC"
                 operando2i = ""
-            ElseIf Regex.IsMatch(operatore1, "CodPercipiente") Then
+            ElseIf Regex.IsMatch(testoOperando2, "CodPercipiente") Then
                 operando2 = "CD"
                 operando2i = ""
-            ElseIf Regex.IsMatch(operatore1, "TFRcoeff") Then
+            ElseIf Regex.IsMatch(testoOperando2, "TFRcoeff") Then
                 operando2 = "CO"
                 operando2i = ""
-            ElseIf Regex.IsMatch(operatore1, "TFRriduz") Then
+            ElseIf Regex.IsMatch(testoOperando2, "TFRriduz") Then
                 operando2 = "RI"
                 operando2i = ""
-            ElseIf Regex.IsMatch(operatore1, "\""[0-9]{2}\/[0-9]{2}\/[0-9]{4}\""") Then
+            ElseIf Regex.IsMatch(testoOperando2, "\""[0-9]{2}\/[0-9]{2}\/[0-9]{4}\""") Then
                 operando2 = "DA"
-                operando2i = operatore1
+                operando2i = testoOperando2
                 operando2i = operando2i.Replace("""", "")
-            ElseIf Regex.IsMatch(operatore1, "\""([A-Z a-z 0-9 \* \s \] \< \> \[ \( \) \! \£ \$ \% \& \/ \= \' \? \^ \@ \§ \; \: \, \.]{1,10}|)\""") Then
+            ElseIf Regex.IsMatch(testoOperando2, "\""([A-Z a-z 0-9 \* \s \] \< \> \[ \( \) \! \£ \$ \% \& \/ \= \' \? \^ \@ \§ \; \: \, \.]{1,10}|)\""") Then
                 operando2 = "CA"
-                operando2i = operatore1
+                operando2i = testoOperando2
                 operando2i = operando2i.Replace("""", "")
                 If operando2i = "" Then
                     operando2i = "*"
                 End If
-            ElseIf Regex.IsMatch(operatore1, "-?[0-9]{1,10}|-?[0-9]+\.?[0-9]*") Then
+            ElseIf Regex.IsMatch(testoOperando2, "-?[0-9]{1,10}|-?[0-9]+\.?[0-9]*") Then
                 operando2 = "CN"
-                operando2i = operatore1
+                operando2i = testoOperando2
             End If
             ' The note comes from the text after the first apostrophe outside a literal for every
             ' kind of line.
@@ -671,10 +670,9 @@ Module Checker
         End Try
     End Function
     ''' <summary>
-    ''' Runs all checks for a classified line and records date errors itself. The slots from
-    ''' semantic_String are named shifted: destType holds the first operand's kind and operando1 its
-    ''' value. The type check, the jump and note check and Warn_Check all run, so one line can add
-    ''' several entries. Warnings do not affect the result. True comes only when the type and jump
+    ''' Runs all checks for a classified line and records date errors itself. The type check, the
+    ''' jump and note check and Warn_Check all run, so one line can add several entries. Warnings
+    ''' do not affect the result. True comes only when the type and jump
     ''' checks pass and every date-shaped value is acceptable. On an exception it shows a message
     ''' box and returns False.
     ''' </summary>
@@ -683,14 +681,14 @@ Module Checker
         If output Is Nothing Then Return False
         Dim destPa = output(0)
         Dim destIndice = output(1)
-        Dim destType = output(2)
-        Dim operando1 = output(3)
+        Dim operando1 = output(2)
+        Dim operando1i = output(3)
         Dim operatore = output(4)
         Dim operando2 = output(5)
         Dim operando2i = output(6)
         Dim goTo1 = output(7)
         Dim comment = output(8)
-        Dim semDest, semIn As Boolean
+        Dim semSalto, semTipi As Boolean
         Dim esisteData = True
         Try
             ' A dd/mm/yyyy value must pass IsDate or fit a form where 00 marks an unknown part.
@@ -699,25 +697,25 @@ Module Checker
             ' months 01, 03, 05, 07, 08, 10, 12, 30 for 04, 06, 09, 11 and 29 for 02. Day 31,
             ' month 04, year 0000 fits no form and fails IsDate, so the line gets "Non è stata
             ' inserita una data valida".
-            If Regex.IsMatch(operando1, "[0-9]{2}\/[0-9]{2}\/[0-9]{4}") Then
+            If Regex.IsMatch(operando1i, "[0-9]{2}\/[0-9]{2}\/[0-9]{4}") Then
                 esisteData = False
-                If Regex.IsMatch(operando1, "00\/00\/0000") Then
+                If Regex.IsMatch(operando1i, "00\/00\/0000") Then
                     esisteData = True
-                ElseIf Regex.IsMatch(operando1, "00\/00\/[0-9]{4}") Then
+                ElseIf Regex.IsMatch(operando1i, "00\/00\/[0-9]{4}") Then
                     esisteData = True
-                ElseIf Regex.IsMatch(operando1, "00\/(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15)\/0000") Then
+                ElseIf Regex.IsMatch(operando1i, "00\/(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15)\/0000") Then
                     esisteData = True
-                ElseIf Regex.IsMatch(operando1, "(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15|16|17|18|19|20|21|22|23|24|25|26|27|28|29|30|31)\/00\/0000") Then
+                ElseIf Regex.IsMatch(operando1i, "(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15|16|17|18|19|20|21|22|23|24|25|26|27|28|29|30|31)\/00\/0000") Then
                     esisteData = True
-                ElseIf Regex.IsMatch(operando1, "00\/(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15)\/[0-9]{4}") Then
+                ElseIf Regex.IsMatch(operando1i, "00\/(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15)\/[0-9]{4}") Then
                     esisteData = True
-                ElseIf Regex.IsMatch(operando1, "(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15|16|17|18|19|20|21|22|23|24|25|26|27|28|29|30|31)\/(01|03|05|07|08|10|12)\/0000") Then
+                ElseIf Regex.IsMatch(operando1i, "(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15|16|17|18|19|20|21|22|23|24|25|26|27|28|29|30|31)\/(01|03|05|07|08|10|12)\/0000") Then
                     esisteData = True
-                ElseIf Regex.IsMatch(operando1, "(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15|16|17|18|19|20|21|22|23|24|25|26|27|28|29|30)\/(04|06|09|11)\/0000") Then
+                ElseIf Regex.IsMatch(operando1i, "(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15|16|17|18|19|20|21|22|23|24|25|26|27|28|29|30)\/(04|06|09|11)\/0000") Then
                     esisteData = True
-                ElseIf Regex.IsMatch(operando1, "(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15|16|17|18|19|20|21|22|23|24|25|26|27|28|29)\/02\/0000") Then
+                ElseIf Regex.IsMatch(operando1i, "(01|02|03|04|05|06|07|08|09|10|11|12|13|14|15|16|17|18|19|20|21|22|23|24|25|26|27|28|29)\/02\/0000") Then
                     esisteData = True
-                ElseIf IsDate(operando1) Then
+                ElseIf IsDate(operando1i) Then
                     esisteData = True
                 End If
             End If
@@ -744,14 +742,14 @@ Module Checker
                     esisteData = True
                 End If
             End If
-            ' Arguments follow the typed overload: kind and value pairs for destination, first and
-            ' second operand, then the operator code.
-            semIn = semantic(indice, destPa, destIndice, destType, operando1, operatore, operando2, operando2i, tipo)
-            semDest = semanticIN(indice, goTo1, comment)
-            Warn_Check(Covo, indice, destPa, destIndice, destType, operando1, operatore, operando2, operando2i, tipo)
+            ' Arguments follow the typed overload: kind and value pairs for destination and first
+            ' operand, the operator code, then the pair for the second operand.
+            semTipi = semantic(indice, destPa, destIndice, operando1, operando1i, operatore, operando2, operando2i, tipo)
+            semSalto = semanticIN(indice, goTo1, comment)
+            Warn_Check(Covo, indice, destPa, destIndice, operando1, operando1i, operatore, operando2, operando2i, tipo)
             ' A bad date adds its own entry; other failures were already recorded by the checks
             ' they came from.
-            If semIn = True And semDest = True And esisteData = True Then
+            If semTipi = True And semSalto = True And esisteData = True Then
                 Return True
             ElseIf esisteData = False Then
                 Error_Warning.Add("E")
@@ -779,8 +777,7 @@ Module Checker
                 descrizioneErrori.Add("Avviso semantico: ad " & destPa & " non può essere assegnato l'indice " & destIndice)
             End If
         ElseIf destPa = "VP" Then
-            Dim destIndice2 = destIndice.Split(".")
-            If vociInUso.IndexOf(destIndice2(0)) <> -1 Then
+            If vociInUso.IndexOf(destIndice.Split(".")(0)) <> -1 Then
                 Error_Warning.Add("A")
                 posizioneErrori.Add(indice)
                 descrizioneErrori.Add("Avviso semantico: ad " & destPa & " non può essere assegnato l'indice " & destIndice)
@@ -793,8 +790,7 @@ Module Checker
                 descrizioneErrori.Add("Avviso semantico: ad " & operando1 & " non può essere assegnato l'indice " & operando1i)
             End If
         ElseIf operando1 = "VP" Then
-            Dim operando1i1 = operando1i.Split(".")
-            If vociInUso.IndexOf(operando1i1(0)) = -1 Then
+            If vociInUso.IndexOf(operando1i.Split(".")(0)) = -1 Then
                 Error_Warning.Add("A")
                 posizioneErrori.Add(indice)
                 descrizioneErrori.Add("Avviso semantico: ad " & operando1 & " non può essere assegnato l'indice " & operando1i)
@@ -807,8 +803,7 @@ Module Checker
                 descrizioneErrori.Add("Avviso semantico: ad " & operando2 & " non può essere assegnato l'indice " & operando2i)
             End If
         ElseIf operando2 = "VP" Then
-            Dim operando2i1 = operando2i.Split(".")
-            If vociInUso.IndexOf(operando2i1(0)) = -1 Then
+            If vociInUso.IndexOf(operando2i.Split(".")(0)) = -1 Then
                 Error_Warning.Add("A")
                 posizioneErrori.Add(indice)
                 descrizioneErrori.Add("Avviso semantico: ad " & operando2 & " non può essere assegnato l'indice " & operando2i)

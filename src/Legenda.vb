@@ -16,23 +16,21 @@ Module Legenda
     Public Function traduci(rigaMat() As String, riga As String) As String
 
         Dim retResult As String
-        Dim largoAapp As String = ""
+        Dim testo As String = ""
 
         Dim destPA As String = rigaMat(0)
-        Dim deastIndice As String = rigaMat(1)
-        ' bo is the operand-1 type code and bop1 (below) is its index. bo is paired with bop1 here
-        ' and again in the Azzera branch.
-        Dim bo As String = rigaMat(2)
+        Dim destIndice As String = rigaMat(1)
+        Dim operando1 As String = rigaMat(2)
 
         ' Double quotes are stripped so constants appear without their quotes, and so CInt in the
         ' Azzera branch can parse the start index.
-        Dim bop1 As String = rigaMat(3).Replace("""", "")
+        Dim operando1i As String = rigaMat(3).Replace("""", "")
         Dim Op As String = rigaMat(4)
 
-        Dim bop2 As String = rigaMat(5)
-        ' Quotes are stripped for the same reasons as bop1: this value is the end index of an
-        ' Azzera range.
-        Dim bop2indice As String = rigaMat(6).Replace("""", "")
+        Dim operando2 As String = rigaMat(5)
+        ' Quotes are stripped for the same reasons as operando1i: this value is the end index of
+        ' an Azzera range.
+        Dim operando2i As String = rigaMat(6).Replace("""", "")
 
         Dim istru As String = rigaMat(7)
 
@@ -41,16 +39,16 @@ Module Legenda
         ' All five fragments are built before the type is known, so every helper runs for every
         ' line. An unrecognised code leaves its fragment Nothing, which concatenates as empty
         ' text.
-        Dim bdest As String = creaBDest(destPA, deastIndice)
-        Dim bop1f As String = creaBOP1(bo, bop1)
+        Dim bdest As String = creaBDest(destPA, destIndice)
+        Dim bop1f As String = creaBOP1(operando1, operando1i)
         Dim bof As String = creaBO(Op)
-        Dim bop2f As String = creaBOP2(bop2, bop2indice)
+        Dim bop2f As String = creaBOP2(operando2, operando2i)
         Dim istrf As String = creaIST(istru)
 
         Try
             ' The comment goes first here, and the type heading is prepended only at the end. The
             ' final order is therefore heading, comment, then the body.
-            If commento <> "" Then largoAapp = "[" & commento & "]" & vbCrLf
+            If commento <> "" Then testo = "[" & commento & "]" & vbCrLf
 
             Dim tipoDirect As String
             ' The branches below compare this result with the exact strings "Arrotonda",
@@ -64,11 +62,11 @@ Module Legenda
             ' the other branches.
             If tipoDirect = "Arrotonda" Then
                 If bof = "+" Then
-                    largoAapp &= tipoDirect & " per eccesso " & vbCrLf
+                    testo &= tipoDirect & " per eccesso " & vbCrLf
                 ElseIf bof = "-" Then
-                    largoAapp &= tipoDirect & " per difetto " & vbCrLf
+                    testo &= tipoDirect & " per difetto " & vbCrLf
                 Else
-                    largoAapp &= tipoDirect & vbCrLf
+                    testo &= tipoDirect & vbCrLf
                 End If
 
             End If
@@ -78,42 +76,42 @@ Module Legenda
             ' the action. For example, operator ">" with instruction "OUT" yields the lines
             ' MAGGIORE DI and ESCE DALLA VOCE around the two operands.
             If tipoDirect = "Confronto" Then
-                largoAapp &= vbNewLine
-                largoAapp &= "SE" & vbCrLf
-                largoAapp &= vbTab & bop1f
-                largoAapp &= vbCrLf
-                largoAapp &= bof
-                largoAapp &= vbCrLf
-                largoAapp &= vbTab & bop2f
-                largoAapp &= vbCrLf
-                largoAapp &= istrf
+                testo &= vbNewLine
+                testo &= "SE" & vbCrLf
+                testo &= vbTab & bop1f
+                testo &= vbCrLf
+                testo &= bof
+                testo &= vbCrLf
+                testo &= vbTab & bop2f
+                testo &= vbCrLf
+                testo &= istrf
 
             End If
 
             ' An assignment is printed as destination, "=", operand 1, with an optional operator
             ' and operand 2 below.
             If tipoDirect = "Assegnamento" Then
-                largoAapp &= vbCrLf
-                largoAapp &= vbTab & bdest
-                largoAapp &= vbCrLf
-                largoAapp &= "="
-                largoAapp &= vbCrLf
-                largoAapp &= vbTab & bop1f
+                testo &= vbCrLf
+                testo &= vbTab & bdest
+                testo &= vbCrLf
+                testo &= "="
+                testo &= vbCrLf
+                testo &= vbTab & bop1f
 
                 ' For these operators only the operator description follows operand 1, and operand
                 ' 2 is never printed here even if the line carries one.
                 If Op = "&" Or Op = "$" Or Op = "!" Or Op = "£" Or Op = "NS" Or Op = "IC" Or Op = "IG" Or Op = "II" Then
-                    largoAapp &= vbCrLf
-                    largoAapp &= bof
+                    testo &= vbCrLf
+                    testo &= bof
                 Else
                     ' For other operators, the operator and operand 2 appear only when an
                     ' operand-2 type is present. A plain copy therefore shows just destination =
                     ' operand 1.
-                    If bop2 <> "" Then
-                        largoAapp &= vbCrLf
-                        largoAapp &= bof
-                        largoAapp &= vbCrLf
-                        largoAapp &= vbTab & bop2f
+                    If operando2 <> "" Then
+                        testo &= vbCrLf
+                        testo &= bof
+                        testo &= vbCrLf
+                        testo &= vbTab & bop2f
                     End If
 
                 End If
@@ -121,8 +119,8 @@ Module Legenda
                 ' The action line is added only when an instruction code exists. Otherwise creaIST
                 ' would contribute an empty line.
                 If istru <> "" Then
-                    largoAapp &= vbCrLf
-                    largoAapp &= istrf
+                    testo &= vbCrLf
+                    testo &= istrf
                 End If
 
 
@@ -131,32 +129,32 @@ Module Legenda
             ' A reset prints a raw header built from the codes and indexes, for example "DA DP(3)
             ' A DP(5)", followed by one described line per target.
             If tipoDirect = "Azzera" Then
-                largoAapp &= vbCrLf
-                largoAapp &= vbTab & "DA " & bo & "(" & bop1 & ")" & " A " & bop2 & "(" & bop2indice & ")"
-                largoAapp &= vbCrLf
-                largoAapp &= vbCrLf
+                testo &= vbCrLf
+                testo &= vbTab & "DA " & operando1 & "(" & operando1i & ")" & " A " & operando2 & "(" & operando2i & ")"
+                testo &= vbCrLf
+                testo &= vbCrLf
                 ' With an end index, every index in the range is listed using the operand-1 type
-                ' bo for all of them. Both indexes must be integer text, or CInt throws and the
-                ' catch shows the error.
-                If bop2indice <> "" Then
+                ' operando1 for all of them. Both indexes must be integer text, or CInt throws and
+                ' the catch shows the error.
+                If operando2i <> "" Then
                     ' The bounds are swapped so the loop always ascends. For example, start "5"
                     ' and end "3" become 3 to 5 and produce three lines for indexes 3, 4 and 5.
-                    If CInt(bop1) > CInt(bop2indice) Then
-                        Dim appo As Integer = bop1
-                        bop1 = bop2indice
-                        bop2indice = appo
+                    If CInt(operando1i) > CInt(operando2i) Then
+                        Dim appo As Integer = operando1i
+                        operando1i = operando2i
+                        operando2i = appo
                     End If
 
                     ' The loop bounds are strings converted implicitly to Integer. The counter i
                     ' is converted back to text when creaBAzz receives it.
-                    For i As Integer = bop1 To bop2indice
-                        largoAapp &= vbTab & creaBAzz(bo, i)
-                        largoAapp &= vbCrLf
+                    For i As Integer = operando1i To operando2i
+                        testo &= vbTab & creaBAzz(operando1, i)
+                        testo &= vbCrLf
                     Next
                 Else
                     ' With no end index, the single target is described by creaBOP1 from the same
                     ' type and start index.
-                    largoAapp &= vbTab & bop1f
+                    testo &= vbTab & bop1f
                 End If
 
             End If
@@ -164,21 +162,21 @@ Module Legenda
             ' This rounding body follows the direction line written earlier. It always prints
             ' operator and operand 2, even when they are empty.
             If tipoDirect = "Arrotonda" Then
-                largoAapp &= vbCrLf
-                largoAapp &= vbTab & bdest
-                largoAapp &= vbCrLf
-                largoAapp &= "="
-                largoAapp &= vbCrLf
-                largoAapp &= vbTab & bop1f
-                largoAapp &= vbCrLf
-                largoAapp &= bof
+                testo &= vbCrLf
+                testo &= vbTab & bdest
+                testo &= vbCrLf
+                testo &= "="
+                testo &= vbCrLf
+                testo &= vbTab & bop1f
+                testo &= vbCrLf
+                testo &= bof
 
-                largoAapp &= vbCrLf
-                largoAapp &= vbTab & bop2f
+                testo &= vbCrLf
+                testo &= vbTab & bop2f
 
                 If istru <> "" Then
-                    largoAapp &= vbCrLf
-                    largoAapp &= istrf
+                    testo &= vbCrLf
+                    testo &= istrf
                 End If
 
 
@@ -193,10 +191,10 @@ Module Legenda
 
             ' The heading is prepended last, so it stays the first line whatever the branches
             ' appended.
-            largoAapp = tipoDirect & vbCrLf & largoAapp
+            testo = tipoDirect & vbCrLf & testo
 
 
-            retResult = largoAapp
+            retResult = testo
 
 
         Catch ex As Exception
@@ -216,7 +214,7 @@ Module Legenda
     Private Function creaBAzz(operando As String, operandoi As String) As String
 
         Dim retResult As String
-        Dim largoAapp As String
+        Dim testo As String
 
 
         Try
@@ -227,15 +225,15 @@ Module Legenda
                 Case "DP"
                     ' DP targets use the three-argument trovaValore form on the dp table with 2.
                     ' The other types only echo the index.
-                    largoAapp &= "DP(" & operandoi & ") - " & Operation.trovaValore(CaricamentoTabelle.dp, operandoi, 2)
+                    testo &= "DP(" & operandoi & ") - " & Operation.trovaValore(CaricamentoTabelle.dp, operandoi, 2)
                 Case "KD"
-                    largoAapp &= "VAR. INTERNA DATA (" & operandoi & ")"
+                    testo &= "VAR. INTERNA DATA (" & operandoi & ")"
                 Case "KK"
-                    largoAapp &= "VAR. INTERNA NUMERO (" & operandoi & ")"
+                    testo &= "VAR. INTERNA NUMERO (" & operandoi & ")"
                 Case "KA"
-                    largoAapp &= "VAR. INTERNA CARATTERI (" & operandoi & ")"
+                    testo &= "VAR. INTERNA CARATTERI (" & operandoi & ")"
             End Select
-            retResult = largoAapp
+            retResult = testo
         Catch ex As Exception
             MsgBox(ex.Message, , "Errore In Legenda - creaBAzz")
         End Try
@@ -252,26 +250,26 @@ Module Legenda
     Private Function creaIST(istr As String) As String
 
         Dim retResult As String
-        Dim largoAapp As String
+        Dim testo As String
 
 
         Try
 
-            If Trim(istr <> "") Then
+            If istr <> "" Then
                 Select Case istr
                     Case ""
                     Case "ERR"
-                        largoAapp &= UCase("provoca errore e termina elaborazione percipiente")
+                        testo &= UCase("provoca errore e termina elaborazione percipiente")
                     Case "OUT"
-                        largoAapp &= UCase("esce dalla voce")
+                        testo &= UCase("esce dalla voce")
                     Case "REP"
-                        largoAapp &= UCase("ripete la voce")
+                        testo &= UCase("ripete la voce")
                     Case Else
-                        largoAapp &= UCase("va alla riga (" & istr & ")")
+                        testo &= UCase("va alla riga (" & istr & ")")
                 End Select
             End If
 
-            retResult = largoAapp
+            retResult = testo
 
 
         Catch ex As Exception
@@ -289,59 +287,59 @@ Module Legenda
     Private Function creaBOP2(operando2 As String, operando2i As String) As String
 
         Dim retResult As String
-        Dim largoAapp As String
+        Dim testo As String
 
 
         Try
 
             Select Case operando2
                 Case "AM"
-                    largoAapp &= "AUSILIARIA MESE(" & operando2i & ") "
+                    testo &= "AUSILIARIA MESE(" & operando2i & ") "
                     ' The description is read from CaricamentoTabelle.am using the index and 2, so
                     ' the index must be valid for that table.
-                    largoAapp &= CaricamentoTabelle.am(operando2i, 2)
+                    testo &= CaricamentoTabelle.am(operando2i, 2)
                 Case "CA"
                     ' "*" marks an empty text constant and is shown as ("") rather than as an
                     ' asterisk.
                     If operando2i = "*" Then
-                        largoAapp &= "COSTANTE ALFANUMERICA (""""" & ")"
+                        testo &= "COSTANTE ALFANUMERICA (""""" & ")"
                     Else
-                        largoAapp &= "COSTANTE ALFANUMERICA (" & operando2i & ")"
+                        testo &= "COSTANTE ALFANUMERICA (" & operando2i & ")"
                     End If
 
                 Case "CC"
-                    largoAapp &= "CODICE CATEGORIA"
+                    testo &= "CODICE CATEGORIA"
                 Case "CD"
-                    largoAapp &= "CODICE PERCIPIENTE"
+                    testo &= "CODICE PERCIPIENTE"
                 Case "CN"
-                    largoAapp &= "COSTANTE NUMERICA (" & operando2i & ")"
+                    testo &= "COSTANTE NUMERICA (" & operando2i & ")"
                 Case "CO"
-                    largoAapp &= "COEFFICIENTE T.F.R."
+                    testo &= "COEFFICIENTE T.F.R."
                 Case "DA"
-                    largoAapp &= "COSTANTE DATA (" & operando2i & ")"
+                    testo &= "COSTANTE DATA (" & operando2i & ")"
                 Case "DP"
-                    largoAapp &= "DP(" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.dp, operando2i, 2)
+                    testo &= "DP(" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.dp, operando2i, 2)
                 Case "KD"
-                    largoAapp &= "VAR. INTERNA DATA (" & operando2i & ")"
+                    testo &= "VAR. INTERNA DATA (" & operando2i & ")"
                 Case "KK"
-                    largoAapp &= "VAR. INTERNA NUMERO (" & operando2i & ")"
+                    testo &= "VAR. INTERNA NUMERO (" & operando2i & ")"
                 Case "KA"
-                    largoAapp &= "VAR. INTERNA CARATTERI (" & operando2i & ")"
+                    testo &= "VAR. INTERNA CARATTERI (" & operando2i & ")"
                 Case "RI"
-                    largoAapp &= "RIDUZIONE T.F.R."
+                    testo &= "RIDUZIONE T.F.R."
                 Case "RV"
                     ' RV, like VM, is described from the vm table via the four-argument
                     ' trovaValore form.
-                    largoAapp &= "RV(" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, operando2i, 1, 2)
+                    testo &= "RV(" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, operando2i, 1, 2)
 
                 Case "ST"
-                    largoAapp &= "CAMPO DI STAMPA (" & operando2i & ")"
+                    testo &= "CAMPO DI STAMPA (" & operando2i & ")"
 
                 Case "TC"
-                    largoAapp &= "TABELLA CATEGORIA (" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.tc, operando2i, 1, 2)
+                    testo &= "TABELLA CATEGORIA (" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.tc, operando2i, 1, 2)
 
                 Case "TD"
-                    largoAapp &= "TABELLA DATE (" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.td, operando2i, 1, 2)
+                    testo &= "TABELLA DATE (" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.td, operando2i, 1, 2)
 
                 Case "TS"
 
@@ -350,54 +348,54 @@ Module Legenda
                     ' both parts. "12" or "12." describes only the row.
                     Dim arValori() As String = operando2i.Split(".")
                     If arValori.Length = 1 Then
-                        largoAapp &= "TABELLA SERVIZIO (" & operando2i & ") "
-                        largoAapp &= vbCrLf
-                        largoAapp &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
+                        testo &= "TABELLA SERVIZIO (" & operando2i & ") "
+                        testo &= vbCrLf
+                        testo &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
 
                     Else
                         If arValori(1) = "" Then
-                            largoAapp &= "TABELLA SERVIZIO (" & operando2i & ") "
-                            largoAapp &= vbCrLf
-                            largoAapp &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
+                            testo &= "TABELLA SERVIZIO (" & operando2i & ") "
+                            testo &= vbCrLf
+                            testo &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
                         Else
-                            largoAapp &= "TABELLA SERVIZIO (" & operando2i & ") "
-                            largoAapp &= vbCrLf
-                            largoAapp &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
-                            largoAapp &= vbCrLf
-                            largoAapp &= vbTab & arValori(1) & " - " & Operation.trovaInTSDa(CaricamentoTabelle.tsDa, arValori(0), arValori(1))
+                            testo &= "TABELLA SERVIZIO (" & operando2i & ") "
+                            testo &= vbCrLf
+                            testo &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
+                            testo &= vbCrLf
+                            testo &= vbTab & arValori(1) & " - " & Operation.trovaInTSDa(CaricamentoTabelle.tsDa, arValori(0), arValori(1))
                         End If
                     End If
                 Case "VM"
-                    largoAapp &= "VM(" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, operando2i, 1, 2)
+                    testo &= "VM(" & operando2i & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, operando2i, 1, 2)
 
                 Case "VP"
 
                     ' The index must contain a dot. Without one, vpValori(1) throws, and the catch
                     ' shows the message and leaves the result unset.
                     Dim vpValori() As String = operando2i.Split(".")
-                    largoAapp &= "VOCE PRECEDENTE (" & vpValori(0) & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, vpValori(0), 1, 2)
-                    largoAapp &= vbCrLf
+                    testo &= "VOCE PRECEDENTE (" & vpValori(0) & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, vpValori(0), 1, 2)
+                    testo &= vbCrLf
 
 
                     ' The part after the dot selects a print field, 0 to 4. Any other value adds
                     ' nothing after the line break.
                     Select Case vpValori(1)
                         Case "0"
-                            largoAapp &= "ST(0) - DESCRIZIONE"
+                            testo &= "ST(0) - DESCRIZIONE"
                         Case "1"
-                            largoAapp &= "ST(1) - NUMERO"
+                            testo &= "ST(1) - NUMERO"
                         Case "2"
-                            largoAapp &= "ST(2) - COMPENSO UNITARIO"
+                            testo &= "ST(2) - COMPENSO UNITARIO"
                         Case "3"
-                            largoAapp &= "ST(3) - "
+                            testo &= "ST(3) - "
                         Case "4"
-                            largoAapp &= "ST(4) - COMPONENTE RETRIBUZIONE"
+                            testo &= "ST(4) - COMPONENTE RETRIBUZIONE"
                     End Select
 
 
             End Select
 
-            retResult = largoAapp
+            retResult = testo
 
 
         Catch ex As Exception
@@ -416,55 +414,55 @@ Module Legenda
     Private Function creaBO(op As String) As String
 
         Dim retResult As String
-        Dim largoAapp As String
+        Dim testo As String
 
 
         Try
 
-            If Trim(op <> "") Then
+            If op <> "" Then
 
                 Select Case op
                     Case ""
                     Case "#"
-                        largoAapp &= UCase("diverso da")
+                        testo &= UCase("diverso da")
                     Case ">"
-                        largoAapp &= UCase("maggiore di")
+                        testo &= UCase("maggiore di")
                     Case "<"
-                        largoAapp &= UCase("minore di")
+                        testo &= UCase("minore di")
                     Case ">="
-                        largoAapp &= UCase("maggiore o uguale di")
+                        testo &= UCase("maggiore o uguale di")
                     Case "<="
-                        largoAapp &= UCase("minore o uguale di")
+                        testo &= UCase("minore o uguale di")
                     Case "$"
-                        largoAapp &= UCase("imposta (mese)")
+                        testo &= UCase("imposta (mese)")
                     Case "!"
-                        largoAapp &= UCase("imposta (anno)")
+                        testo &= UCase("imposta (anno)")
                     Case "&"
-                        largoAapp &= UCase("imposta add. comunale")
+                        testo &= UCase("imposta add. comunale")
                     Case "£"
-                        largoAapp &= UCase("imposta add. comunale (CUD)")
+                        testo &= UCase("imposta add. comunale (CUD)")
                     Case "S"
-                        largoAapp &= UCase("Preleva valore da storico _ periodo:")
+                        testo &= UCase("Preleva valore da storico _ periodo:")
                     Case "GC"
-                        largoAapp &= UCase("differenza tra le due date")
+                        testo &= UCase("differenza tra le due date")
                     Case "GF"
-                        largoAapp &= UCase("differenza tra le due date escluse le domeniche")
+                        testo &= UCase("differenza tra le due date escluse le domeniche")
                     Case "NS"
-                        largoAapp &= UCase("numero della settimana")
+                        testo &= UCase("numero della settimana")
                     Case "CT"
-                        largoAapp &= UCase("conversione di tipo")
+                        testo &= UCase("conversione di tipo")
                     Case "II"
-                        largoAapp &= UCase("calcolo imponibile sala incisione")
+                        testo &= UCase("calcolo imponibile sala incisione")
                     Case "IC"
-                        largoAapp &= UCase("calcolo contributi sala incisione")
+                        testo &= UCase("calcolo contributi sala incisione")
                     Case "IG"
-                        largoAapp &= UCase("numero di giorni per calcolo contributi")
+                        testo &= UCase("numero di giorni per calcolo contributi")
                     Case Else
-                        largoAapp &= UCase(op)
+                        testo &= UCase(op)
                 End Select
             End If
 
-            retResult = largoAapp
+            retResult = testo
 
 
         Catch ex As Exception
@@ -483,45 +481,45 @@ Module Legenda
     Private Function creaBOP1(operando1 As String, operando1i As String) As String
 
         Dim retResult As String
-        Dim largoAapp As String
+        Dim testo As String
 
 
         Try
 
             Select Case operando1
                 Case "AM"
-                    largoAapp &= "AUSILIARIA MESE(" & operando1i & ") "
-                    largoAapp &= CaricamentoTabelle.am(operando1i, 2)
+                    testo &= "AUSILIARIA MESE(" & operando1i & ") "
+                    testo &= CaricamentoTabelle.am(operando1i, 2)
                 Case "AR"
-                    largoAapp &= "ARROTONDAMENTO (" & operando1i & ")"
+                    testo &= "ARROTONDAMENTO (" & operando1i & ")"
                 Case "CA"
-                    largoAapp &= "COSTANTE ALFANUMERICA (" & operando1i & ")"
+                    testo &= "COSTANTE ALFANUMERICA (" & operando1i & ")"
                 Case "CC"
-                    largoAapp &= "CODICE CATEGORIA"
+                    testo &= "CODICE CATEGORIA"
                 Case "CD"
-                    largoAapp &= "CODICE PERCIPIENTE"
+                    testo &= "CODICE PERCIPIENTE"
                 Case "CN"
-                    largoAapp &= "COSTANTE NUMERICA (" & operando1i & ")"
+                    testo &= "COSTANTE NUMERICA (" & operando1i & ")"
                 Case "CO"
-                    largoAapp &= "COEFFICIENTE T.F.R."
+                    testo &= "COEFFICIENTE T.F.R."
                 Case "DA"
-                    largoAapp &= "COSTANTE DATA (" & operando1i & ")"
+                    testo &= "COSTANTE DATA (" & operando1i & ")"
                 Case "DP"
-                    largoAapp &= "DP(" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.dp, operando1i, 2)
+                    testo &= "DP(" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.dp, operando1i, 2)
                 Case "ER"
                     ' The ER description depends on DescrizioneValoreErogante. Unknown codes leave
                     ' the text after the dash empty.
-                    largoAapp &= "ER(" & operando1i & ") - " & DescrizioneValoreErogante(operando1i)
+                    testo &= "ER(" & operando1i & ") - " & DescrizioneValoreErogante(operando1i)
                 Case "KD"
-                    largoAapp &= "VAR. INTERNA DATA (" & operando1i & ")"
+                    testo &= "VAR. INTERNA DATA (" & operando1i & ")"
                 Case "KK"
-                    largoAapp &= "VAR. INTERNA NUMERO (" & operando1i & ")"
+                    testo &= "VAR. INTERNA NUMERO (" & operando1i & ")"
                 Case "KA"
-                    largoAapp &= "VAR. INTERNA CARATTERI (" & operando1i & ")"
+                    testo &= "VAR. INTERNA CARATTERI (" & operando1i & ")"
                 Case "RI"
-                    largoAapp &= "RIDUZIONE T.F.R."
+                    testo &= "RIDUZIONE T.F.R."
                 Case "RR"
-                    largoAapp &= "CODICE REGIONE DI RESIDENZA AL ("
+                    testo &= "CODICE REGIONE DI RESIDENZA AL ("
 
                     ' A valid date is shown as given. A zero day, or zero day and month, is
                     ' replaced with 01 so that "00/00/yyyy" shows as "01/01/yyyy" and "00/mm/yyyy"
@@ -530,62 +528,62 @@ Module Legenda
                     ' matches, the parentheses stay empty.
                     Select Case True
                         Case IsDate(operando1i)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                         Case Left(operando1i, 6) = "00/00/"
                             operando1i = "01/01/" & Mid(operando1i, 7)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                         Case Left(operando1i, 3) = "00/"
                             operando1i = "01/" & Mid(operando1i, 4)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                     End Select
 
-                    largoAapp &= ")"
+                    testo &= ")"
 
                 Case "RC"
-                    largoAapp &= "CODICE COMUNE DI RESIDENZA AL ("
+                    testo &= "CODICE COMUNE DI RESIDENZA AL ("
 
                     ' This uses the same date handling as RR, in the same order, for the town
                     ' code.
                     Select Case True
                         Case IsDate(operando1i)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                         Case Left(operando1i, 6) = "00/00/"
                             operando1i = "01/01/" & Mid(operando1i, 7)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                         Case Left(operando1i, 3) = "00/"
                             operando1i = "01/" & Mid(operando1i, 4)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                     End Select
 
-                    largoAapp &= ")"
+                    testo &= ")"
 
                 Case "RS"
-                    largoAapp &= "SIGLIA REGIONE DI RESIDENZA AL ("
+                    testo &= "SIGLIA REGIONE DI RESIDENZA AL ("
 
                     ' This uses the same date handling again, for the region abbreviation.
                     Select Case True
                         Case IsDate(operando1i)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                         Case Left(operando1i, 6) = "00/00/"
                             operando1i = "01/01/" & Mid(operando1i, 7)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                         Case Left(operando1i, 3) = "00/"
                             operando1i = "01/" & Mid(operando1i, 4)
-                            largoAapp &= operando1i
+                            testo &= operando1i
                     End Select
 
-                    largoAapp &= ")"
+                    testo &= ")"
 
                 Case "RV"
-                    largoAapp &= "RV(" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, operando1i, 1, 2)
+                    testo &= "RV(" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, operando1i, 1, 2)
                 Case "ST"
-                    largoAapp &= "CAMPO DI STAMPA (" & operando1i & ")"
+                    testo &= "CAMPO DI STAMPA (" & operando1i & ")"
 
                 Case "TC"
-                    largoAapp &= "TABELLA CATEGORIA (" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.tc, operando1i, 1, 2)
+                    testo &= "TABELLA CATEGORIA (" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.tc, operando1i, 1, 2)
 
                 Case "TD"
-                    largoAapp &= "TABELLA DATE (" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.td, operando1i, 1, 2)
+                    testo &= "TABELLA DATE (" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.td, operando1i, 1, 2)
 
                 Case "TS"
 
@@ -594,53 +592,53 @@ Module Legenda
                     ' tsDa.
                     Dim arValori() As String = operando1i.Split(".")
                     If arValori.Length = 1 Then
-                        largoAapp &= "TABELLA SERVIZIO (" & operando1i & ") "
-                        largoAapp &= vbCrLf
-                        largoAapp &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
+                        testo &= "TABELLA SERVIZIO (" & operando1i & ") "
+                        testo &= vbCrLf
+                        testo &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
 
                     Else
                         If arValori(1) = "" Then
-                            largoAapp &= "TABELLA SERVIZIO (" & operando1i & ") "
-                            largoAapp &= vbCrLf
-                            largoAapp &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
+                            testo &= "TABELLA SERVIZIO (" & operando1i & ") "
+                            testo &= vbCrLf
+                            testo &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
                         Else
-                            largoAapp &= "TABELLA SERVIZIO (" & operando1i & ") "
-                            largoAapp &= vbCrLf
-                            largoAapp &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
-                            largoAapp &= vbCrLf
-                            largoAapp &= vbTab & arValori(1) & " - " & Operation.trovaInTSDa(CaricamentoTabelle.tsDa, arValori(0), arValori(1))
+                            testo &= "TABELLA SERVIZIO (" & operando1i & ") "
+                            testo &= vbCrLf
+                            testo &= vbTab & arValori(0) & " - " & Operation.trovaValore(CaricamentoTabelle.tsRi, arValori(0), 1, 2)
+                            testo &= vbCrLf
+                            testo &= vbTab & arValori(1) & " - " & Operation.trovaInTSDa(CaricamentoTabelle.tsDa, arValori(0), arValori(1))
                         End If
                     End If
 
 
                 Case "VM"
-                    largoAapp &= "VM(" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, operando1i, 1, 2)
+                    testo &= "VM(" & operando1i & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, operando1i, 1, 2)
 
                 Case "VP"
 
                     ' As in creaBOP2, the VP index needs a dot. The part before it is described
                     ' from the vm table, and the part after it picks the print field.
                     Dim vpValori() As String = operando1i.Split(".")
-                    largoAapp &= "VOCE PRECEDENTE (" & vpValori(0) & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, vpValori(0), 1, 2)
-                    largoAapp &= vbCrLf
+                    testo &= "VOCE PRECEDENTE (" & vpValori(0) & ") - " & Operation.trovaValore(CaricamentoTabelle.vm, vpValori(0), 1, 2)
+                    testo &= vbCrLf
 
 
                     Select Case vpValori(1)
                         Case "0"
-                            largoAapp &= "ST(0) - DESCRIZIONE"
+                            testo &= "ST(0) - DESCRIZIONE"
                         Case "1"
-                            largoAapp &= "ST(1) - NUMERO"
+                            testo &= "ST(1) - NUMERO"
                         Case "2"
-                            largoAapp &= "ST(2) - COMPENSO UNITARIO"
+                            testo &= "ST(2) - COMPENSO UNITARIO"
                         Case "3"
-                            largoAapp &= "ST(3) - "
+                            testo &= "ST(3) - "
                         Case "4"
-                            largoAapp &= "ST(4) - COMPONENTE RETRIBUZIONE"
+                            testo &= "ST(4) - COMPONENTE RETRIBUZIONE"
                     End Select
 
 
             End Select
-            retResult = largoAapp
+            retResult = testo
         Catch ex As Exception
             MsgBox(ex.Message, , "Errore In Legenda - creaBOP1")
         End Try
@@ -681,7 +679,7 @@ Module Legenda
     Private Function creaBDest(destPa As String, destIndice As String) As String
 
         Dim retResult As String
-        Dim largoAapp As String
+        Dim testo As String
 
         Try
 
@@ -692,21 +690,21 @@ Module Legenda
                     Dim descDP As String
                     descDP = Operation.trovaValore(CaricamentoTabelle.dp, destIndice, 2)
 
-                    largoAapp &= "DP(" & destIndice & ") - " & descDP
+                    testo &= "DP(" & destIndice & ") - " & descDP
                 Case "KD"
-                    largoAapp &= "VAR. INTERNA DATA (" & destIndice & ")"
+                    testo &= "VAR. INTERNA DATA (" & destIndice & ")"
                 Case "KK"
-                    largoAapp &= "VAR. INTERNA NUMERO (" & destIndice & ")"
+                    testo &= "VAR. INTERNA NUMERO (" & destIndice & ")"
                 Case "KA"
-                    largoAapp &= "VAR. INTERNA CARATTERI (" & destIndice & ")"
+                    testo &= "VAR. INTERNA CARATTERI (" & destIndice & ")"
                 Case "RV"
                     ' Unlike the operand helpers, an RV destination shows only its index, with no
                     ' table lookup.
-                    largoAapp &= "RV(" & destIndice & ")"
+                    testo &= "RV(" & destIndice & ")"
                 Case "ST"
-                    largoAapp &= "CAMPO DI STAMPA (" & destIndice & ")"
+                    testo &= "CAMPO DI STAMPA (" & destIndice & ")"
             End Select
-            retResult = largoAapp
+            retResult = testo
         Catch ex As Exception
             MsgBox(ex.Message, , "Errore In Legenda - creaBDest")
         End Try

@@ -13,12 +13,12 @@ Module Parser
     Function parsa_riga(ByVal riga As String, ByVal tipo As String) As String()
 
         'variabili che conterranno le tre parti della riga
-        Dim a As String = ""
-        ' c and dentro receive the first operand's two-letter code and argument, and tipoopA and
-        ' opA receive the second operand's. Each one stays empty when nothing fills it, and the
-        ' tipo step may set c before the shared chain runs.
-        Dim b As String = ""
-        Dim c As String = ""
+        Dim destPa As String = ""
+        ' operando1 and dentro receive the first operand's two-letter code and argument, and
+        ' tipoopA and opA receive the second operand's. Each one stays empty when nothing fills
+        ' it, and the tipo step may set operando1 before the shared chain runs.
+        Dim destIndice As String = ""
+        Dim operando1 As String = ""
 
         'variabile che conterrà l'operatore
         Dim tipoopC As String = ""
@@ -36,7 +36,7 @@ Module Parser
         ' The three parsed* strings carry tokens from the tipo-specific Select to the shared
         ' classification after it. All three are reset to empty first, so a tipo with no Case
         ' produces only empty slots plus the comment.
-        Dim parsedCondizione As String
+        Dim parsedDestinazione As String
         Dim parsedAssegnamento As String
         Dim parsedOutput As String
         Dim parsedGoto As String = ""
@@ -116,7 +116,7 @@ Module Parser
         ' continuare con il Giusto case del parsing. apc,apS, etc...
         'Interessante: TipoOpc (1_OP_2) ***
 
-        parsedCondizione = ""
+        parsedDestinazione = ""
         parsedAssegnamento = ""
         parsedOutput = ""
 
@@ -152,7 +152,7 @@ Module Parser
                 ' while array(1) is not read. A one-argument wrapper is stripped by cutting its
                 ' prefix and final character. "NumeroSettimana(DP(12))" loses its 16-character
                 ' prefix and last ")", leaving "DP(12)" with tag "NS".
-                parsedCondizione = array(0)
+                parsedDestinazione = array(0)
                 parsedAssegnamento = array(2)
                 If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "NumeroSettimana\(") Then
                     'Remove ")" 
@@ -303,8 +303,8 @@ Module Parser
             Case "Azzera"
                 ' The first Azzera token is read at fixed offsets: seven characters of prefix, a
                 ' two-letter code at 7, "(" at 9 and the argument from 10. A token ending in
-                ' "DP(12)," gives c "DP" and dentro "12".
-                c = array(0).Substring(7, 2)
+                ' "DP(12)," gives operando1 "DP" and dentro "12".
+                operando1 = array(0).Substring(7, 2)
                 'Rimuovo la parentesi
                 dentro = array(0).Substring(10)
                 dentro = dentro.Replace(",", "")
@@ -312,12 +312,12 @@ Module Parser
                 tipoopC = "Z"
 
                 ' A second token is a jump marker, the GOTO before a label, or a second argument
-                ' with the same code c, so "20)" gives opA "20".
+                ' with the same code operando1, so "20)" gives opA "20".
                 If array.Length > 1 Then
                     If Text.RegularExpressions.Regex.IsMatch(array(1), "(OUT|REP)") Then
                         parsedGoto = array(1)
                     ElseIf array(1) <> "GOTO" Then
-                        tipoopA = c
+                        tipoopA = operando1
                         opA = array(1)
                         opA = opA.Replace(")", "")
                     End If
@@ -328,7 +328,7 @@ Module Parser
                     If array(1) = "GOTO" Then
                         parsedGoto = array(2)
                     Else
-                        tipoopA = c
+                        tipoopA = operando1
                         opA = array(1)
                         opA = opA.Replace(")", "")
                         parsedGoto = array(2)
@@ -337,7 +337,7 @@ Module Parser
                 ' Four tokens mean second argument, GOTO and label. The label in array(3)
                 ' overwrites the "GOTO" text stored just above.
                 If array.Length > 3 Then
-                    tipoopA = c
+                    tipoopA = operando1
                     opA = array(1)
                     opA = opA.Replace(")", "")
                     parsedGoto = array(3)
@@ -348,8 +348,8 @@ Module Parser
                 ' whose name selects tag "+" for ArrotondaSup, "-" for ArrotondaInf and "X"
                 ' otherwise. 13 and 10 are the prefix lengths including "(", so
                 ' "ArrotondaSup(DP(3)," leaves dentro "DP(3)" once the comma is removed.
-                parsedCondizione = array(0)
-                c = "AR"
+                parsedDestinazione = array(0)
+                operando1 = "AR"
                 If array(2).IndexOf("ArrotondaSup") <> -1 Then
                     dentro = array(2).Substring(13)
                     dentro = dentro.Replace(",", "")
@@ -366,7 +366,7 @@ Module Parser
                     End If
                 End If
                 ' The second argument still ends in ")", so its last character is dropped and "2)"
-                ' becomes "2", which is later classified as CN. c stays "AR" because
+                ' becomes "2", which is later classified as CN. operando1 stays "AR" because
                 ' parsedAssegnamento is empty for this tipo and none of the chains below match an
                 ' empty string.
                 parsedOutput = array(3).Substring(0, array(3).Length - 1)
@@ -383,22 +383,22 @@ Module Parser
 
         'NUOVO BOX FORMULA ****
         'Rinomino le variabili per gestire senza eventuali problemi il Form di Modifica dettaglio da Libmatricola --> Formula Calcolo
-        If Text.RegularExpressions.Regex.IsMatch(parsedCondizione, "(DP|KA|KK|KD|RV|ST)\(([0-9]{1,4})\)") Then
-            a = parsedCondizione.Substring(0, 2)
-            b = parsedCondizione.Substring(3)
+        If Text.RegularExpressions.Regex.IsMatch(parsedDestinazione, "(DP|KA|KK|KD|RV|ST)\(([0-9]{1,4})\)") Then
+            destPa = parsedDestinazione.Substring(0, 2)
+            destIndice = parsedDestinazione.Substring(3)
             'rimuovo la parentesi
-            b = b.Replace(")", "")
+            destIndice = destIndice.Replace(")", "")
         End If
 
         ' Classifies the first operand. Wrapper forms are tested before the bare code pattern
         ' because "AddComunaleA(DP(12))" and "Storico(DP(12)," also contain "DP(12)". A bare
-        ' number is tested last because digits occur in almost every form. When nothing matches, c
-        ' and dentro keep whatever the tipo step put in them.
+        ' number is tested last because digits occur in almost every form. When nothing matches,
+        ' operando1 and dentro keep whatever the tipo step put in them.
         If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "AddComunaleA\([A-Z]{2}\([0-9]{1,4}\)\)") Then
             'Devo selezionare solo ciò che è contenuto tra le parantesi
             'Lascio inalterata la parte restante*****
-            c = parsedAssegnamento.Substring(13, 2)
-            ' 13 is the length of "AddComunaleA(", so "AddComunaleA(DP(12))" gives c "DP" and then
+            operando1 = parsedAssegnamento.Substring(13, 2)
+            ' 13 is the length of "AddComunaleA(", so "AddComunaleA(DP(12))" gives operando1 "DP" and then
             ' dentro "12" once the parentheses are removed. tipoopC is replaced with "&",
             ' overriding any earlier tag.
             dentro = parsedAssegnamento.Substring(16)
@@ -407,15 +407,15 @@ Module Parser
         Else
             If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "Storico\(((DP|KA|KK|KD|RV)\([0-9]{1,4}\)|ST\([0-5]\.[0-9]{4}\))") Then
                 ' 8 and 11 are the lengths of "Storico(" and "Storico(DP(", so "Storico(DP(12),"
-                ' yields c "DP" and dentro "12".
-                c = parsedAssegnamento.Substring(8, 2)
+                ' yields operando1 "DP" and dentro "12".
+                operando1 = parsedAssegnamento.Substring(8, 2)
                 dentro = parsedAssegnamento.Substring(11)
                 dentro = dentro.Replace(")", "")
                 dentro = dentro.Replace(",", "")
                 tipoopC = "S"
             Else
                 If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "AddComunaleS\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                    c = parsedAssegnamento.Substring(13, 2)
+                    operando1 = parsedAssegnamento.Substring(13, 2)
                     dentro = parsedAssegnamento.Substring(16)
                     dentro = dentro.Replace(")", "")
                     tipoopC = "£"
@@ -423,28 +423,28 @@ Module Parser
                     ' "ImpostaAnno(" and "ImpostaMese(" are 12 characters long, so the code starts
                     ' at 12 and the number at 15.
                     If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "ImpostaAnno\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                        c = parsedAssegnamento.Substring(12, 2)
+                        operando1 = parsedAssegnamento.Substring(12, 2)
                         dentro = parsedAssegnamento.Substring(15)
                         dentro = dentro.Replace(")", "")
                         tipoopC = "!"
                     Else
                         If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "ImpostaMese\([A-Z]{2}\([0-9]{1,4}\)\)") Then
-                            c = parsedAssegnamento.Substring(12, 2)
+                            operando1 = parsedAssegnamento.Substring(12, 2)
                             dentro = parsedAssegnamento.Substring(15)
                             dentro = dentro.Replace(")", "")
                             tipoopC = "$"
                         Else
                             If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "(AM|DP|KD|KA|KK|RV|ST|TC|TD|VM)\([0-9]{1,10}\)") Then
                                 ' The code is read from the start of the string, so "VM(100)"
-                                ' gives c "VM" and dentro "100".
-                                c = parsedAssegnamento.Substring(0, 2)
+                                ' gives operando1 "VM" and dentro "100".
+                                operando1 = parsedAssegnamento.Substring(0, 2)
                                 dentro = parsedAssegnamento.Substring(3)
                                 dentro = dentro.Replace(")", "")
                             Else
                                 If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "(TS|VP)\([0-9]+\.?[0-9]*\)") Then
                                     ' TS and VP may carry a decimal, so "TS(1.5)" gives dentro
                                     ' "1.5".
-                                    c = parsedAssegnamento.Substring(0, 2)
+                                    operando1 = parsedAssegnamento.Substring(0, 2)
                                     dentro = parsedAssegnamento.Substring(3)
                                     dentro = dentro.Replace("""", "")
                                     dentro = dentro.Replace(")", "")
@@ -452,7 +452,7 @@ Module Parser
                                     If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "(RC|RS|RR)\(\""[0-9]{2}\/[0-9]{2}\/[0-9]{4}\""\)") Then
                                         ' A date inside RC, RS or RR is returned as plain
                                         ' dd/mm/yyyy text, without quotes or parenthesis.
-                                        c = parsedAssegnamento.Substring(0, 2)
+                                        operando1 = parsedAssegnamento.Substring(0, 2)
                                         dentro = parsedAssegnamento.Substring(3)
                                         dentro = dentro.Replace("""", "")
                                         dentro = dentro.Replace(")", "")
@@ -460,23 +460,23 @@ Module Parser
                                         If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "CodCategoria") Then
                                             ' Named fields that take no argument get fixed
                                             ' two-letter codes and an empty dentro.
-                                            c = "CC"
+                                            operando1 = "CC"
                                             dentro = ""
                                         Else
                                             If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "CodPercipiente") Then
-                                                c = "CD"
+                                                operando1 = "CD"
                                                 dentro = ""
                                             Else
                                                 If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "TFRcoeff") Then
-                                                    c = "CO"
+                                                    operando1 = "CO"
                                                     dentro = ""
                                                 Else
                                                     If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "TFRriduz") Then
-                                                        c = "RI"
+                                                        operando1 = "RI"
                                                         dentro = ""
                                                     Else
                                                         If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "ER\(\""(FS_SG|FS_MO)\""\)") Then
-                                                            c = "ER"
+                                                            operando1 = "ER"
                                                             ' ER("FS_SG") yields dentro FS_SG once the
                                                             ' parenthesis and quotes are removed.
                                                             dentro = parsedAssegnamento.Substring(3)
@@ -489,7 +489,7 @@ Module Parser
                                                                 ' quotes under code DA. It is tested before the
                                                                 ' general quoted constant, whose character class
                                                                 ' also accepts digits and "/" and would match it.
-                                                                c = "DA"
+                                                                operando1 = "DA"
                                                                 'devo togliere gli apici
                                                                 dentro = parsedAssegnamento
                                                                 dentro = dentro.Replace("""", "")
@@ -500,7 +500,7 @@ Module Parser
                                                                 ' character constant. An empty constant becomes "*".
                                                                 If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "\""([A-Z a-z 0-9 \* \s \] \< \> \[ \( \) \! \£ \$ \% \& \/ \= \' \? \^ \@ \§ \; \: \, \.]{1,10}|)\""") Then
                                                                     'è un COSTANTE CARATTERE
-                                                                    c = "CA"
+                                                                    operando1 = "CA"
 
                                                                     'Trasformo la costante da libmatricola in qualcosa compatibile con la formula calcolo
                                                                     dentro = parsedAssegnamento
@@ -512,8 +512,8 @@ Module Parser
                                                                     If Text.RegularExpressions.Regex.IsMatch(parsedAssegnamento, "[0-9]{1,10}") Then
                                                                         ' Any digits left at this point make a numeric
                                                                         ' constant, and the whole string is kept, so "250"
-                                                                        ' gives c "CN" and dentro "250".
-                                                                        c = "CN"
+                                                                        ' gives operando1 "CN" and dentro "250".
+                                                                        operando1 = "CN"
                                                                         dentro = parsedAssegnamento
                                                                     End If
 
@@ -643,7 +643,7 @@ Module Parser
             End If
         End If
 
-        ' Only the text between the first and second apostrophe becomes the comment. This
+        ' Everything after the first apostrophe outside a quoted constant becomes the comment. This
         ' assignment repeats the one in Confronto with the same text.
         If riga_divisa.Length > 1 Then
             parsedCommento = riga_divisa(1)
@@ -651,9 +651,9 @@ Module Parser
 
 
         ' Callers read the slots by position in this order. parsed(9) stays Nothing.
-        parsed(0) = a
-        parsed(1) = b
-        parsed(2) = c
+        parsed(0) = destPa
+        parsed(1) = destIndice
+        parsed(2) = operando1
         parsed(3) = dentro
         parsed(4) = tipoopC
         parsed(5) = tipoopA
