@@ -43,9 +43,7 @@ Public Class ConfrontoVoci
         InitializeComponent()
 
         ' CShort throws OverflowException if the item code is outside the Int16 range.
-        Dim datatableSelect = SCaRiTableAdapter1.GetDataBy11(ErogSelect, CShort(VoceSelect))
-
-        arraySelezionato = db2txt.ConvertV(datatableSelect)
+        arraySelezionato = db2txt.ConvertV(SCaRiTableAdapter1.GetDataBy11(ErogSelect, CShort(VoceSelect)))
 
         ' A plain listing with one line per element and no colouring; mergeCode clears it and
         ' writes it again when a comparison runs.
@@ -96,7 +94,7 @@ Public Class ConfrontoVoci
         ' green, C on the right.
         Dim ctrl1 = 0
         Dim ctrl2 = 0
-        Dim ctrlElifString = 0
+        Dim ctrlRicerca = 0
         Dim ctrlwhile = True
         Dim flagAvanti = False
 
@@ -105,7 +103,7 @@ Public Class ConfrontoVoci
         fctbSelezionata.Clear()
 
         While ctrlwhile
-            ctrlElifString = 0
+            ctrlRicerca = 0
             flagAvanti = False
 
             ' la selezionata già comprende tutte le righe aggiunte e modificate quindi devo vedere quali mancano dalla baseline per tracciarle nella selezionata e colorarle di verde
@@ -130,20 +128,20 @@ Public Class ConfrontoVoci
                     ' VADO A CERCARE SE LA RIGA SELEZIONATA SI TROVA IN BASELINE
                     ' SE LA TROVO COLORO TUTTE LE RIGHE DA CTRL2 A PUNTATORE RIGA TROVATA CON SFONDO VERDE
                     ' SE NON LA TROVO STAMPO LA RIGA CON SFONDO ROSSO NEL SELEZIONATO ED AVANZO CTRL1
-                    ctrlElifString = ctrl2
+                    ctrlRicerca = ctrl2
                     ' Searches forward from ctrl2 to the end of confrontata for the current
                     ' selected line, and the first match wins.
-                    While ctrlElifString <= confrontata.Count - 1 And flagAvanti = False
-                        If selezionata(ctrl1) = confrontata(ctrlElifString) Then
+                    While ctrlRicerca <= confrontata.Count - 1 And flagAvanti = False
+                        If selezionata(ctrl1) = confrontata(ctrlRicerca) Then
                             flagAvanti = True
                         Else
-                            ctrlElifString += 1
+                            ctrlRicerca += 1
                         End If
                     End While
 
                     If flagAvanti Then
                         ' se esco dal while perchè ho trovato la voce colora tutte le righe da confrontare che precedono il mio puntatore
-                        For i = ctrl2 To ctrlElifString - 1
+                        For i = ctrl2 To ctrlRicerca - 1
                             fctbSelezionata.AppendText(vbNewLine)
                             fctbConfronto.AppendText(confrontata(i), greenStyle)
                             fctbConfronto.AppendText(vbNewLine)
@@ -151,7 +149,7 @@ Public Class ConfrontoVoci
                         Next
 
                         ' ctrl2 jumps to the match, so the two equal lines print on the same row.
-                        ctrl2 = ctrlElifString
+                        ctrl2 = ctrlRicerca
                         fctbConfronto.AppendText(confrontata(ctrl2))
                         fctbSelezionata.AppendText(selezionata(ctrl1))
                         fctbConfronto.AppendText(vbNewLine)
@@ -190,7 +188,7 @@ Public Class ConfrontoVoci
                     ' confrontata.Count, this branch always ends the loop and prints the selected
                     ' lines that remain in red.
                     ctrlwhile = False
-                    'coloro il resto delle righe in fondo alla baseline
+                    'coloro di rosso il resto delle righe della selezionata
                     While ctrl1 <= selezionata.Count - 1
                         fctbSelezionata.AppendText(selezionata(ctrl1), redStyle)
                         fctbSelezionata.AppendText(vbNewLine)

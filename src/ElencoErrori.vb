@@ -40,11 +40,11 @@ Public Overloads Sub init()
     ''' Adds one grid row and fills it at index i, so rows stay in step only while nothing else adds
     ''' or removes rows.
     ''' </summary>
-    Public Sub AggiungiRiga(CodiceVoce As String, NurmeroRiga As String, Er_Av As String, CodiceRiga As String, DescrizioneErrore As String)
+    Public Sub AggiungiRiga(CodiceVoce As String, NumeroRiga As String, Er_Av As String, CodiceRiga As String, DescrizioneErrore As String)
         Me.fgErroriMultiVoce.Rows.Add()
         i += 1
         Me.fgErroriMultiVoce(i, 0) = CodiceVoce
-        Me.fgErroriMultiVoce(i, 1) = NurmeroRiga
+        Me.fgErroriMultiVoce(i, 1) = NumeroRiga
         Me.fgErroriMultiVoce(i, 2) = Er_Av
         Me.fgErroriMultiVoce(i, 3) = "  " + CodiceRiga
         Me.fgErroriMultiVoce(i, 4) = "  " + DescrizioneErrore
@@ -109,10 +109,10 @@ Public Sub clear()
             Dim dTES As AppEro.Z_SCaTeDataTable = qTES.GetDataCoVoeDescr(SistemaElaborazioneStart.CodE)
 
             Dim j As Integer
-            Dim lingue As Integer = dTES.Rows.Count
+            Dim numeroRighe As Integer = dTES.Rows.Count
             j = 0
             ' Adds one Covo per returned row, keeping any duplicates.
-            For j = 0 To lingue - 1
+            For j = 0 To numeroRighe - 1
                 Checker.vociInUso.Add(CInt(dTES.Rows(j)("Covo")))
             Next
         Catch ex As Exception

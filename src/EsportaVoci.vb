@@ -70,7 +70,7 @@ Public Class EsportaVoci
     ' **************************************************
     ' * click btmSelect
     ' **************************************************
-    Private Sub cmbSelect_Click(sender As Object, e As EventArgs) Handles btmSelect.Click
+    Private Sub btmSelect_Click(sender As Object, e As EventArgs) Handles btmSelect.Click
         ' The toggle state lives in the button caption, so the exact text must match the
         ' designer's "Seleziona tutto". Ticking items by hand does not change the caption.
         If btmSelect.Text = "Seleziona tutto" Then

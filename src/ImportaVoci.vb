@@ -1,12 +1,13 @@
 ''' <summary>
 ''' Shows the entries found in the XML text passed to init as checkable "code - description" rows
 ''' and collects the "Voce" items the user ticks into daImportare. init must be called first: it
-''' stores the text in temp and opens the form modally, so Load and the import button both read it.
+''' stores the text in testoXml and opens the form modally, so Load and the import button both read
+''' it.
 ''' Rows are matched to items only by position, so the "CoVo", "Descrizione" and "Voce" lists must
 ''' come back in the same order and length.
 ''' </summary>
 Public Class ImportaVoci
-    Private temp As String
+    Private testoXml As String
 
     Public daImportare As New ArrayList
 
@@ -18,8 +19,8 @@ Public Class ImportaVoci
         Dim codiciVoce As New ArrayList
         Dim descrizioneVoce As New ArrayList
 
-        codiciVoce = Operation.xmlExtractorDatas(temp, "CoVo")
-        descrizioneVoce = Operation.xmlExtractorDatas(temp, "Descrizione")
+        codiciVoce = Operation.xmlExtractorDatas(testoXml, "CoVo")
+        descrizioneVoce = Operation.xmlExtractorDatas(testoXml, "Descrizione")
 
         For i = 0 To codiciVoce.Count - 1
             Me.lstVoci.Items.Add(codiciVoce.Item(i) & " - " & descrizioneVoce.Item(i))
@@ -30,7 +31,7 @@ Public Class ImportaVoci
 
     Private Sub btmImporta_Click(sender As Object, e As EventArgs) Handles btmImporta.Click
         Dim voci As New ArrayList
-        voci = Operation.xmlExtractorDatas(temp, "Voce")
+        voci = Operation.xmlExtractorDatas(testoXml, "Voce")
 
         For i = 0 To Me.lstVoci.Items.Count - 1
             If Me.lstVoci.GetItemChecked(i) Then
@@ -42,9 +43,9 @@ Public Class ImportaVoci
         Me.Close()
     End Sub
 
-    Public Sub init(temp As String)
+    Public Sub init(testoXml As String)
 
-        Me.temp = temp
+        Me.testoXml = testoXml
 
         Me.ShowDialog()
     End Sub

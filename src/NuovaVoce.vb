@@ -52,12 +52,12 @@ Public Class NuovaVoce
 
 
         For i = 0 To SistemaElaborazioneStart.MaxVoci
-            array_Voci(i) = CType(i, Integer)
+            array_Voci(i) = i
         Next
 
         ' Used codes are overwritten with 0, and slot 0 already holds 0, so 0 is never offered.
         For i = codiciUtilizzati - 1 To 0 Step -1
-            array_Voci(CType(dtbl_Z_SCaTe.Rows(i).Item("Covo"), Integer)) = CType(0, Integer)
+            array_Voci(CType(dtbl_Z_SCaTe.Rows(i).Item("Covo"), Integer)) = 0
         Next
 
 

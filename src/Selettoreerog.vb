@@ -12,13 +12,13 @@ Public Class selettoreErog
     End Property
 
     Private Sub C1Button1_Click(sender As Object, e As EventArgs) Handles C1Button1.Click
-        Dim pp As Integer
+        Dim codESalvato As Integer
         ' The selected code is remembered because refilling the list resets the selection. -1
         ' marks "nothing to restore".
         If IsNumeric(cmbErog.SelectedValue) Then
-            pp = cmbErog.SelectedValue
+            codESalvato = cmbErog.SelectedValue
         Else
-            pp = -1
+            codESalvato = -1
         End If
 
         TooltipErog.RemoveAll()
@@ -36,7 +36,7 @@ Public Class selettoreErog
             TooltipErog.SetToolTip(C1Button1, Tips.CreateToolTip("Passa ad un ordinamento Alfabetico"))
         End If
         ' Only positive codes are restored, so a code of 0 is left unselected.
-        If pp > 0 Then cmbErog.SelectedValue = pp
+        If codESalvato > 0 Then cmbErog.SelectedValue = codESalvato
         RaiseEvent EroganteScelta()
     End Sub
     ''' <summary>
@@ -56,7 +56,7 @@ Public Class selettoreErog
         TooltipErog.SetToolTip(C1Button1, Tips.CreateToolTip("Passa ad un ordinamento Alfabetico"))
     End Sub
 
-    Private Sub cmbcovo_SelectionIndexChanged(sender As Object, e As EventArgs) Handles cmbErog.SelectedIndexChanged
+    Private Sub cmbErog_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbErog.SelectedIndexChanged
         RaiseEvent EroganteScelta()
     End Sub
 End Class

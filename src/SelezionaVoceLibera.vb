@@ -29,29 +29,29 @@ Public Class SelezionaVoceLibera
         datatable = Za.GetDataCodVoci(SistemaElaborazioneStart.CodE)
 
         Dim j As Integer = 0
-        Dim m As Integer = datatable.Rows.Count
-        ' arraypH has one slot for each index from 0 to MaxVoci, each first holding its own
+        Dim codiciUtilizzati As Integer = datatable.Rows.Count
+        ' array_Voci has one slot for each index from 0 to MaxVoci, each first holding its own
         ' number. Used indices are then zeroed, so a nonzero slot marks a free index. Index 0 is
         ' never offered, because its slot already holds 0.
-        Dim arraypH(SistemaElaborazioneStart.MaxVoci) As Object
-        ' Sized for MaxVoci - m entries, which equals the free count when each row's Covo is a
-        ' distinct index from 1 to MaxVoci. Example: MaxVoci 5 with Covo 2 and 4 gives arraypH
-        ' 0,1,0,3,0,5 and arraya 1,3,5.
-        Dim arraya(SistemaElaborazioneStart.MaxVoci - m - 1) As Object
+        Dim array_Voci(SistemaElaborazioneStart.MaxVoci) As Object
+        ' Sized for MaxVoci - codiciUtilizzati entries, which equals the free count when each row's
+        ' Covo is a distinct index from 1 to MaxVoci. Example: MaxVoci 5 with Covo 2 and 4 gives array_Voci
+        ' 0,1,0,3,0,5 and array_Voci_Libere 1,3,5.
+        Dim array_Voci_Libere(SistemaElaborazioneStart.MaxVoci - codiciUtilizzati - 1) As Object
 
         For i As Integer = 0 To SistemaElaborazioneStart.MaxVoci
-            arraypH(i) = i
+            array_Voci(i) = i
         Next
-        For i As Integer = m - 1 To 0 Step -1
-            arraypH(datatable.Rows(i).Item("Covo")) = 0
+        For i As Integer = codiciUtilizzati - 1 To 0 Step -1
+            array_Voci(datatable.Rows(i).Item("Covo")) = 0
         Next
         For i As Integer = 0 To SistemaElaborazioneStart.MaxVoci
-            If arraypH(i) <> 0 Then
-                arraya(j) = arraypH(i)
+            If array_Voci(i) <> 0 Then
+                array_Voci_Libere(j) = array_Voci(i)
                 j = j + 1
             End If
         Next
-        Me.ComboBox1.Items.AddRange(arraya)
+        Me.ComboBox1.Items.AddRange(array_Voci_Libere)
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click

@@ -23,8 +23,7 @@ Public Class frmEliminaVoce
         Dim Query As String = "SELECT * FROM Z_SCaRi WHERE CodErogante = " & CodE & " AND CoVo >=1 AND Covo <=" & MaxVoci & " AND Covo <> " & codVo & " AND CoVo = ANY (SELECT CoVo FROM Z_SCaTe WHERE CodErogante = " & CodE & ") AND ((DePa = 'RV' AND Dein = '" & codVo & "') OR (OpP1 = 'RV' AND OpI1 = '" & codVo & "') OR (OpP2 = 'RV' AND OpI2 = '" & codVo & "') OR (DePa = 'VM' AND Dein = '" & codVo & "') OR (OpP1 = 'VM' AND OpI1 = '" & codVo & "') OR (OpP2 = 'VM' AND OpI2 = '" & codVo & "') OR (DePa = 'VP' AND Dein = '" & codVo & ".0') OR (OpP1 = 'VP' AND OpI1 = '" & codVo & ".0') OR (OpP2 = 'VP' AND OpI2 = '" & codVo & ".0') OR (DePa = 'VP' AND Dein = '" & codVo & ".1') OR (OpP1 = 'VP' AND OpI1 = '" & codVo & ".1') OR (OpP2 = 'VP' AND OpI2 = '" & codVo & ".1') OR (DePa = 'VP' AND Dein = '" & codVo & ".2') OR (OpP1 = 'VP' AND OpI1 = '" & codVo & ".2') OR (OpP2 = 'VP' AND OpI2 = '" & codVo & ".2') OR (DePa = 'VP' AND Dein = '" & codVo & ".3') OR (OpP1 = 'VP' AND OpI1 = '" & codVo & ".3') OR (OpP2 = 'VP' AND OpI2 = '" & codVo & ".3') OR (DePa = 'VP' AND Dein = '" & codVo & ".4') OR (OpP1 = 'VP' AND OpI1 = '" & codVo & ".4') OR (OpP2 = 'VP' AND OpI2 = '" & codVo & ".4') OR (DePa = 'VP' AND Dein = '" & codVo & ".5') OR (OpP1 = 'VP' AND OpI1 = '" & codVo & ".5') OR (OpP2 = 'VP' AND OpI2 = '" & codVo & ".5'))"
         Dim Dati(,) As Object = ExtractionDB(Query)
         ' With zero rows the loop is skipped and only the grid's header row remains.
-        Dim MaxDati As Integer = Dati.GetLength(0)
-        For i As Integer = 0 To MaxDati - 1
+        For i As Integer = 0 To Dati.GetLength(0) - 1
             ' Row 0 is the header (Rows.Count starts at 1), so data row i lands in grid row i + 1.
             fgRiferimenti.Rows.Add()
             ' Looks up the description (Devo) of the referring item by its CoVo, and the first
@@ -68,7 +67,7 @@ Public Class frmEliminaVoce
         Me.Close()
     End Sub
 
-    Private Sub fgRiferimenti_Click(sender As Object, e As EventArgs) Handles fgRiferimenti.DoubleClick
+    Private Sub fgRiferimenti_DoubleClick(sender As Object, e As EventArgs) Handles fgRiferimenti.DoubleClick
         ' MouseRow is the row under the pointer, 0 on the header and negative outside any row, so
         ' both are skipped. Column 0 holds the zero-padded number, so the caller gets, e.g., "007"
         ' instead of "Si" or "No".

@@ -34,8 +34,7 @@ Public Class selettoreCovDev
     End Property
 
     Public Function Count() As Integer
-        Dim n = cmbcovo.Items.Count
-        Return n
+        Return cmbcovo.Items.Count
     End Function
 
     Private Sub C1Button1_Click(sender As Object, e As EventArgs) Handles C1Button1.Click

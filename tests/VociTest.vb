@@ -1,5 +1,5 @@
 ''' <summary>
-''' Nuova voce, eliminazione e duplicazione (lavori 5, 6 e 7) come le fa l'utente dal nastro di
+''' Nuova voce, eliminazione e duplicazione come le fa l'utente dal nastro di
 ''' Gestione Formule, con i dialoghi NuovaVoce, frmEliminaVoce e SelezionaVoceLibera. Crea e
 ''' cancella soltanto voci tra 150 e 299 dell'erogante 001.
 ''' </summary>
@@ -210,7 +210,7 @@ Public Class VociTest
                                                          Dim cella = griglia.GetCellDisplayRectangle(0, -1, False)
                                                          Dim punto = griglia.PointToScreen(New Point(cella.X + 5, cella.Y + cella.Height \ 2))
                                                          Process.Start("xdotool", String.Format("mousemove --sync {0} {1}", punto.X, punto.Y)).WaitForExit()
-                                                         d.GetType().GetMethod("fgRiferimenti_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, {griglia, EventArgs.Empty})
+                                                         d.GetType().GetMethod("fgRiferimenti_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, {griglia, EventArgs.Empty})
                                                          aperto = d.Visible
                                                          If aperto Then d.btmNo.PerformClick()
                                                      End Sub)
