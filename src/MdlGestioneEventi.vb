@@ -9,7 +9,7 @@ Module MdlGestioneEventi
     ''' the function then returns with no value.
     ''' </summary>
     Function RegistraEvento(ByVal operazione As Long, Optional Erogante As Long = -1, Optional Percipiente As Long = -1, Optional stringa As String = "", Optional Dettaglio As String = "", Optional ByVal errore As Boolean = False, Optional ByVal cn As SqlClient.SqlConnection = Nothing)
-        Dim condizione As String
+        Dim comandoSQL As String
         Dim stringaEseguita As String
         Dim cmd As SqlClient.SqlCommand
 
@@ -18,28 +18,28 @@ Module MdlGestioneEventi
         cmd = cn.CreateCommand
         On Error GoTo Err_RegistraEvento
 
-        Dim errore_str As String
-        Dim errStringa As String
+        Dim strErogante As String
+        Dim strPercipiente As String
 
         stringaEseguita = ""
         ' The employer number is padded to three digits, so 7 becomes "007". It stays empty when
         ' the default -1 is passed.
         If Erogante <> -1 Then
-            errore_str = Format(Erogante, "000")
+            strErogante = Format(Erogante, "000")
         Else
-            errore_str = ""
+            strErogante = ""
         End If
         ' The employee number is padded to five digits, so 42 becomes "00042".
         If Percipiente <> -1 Then
-            errStringa = Format(Percipiente, "00000")
+            strPercipiente = Format(Percipiente, "00000")
         Else
-            errStringa = ""
+            strPercipiente = ""
         End If
 
 
-        condizione = "EXEC IN_RegistroEventi "
-        condizione &= GlobU.IDUtente & ", "
-        condizione &= operazione & ", "
+        comandoSQL = "EXEC IN_RegistroEventi "
+        comandoSQL &= GlobU.IDUtente & ", "
+        comandoSQL &= operazione & ", "
 
         ' The operation chooses the description format. VB runs only the first Case that matches.
         ' Reg_ArchiviaTabPer shares value 34 with Reg_ModOpzioniU, so it falls into the
@@ -49,42 +49,42 @@ Module MdlGestioneEventi
                 ' Only the first 200 characters of stringa go into the description, with their
                 ' apostrophes doubled after the cut and a trailing space added. The whole of
                 ' stringa then replaces the caller's Dettaglio.
-                condizione &= "'" + MyInstr(Left(stringa, 200), "'") & " " & "'"
+                comandoSQL &= "'" + RaddoppiaCarattere(Left(stringa, 200), "'") & " " & "'"
                 Dettaglio = stringa
             Case E_Eventi.Reg_Avvio, E_Eventi.Reg_Chiudi, E_Eventi.Reg_DuplicaArchivi, E_Eventi.Reg_Elaborazione, E_Eventi.Reg_ModCollocamento, E_Eventi.Reg_InsSelettivo, E_Eventi.Reg_Inizializza, E_Eventi.Reg_StampaLU, E_Eventi.Reg_ArchiviaLU, E_Eventi.Reg_ForzaDuplicheAuto, E_Eventi.Reg_CreaProduzione, E_Eventi.Reg_ArchiviaModifiche, E_Eventi.Reg_RipristinoArchivi, E_Eventi.Reg_BackupDBSQL, E_Eventi.Reg_AzzeraDatiAP, E_Eventi.Reg_Forza_ST_Uff, E_Eventi.Reg_ForzaStoricoMens, E_Eventi.Reg_ForzaAzzAP, E_Eventi.Reg_AggiornaDB, E_Eventi.Reg_ModOpzioniU
-                condizione &= "''"
+                comandoSQL &= "''"
             Case E_Eventi.Reg_ModOpzioni, E_Eventi.Reg_CreaErogante, E_Eventi.Reg_ModErogante, E_Eventi.Reg_CancErogante, E_Eventi.Reg_ModTabella, E_Eventi.Reg_CreaPercipiente, E_Eventi.Reg_CreaSC, E_Eventi.Reg_EliminaSC
-                condizione &= "'Erogante: " & errore_str & "'"
+                comandoSQL &= "'Erogante: " & strErogante & "'"
             Case E_Eventi.Reg_ModPercipiente, E_Eventi.Reg_CancPercipiente, E_Eventi.Reg_ModificaSC
-                condizione &= "'Erogante: " & errore_str & " - Percipiente: " & errStringa & "'"
+                comandoSQL &= "'Erogante: " & strErogante & " - Percipiente: " & strPercipiente & "'"
             Case E_Eventi.Reg_DupErogante, E_Eventi.Reg_STLibMatricola, E_Eventi.Reg_EliminaF24, E_Eventi.Reg_CreaF24, E_Eventi.Reg_InsPersonalizzato, E_Eventi.Reg_ArchiviaTabPer, E_Eventi.Reg_SbloccaChiusura, E_Eventi.Reg_ImportaPresenze, E_Eventi.Reg_CUElimina
                 ' With Erogante 7 and Percipiente 42 this gives 'Erogante: 007 - Percipiente:
                 ' 00042 ' followed by stringa with its apostrophes doubled.
-                condizione &= "'Erogante: " & errore_str & " - Percipiente: " & errStringa & " " & MyInstr(stringa, "'") & "'"
+                comandoSQL &= "'Erogante: " & strErogante & " - Percipiente: " & strPercipiente & " " & RaddoppiaCarattere(stringa, "'") & "'"
             Case E_Eventi.Reg_ModLibMatricola, E_Eventi.Reg_SalvaF24
-                condizione &= "'" & MyInstr(stringa, "'") & " - Erogante: " & errore_str & "'"
+                comandoSQL &= "'" & RaddoppiaCarattere(stringa, "'") & " - Erogante: " & strErogante & "'"
             Case E_Eventi.Reg_ModUtente, E_Eventi.Reg_CreaUtente, E_Eventi.Reg_CancUtente, E_Eventi.Reg_Storicizza, E_Eventi.Reg_ModUNIEMENS, E_Eventi.Reg_ModificaAliquota, E_Eventi.Reg_EliminaCertificazioni, E_Eventi.Reg_SostituisciSC, E_Eventi.Reg_CopiaArchivi, E_Eventi.Reg_DuplicaArchiviPerc, E_Eventi.Reg_EliminaRisultati, E_Eventi.Reg_SbloccoLU, E_Eventi.Reg_CambioDBLavoro
-                condizione &= "'" & MyInstr(stringa, "'") & "'"
+                comandoSQL &= "'" & RaddoppiaCarattere(stringa, "'") & "'"
             Case E_Eventi.Reg_ModificaPresenze, E_Eventi.Reg_ModificaPresenzeENPALS, E_Eventi.Reg_GenerazioneFileZip, E_Eventi.Reg_CancellaIndirizziCessati, E_Eventi.Reg_ImportaDati770, E_Eventi.Reg_CUModCodDip
-                condizione &= "'Erogante: " & errore_str & " " & MyInstr(stringa, "'") & "'"
+                comandoSQL &= "'Erogante: " & strErogante & " " & RaddoppiaCarattere(stringa, "'") & "'"
 
         End Select
 
-        ' Dettaglio is always passed through MyInstr, so its apostrophes stay inside the SQL
+        ' Dettaglio is always passed through RaddoppiaCarattere, so its apostrophes stay inside the SQL
         ' string literal. CInt(True) is -1 in VB, so the flag is sent as -1 or 0.
-        condizione &= ", " & 100 & ", '" & MyInstr(Dettaglio, "'") & "', " & CInt(errore)
+        comandoSQL &= ", " & 100 & ", '" & RaddoppiaCarattere(Dettaglio, "'") & "', " & CInt(errore)
         ' Each known working-database name maps to 0, 1 or 2. Any other name adds no final
         ' argument.
         Select Case GlobU.DBLav
-            Case "APWCORRENTE"
-                condizione &= ", 0"
-            Case "APWTMP"
-                condizione &= ", 1"
-            Case "APWCUD"
-                condizione &= ", 2"
+            Case DBCorrente
+                comandoSQL &= ", 0"
+            Case DBTemporaneo
+                comandoSQL &= ", 1"
+            Case DBCUD
+                comandoSQL &= ", 2"
         End Select
 
-        EseguiSQLNew(condizione, cmd, True)
+        EseguiSQLNew(comandoSQL, cmd, True)
 
 
 Exit_RegistraEvento:
@@ -104,7 +104,7 @@ Err_RegistraEvento:
     ''' SQL string literal. An empty s returns an empty string. The scan runs from the right end, so
     ''' every inserted character lies beyond the part still being searched and is never found again.
     ''' </summary>
-    Function MyInstr(ByVal s As String, Optional ByVal Carattere As String = "'") As String
+    Function RaddoppiaCarattere(ByVal s As String, Optional ByVal Carattere As String = "'") As String
         Dim posizione As String
         Dim risultato As String
 

@@ -23,7 +23,7 @@ Module Operation
             GlobGen = New SqlClient.SqlConnection(GlobConnStringGen)
             GlobGen.Open()
             If GlobU.IDUtente = 0 Then
-                GlobU.DBLav = "APWCORRENTE"
+                GlobU.DBLav = DBCorrente
             Else
                 Request = "SELECT ISNULL(DBLavoro, 'APWCORRENTE') FROM A_Utenti WHERE IDUtente = " & GlobU.IDUtente
                 EseguiSQLRS(Request, rs, GlobGen)
@@ -75,11 +75,11 @@ Module Operation
             End If
 
             Select Case GlobU.DBLav
-                Case "APWCORRENTE"
+                Case DBCorrente
                     If (iValore And -1) Then MaxVoci = 9999
-                Case "APWTMP"
+                Case DBTemporaneo
                     If (iValore And -1) Then MaxVoci = 9999
-                Case "APWCUD"
+                Case DBCUD
                     If (iValore And -1) Then MaxVoci = 9999
             End Select
 
@@ -90,16 +90,16 @@ Module Operation
     Public Function ExtractionDB(ByVal stSQL_CODE As String) As Object(,) 'in the database
 
         Dim sSQL As String = stSQL_CODE
-        Dim myWhile As Integer
+        Dim nRows As Integer
         ConnectionOpenDB()
         Try
             Dim cmd As SqlCommand = New SqlCommand(sSQL, GlobEro)
             Dim dr As SqlDataReader = cmd.ExecuteReader(CommandBehavior.Default)
-            Dim nCols As Integer = CInt(dr.FieldCount) - 1
+            Dim nCols As Integer = dr.FieldCount - 1
             While dr.Read
-                myWhile += 1
+                nRows += 1
             End While
-            Dim arrSQL(0 To myWhile - 1, 0 To nCols) As Object
+            Dim arrSQL(0 To nRows - 1, 0 To nCols) As Object
             dr.Close()
 
             Dim cmdRead As SqlDataReader = cmd.ExecuteReader(CommandBehavior.Default)
@@ -155,7 +155,6 @@ Module Operation
 
     Public Function GetSQLcn(ByVal ApriChiudi As Boolean, Optional cn1 As SqlConnection = Nothing) As SqlConnection
 
-        Dim LogErrors As Boolean = True
         Dim cn As New SqlClient.SqlConnection(GlobConnString)
         Select Case ApriChiudi
             Case False
@@ -163,7 +162,7 @@ Module Operation
                     cn1.Close()
                 End If
                 cn1 = Nothing
-            Case LogErrors
+            Case True
                 Try
                     GlobConnString = "Data Source=" & GlobU.svr & ";"
                     GlobConnString = GlobConnString & "Initial Catalog=" & GlobU.DBLav & ";"

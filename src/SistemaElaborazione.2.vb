@@ -134,20 +134,20 @@ Partial Public Class SistemaElaborazione
             Me.rbnlblUtente.Text &= SistemaElaborazioneStart.GlobU.name
         End If
         Select Case SistemaElaborazioneStart.GlobU.DBLav
-            Case "APWCORRENTE"
+            Case DBCorrente
                 Me.rbnlblArchivio.Text = "ARCHIVIO CORRENTE"
                 Me.rbnlblArchivio.SmallImage = My.Resources.green
-            Case "APWTMP"
+            Case DBTemporaneo
                 Me.rbnlblArchivio.Text = "ARCHIVIO TEMPORANEO"
                 Me.rbnlblArchivio.SmallImage = My.Resources.red
-            Case "APWCUD"
+            Case DBCUD
                 Me.rbnlblArchivio.Text = "ARCHIVIO CUD/770"
                 Me.rbnlblArchivio.SmallImage = My.Resources.yellow
         End Select
 
         Dim tE As New AppEroTableAdapters.G_AnaErogTableAdapter
         tE.Connection.ConnectionString = sc_SisCalc.GlobConnString
-        Dim dE As New AppEro.G_AnaErogDataTable
+        Dim dE As AppEro.G_AnaErogDataTable
         dE = tE.GetDescrizione(SistemaElaborazioneStart.CodE)
         SistemaElaborazioneStart.DescE = Nz(dE.Rows(0).Item("debr"), "")
         txtEroganteMain.Text = "Erogante : " & Format(SistemaElaborazioneStart.CodE, "000") & " - " & SistemaElaborazioneStart.DescE

@@ -265,14 +265,14 @@ Partial Public Class SistemaElaborazione
                 ElseIf Not children(i).ToString().IndexOf("ConfrontoVoci") = -1 Then
                     ch_ConfrontoVoci = i + 1
                 ElseIf Not children(i).ToString().IndexOf("VisualizzaReport") = -1 Then
-                    Dim providerMdiBase As VisualizzaReport
+                    Dim rpt As VisualizzaReport
                     ' The implicit cast from Form relies on Option Strict being off. Report
                     ' windows are then told apart by Name, and a report with any other Name is not
                     ' recorded.
-                    providerMdiBase = children(i)
-                    If providerMdiBase.Name = "Visualizza Report - Elenco testate voci di calcolo" Then
+                    rpt = children(i)
+                    If rpt.Name = "Visualizza Report - Elenco testate voci di calcolo" Then
                         ch_VisualReportElencoVoci = i + 1
-                    ElseIf providerMdiBase.Name = "Visualizza Report - Dettaglio voci di calcolo" Then
+                    ElseIf rpt.Name = "Visualizza Report - Dettaglio voci di calcolo" Then
                         ch_VisualReportDettagliataAnalitica = i + 1
                     End If
 
@@ -449,16 +449,16 @@ Partial Public Class SistemaElaborazione
 
                     hidePanel()
                 ElseIf Not activeForm.ToString().IndexOf("VisualizzaReport") = -1 Then
-                    Dim providerMdiBase As VisualizzaReport
-                    providerMdiBase = activeForm
+                    Dim rpt As VisualizzaReport
+                    rpt = activeForm
                     ' The keys compared here are the first constructor argument used in
                     ' CallElencoTestate and CallDettaglioVoci. A report with any other key leaves
                     ' the ET and DV groups and the selected tab as they were.
-                    If providerMdiBase.GetNomeReport = "rptSCTestate" Then
+                    If rpt.GetNomeReport = "rptSCTestate" Then
                         rbnGruppoET.Visible = True
                         rbnGruppoDV.Visible = False
                         Me.C1Ribbon1.SelectedTabIndex = 5
-                    ElseIf providerMdiBase.GetNomeReport = "rptSCDettaglioVoci" Then
+                    ElseIf rpt.GetNomeReport = "rptSCDettaglioVoci" Then
                         rbnGruppoET.Visible = False
                         rbnGruppoDV.Visible = True
                         Me.C1Ribbon1.SelectedTabIndex = 6
@@ -571,8 +571,7 @@ Partial Public Class SistemaElaborazione
             Me.txtNuovaVoce.Text = dlgNuovaVoce.Nuova_Voce & " - " & dlgNuovaVoce.Nuova_Descr
             formGF.pulisciTestata()
             formGF.fctbCodice.Clear()
-            ' Covo and the editor's GFCovo both take the new item number. The assignment converts
-            ' Nuova_Voce to Int32 implicitly, with Option Strict off.
+            ' Covo and the editor's GFCovo both take the new item number.
             Covo = dlgNuovaVoce.Nuova_Voce
             formGF.GFCovo = Covo
             formGF.txtDescrizione.Text = dlgNuovaVoce.Nuova_Descr
@@ -690,7 +689,7 @@ Partial Public Class SistemaElaborazione
             formGF.p_textReady = False
             formGF.p_textLoaded = False
 
-            Dim fileReader As String
+            Dim contenutoFile As String
 
             Dim dlgCaricafile As New OpenFileDialog
 
@@ -707,10 +706,10 @@ Partial Public Class SistemaElaborazione
                     strm = dlgCaricafile.OpenFile()
                     If (strm IsNot Nothing) Then
 
-                        fileReader = My.Computer.FileSystem.ReadAllText(dlgCaricafile.FileName)
+                        contenutoFile = My.Computer.FileSystem.ReadAllText(dlgCaricafile.FileName)
                         ' A file shorter than six characters makes Substring throw, which the
                         ' inner Catch reports as a read error.
-                        temp = fileReader.Substring(0, 6)
+                        temp = contenutoFile.Substring(0, 6)
                         If temp = "<Voce>" Then
 
                             ' The header and code editor are cleared before importaDaFile fills
@@ -718,7 +717,7 @@ Partial Public Class SistemaElaborazione
                             formGF.pulisciTestata()
                             formGF.fctbCodice.Clear()
 
-                            formGF.importaDaFile(fileReader)
+                            formGF.importaDaFile(contenutoFile)
                         Else
                             MsgBox("Il File non contiene una Voce compatibile", MsgBoxStyle.Exclamation)
                         End If

@@ -30,7 +30,7 @@ Partial Public Class SistemaElaborazione
                         Dim codErogante As Integer
                         Dim codiceVoce As String
                         Dim descrizione As String
-                        Dim salvaOK As Boolean = False
+                        Dim salvaTutte As Boolean = False
                         ' Both flags persist across the whole loop. After "save all" every later
                         ' entry is saved without asking. After "stop" the remaining entries are
                         ' still iterated but ignored.
@@ -95,7 +95,7 @@ Partial Public Class SistemaElaborazione
                                     ' SalvaVociImportate asks once per entry: "n" leaves it
                                     ' unsaved, "s" saves it, "t" saves it and every following
                                     ' entry without asking again, and "z" stops the import.
-                                    If salvaOK = False Then
+                                    If salvaTutte = False Then
                                         Dim salvi As New SalvaVociImportate
                                         salvi.init(codiceVoce & " - " & descrizione)
                                         Select Case salvi.scelta
@@ -105,7 +105,7 @@ Partial Public Class SistemaElaborazione
                                                 GF.Salva_Click(sender, e)
                                             Case "t"
                                                 GF.Salva_Click(sender, e)
-                                                salvaOK = True
+                                                salvaTutte = True
                                             Case "z"
                                                 fermaImportazione = True
                                         End Select
@@ -171,7 +171,7 @@ Partial Public Class SistemaElaborazione
 
                     ' Covo still holds the deleted code here, so the logged event names the voce
                     ' that was removed.
-                    RegistraEvento(41, CodE, -1, "Voce: " & Covo,
+                    RegistraEvento(E_Eventi.Reg_EliminaSC, CodE, -1, "Voce: " & Covo,
                                    "Eliminata voce", False, Nothing)
                 Case "No"
 
@@ -276,15 +276,15 @@ Partial Public Class SistemaElaborazione
     End Sub
 
     Private Sub rbnETchiudi_Click(sender As Object, e As EventArgs) Handles rbnETchiudi.Click
-        Dim RP As VisualizzaReport = ActiveMdiChild
+        Dim rpt As VisualizzaReport = ActiveMdiChild
 
-        RP.chiudi()
+        rpt.chiudi()
     End Sub
 
     Private Sub rbnDVchiudi_Click(sender As Object, e As EventArgs) Handles rbnDVchiudi.Click
-        Dim RP As VisualizzaReport = ActiveMdiChild
+        Dim rpt As VisualizzaReport = ActiveMdiChild
 
-        RP.chiudi()
+        rpt.chiudi()
     End Sub
 
     ''' <summary>
@@ -306,7 +306,7 @@ Partial Public Class SistemaElaborazione
 
         ' Runs with the same model number 53 that Addnew and the second report query use, before
         ' any new rows are written.
-        tmpStampa.Delete(53)
+        tmpStampa.Delete(ModelloDVgalrira)
 
         Covo = SelettoreCovDev1.Covo
         For i = 0 To tmpPar.Length - 1
@@ -322,7 +322,7 @@ Partial Public Class SistemaElaborazione
             Param(0) = Param(0).Replace(vbLf, "")
             Param(1) = Param(1).Replace(vbLf, "")
 
-            tmpStampa.Addnew(CodE, 0, 53, 0, 0)
+            tmpStampa.Addnew(CodE, 0, ModelloDVgalrira, 0, 0)
 
             ' n01 holds the 1-based editor line number used by the query's Order by, and n02 holds
             ' the voce code the query filters on.
@@ -339,7 +339,7 @@ Partial Public Class SistemaElaborazione
         ' The line query keeps only model-53 rows of the current user for this voce, sorted by
         ' n01, so the printout follows editor order.
         mySQL(1) = "SELECT * FROM APWGEN..W_TmpStampa WHERE " _
-            & "Modello = " & 53 & " AND IDUtente = " & GlobU.IDUtente _
+            & "Modello = " & ModelloDVgalrira & " AND IDUtente = " & GlobU.IDUtente _
             & " AND n02 = " & SelettoreCovDev1.Covo _
             & " Order by n01"
 
@@ -532,7 +532,7 @@ Partial Public Class SistemaElaborazione
     ''' Runs on ValueChanged. The track bar value becomes the editor zoom only when a child is open
     ''' and its ToString contains GestioneFormule.
     ''' </summary>
-    Private Sub rbnGFdimensioniCodice_Click(sender As Object, e As EventArgs) Handles rbnGFdimensioniCodice.ValueChanged
+    Private Sub rbnGFdimensioniCodice_ValueChanged(sender As Object, e As EventArgs) Handles rbnGFdimensioniCodice.ValueChanged
         Dim GF As GestioneFormule = ActiveMdiChild
 
         If Not IsNothing(GF) Then
@@ -606,38 +606,39 @@ Partial Public Class SistemaElaborazione
     End Sub
 
     ''' <summary>
-    ''' Checks every voce of CodE. z_r lists the voci, z_t loads each voce's rows, ConvertR turns
-    ''' each row into formula text, and check validates it. Each failing line is added to the form
-    ''' with the entries of Error_Warning and descrizioneErrori at index contaErrori, the first error
-    ''' that check recorded for that line (check also records warnings, for lines that pass too).
+    ''' Checks every voce of CodE. taTestate lists the voci, taRighe loads each voce's rows,
+    ''' ConvertR turns each row into formula text, and check validates it. Each failing line is
+    ''' added to the form with the entries of Error_Warning and descrizioneErrori at index
+    ''' indiceErrore, the first error that check recorded for that line (check also records
+    ''' warnings, for lines that pass too).
     ''' </summary>
     Private Sub caricaElencoErrori(f As ElencoErrori)
-        Dim z_t As New Galrira.AppEroTableAdapters.Z_SCaRiTableAdapter
-        Dim z_r As New Galrira.AppEroTableAdapters.Z_SCaTeTableAdapter
+        Dim taRighe As New Galrira.AppEroTableAdapters.Z_SCaRiTableAdapter
+        Dim taTestate As New Galrira.AppEroTableAdapters.Z_SCaTeTableAdapter
         Dim voceDt As AppEro.Z_SCaRiDataTable
-        Dim codicelVoce As AppEro.Z_SCaTeDataTable
+        Dim elencoVoci As AppEro.Z_SCaTeDataTable
         Dim formula As String
 
-        Dim contaErrori As Integer = 0
+        Dim indiceErrore As Integer = 0
 
-        z_t.Connection = GlobEro
-        z_r.Connection = GlobEro
+        taRighe.Connection = GlobEro
+        taTestate.Connection = GlobEro
 
-        codicelVoce = z_r.ListaVoci(CodE)
+        elencoVoci = taTestate.ListaVoci(CodE)
 
-        For i = 0 To codicelVoce.Rows.Count - 1
-            voceDt = z_t.GetDataBy11(CodE, codicelVoce.Rows(i).Item("CoVo"))
+        For i = 0 To elencoVoci.Rows.Count - 1
+            voceDt = taRighe.GetDataBy11(CodE, elencoVoci.Rows(i).Item("CoVo"))
             ' numeroRiga receives the current voce's row count before its lines are checked.
             numeroRiga = voceDt.Rows.Count
 
             For ii = 0 To voceDt.Rows.Count - 1
                 formula = ConvertR(voceDt.Rows(ii))
 
-                contaErrori = Error_Warning.Count
+                indiceErrore = Error_Warning.Count
                 If check(voceDt.Rows(ii).Item("Nuri"), formula, Covo) = False Then
-                    contaErrori = Error_Warning.IndexOf("E", contaErrori)
+                    indiceErrore = Error_Warning.IndexOf("E", indiceErrore)
                     f.AggiungiRiga(voceDt.Rows(ii).Item("Covo"), voceDt.Rows(ii).Item("Nuri"),
-                                   Error_Warning(contaErrori), formula, descrizioneErrori(contaErrori))
+                                   Error_Warning(indiceErrore), formula, descrizioneErrori(indiceErrore))
                 End If
             Next
         Next

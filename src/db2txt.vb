@@ -62,18 +62,18 @@ Module db2txt
         Dim opinter1 As String = datarow.Item(7)
         Dim Oper2 As String = datarow.Item(8)
         Dim Ind2 As String = datarow.Item(9)
-        Dim oper3 As String = datarow.Item(10)
-        Dim Ind3 As String = datarow.Item(11)
+        Dim istrSalto As String = datarow.Item(10)
+        Dim commento As String = datarow.Item(11)
 
         ' The alternation is unanchored, so IsMatch succeeds when the operator contains #, <, > or
         ' = anywhere; "<>", ">=" and "=" therefore all take the comparison branch.
-        Dim comm As String = "#|<|>|=<|=>|="
+        Dim patternConfronto As String = "#|<|>|=<|=>|="
 
         Try
             ' The comment column is not tested, so a row holding only a comment skips every branch
             ' and yields just " 'comment"; with no comment either, stringa stays Nothing and that
             ' is returned.
-            If (DEST = "" And IndDEST = "" And Oper1 = "" And Ind1 = "" And Oper2 = "" And Ind2 = "" And opinter1 = "" And oper3 = "") Then
+            If (DEST = "" And IndDEST = "" And Oper1 = "" And Ind1 = "" And Oper2 = "" And Ind2 = "" And opinter1 = "" And istrSalto = "") Then
 
             Else
                 ' An "AZ" destination means reset: Oper1 "PA" with Ind1 "3" gives Azzera(PA(3)),
@@ -97,7 +97,7 @@ Module db2txt
                     Else 'caso con =*= o >*< o uguale per tutti gli operatori diversi da uguale
                         ' Empty operators were already handled above, so only non-empty operators
                         ' reach the pattern test.
-                        If (Not Regex.IsMatch(opinter1, comm)) Then
+                        If (Not Regex.IsMatch(opinter1, patternConfronto)) Then
                             If (DEST = "") Then 'solo calcolo senza assegnamento
                                 ' With no destination the row is a standalone call such as
                                 ' ImpostaMese(PA(1)), with no assignment written.
@@ -123,11 +123,11 @@ Module db2txt
                 End If
                 ' The jump goes after every shape, resets included, so a comparison line ends as
                 ' in IF PA(2) > 0 GOTO 40.
-                stringa = stringa & salto(row, oper3)
+                stringa = stringa & salto(row, istrSalto)
             End If
 
             ' The leading apostrophe makes the stored text a trailing comment in the script.
-            If (Ind3 <> "") Then stringa = stringa & " '" & Ind3
+            If (commento <> "") Then stringa = stringa & " '" & commento
 
             Return stringa
         Catch ex As Exception
@@ -196,8 +196,8 @@ Module db2txt
         matrice(0, 7) = array(4)  'op inter1
         matrice(0, 8) = array(5) 'operando2
         matrice(0, 9) = array(6)  'comando2
-        matrice(0, 10) = array(7)  ' oper inter2
-        matrice(0, 11) = array(8)  'operando3
+        matrice(0, 10) = array(7)  'salto
+        matrice(0, 11) = array(8)  'commento
         Return ConvertR(matrice, 0)
     End Function
 
@@ -221,12 +221,12 @@ Module db2txt
         Dim opinter1 As String = matrice(i, 7)
         Dim Oper2 As String = matrice(i, 8)
         Dim Ind2 As String = matrice(i, 9)
-        Dim oper3 As String = matrice(i, 10)
-        Dim Ind3 As String = matrice(i, 11)
-        Dim comm As String = "#|<|>|=<|=>|="
+        Dim istrSalto As String = matrice(i, 10)
+        Dim commento As String = matrice(i, 11)
+        Dim patternConfronto As String = "#|<|>|=<|=>|="
 
         Try
-            If (DEST = "" And IndDEST = "" And Oper1 = "" And Ind1 = "" And Oper2 = "" And Ind2 = "" And opinter1 = "" And oper3 = "") Then
+            If (DEST = "" And IndDEST = "" And Oper1 = "" And Ind1 = "" And Oper2 = "" And Ind2 = "" And opinter1 = "" And istrSalto = "") Then
 
             ElseIf DEST = "AZ" Then
                 stringa = "Azzera(" & Oper1
@@ -242,7 +242,7 @@ Module db2txt
                     stringa = AssegnamentoS(row, DEST, IndDEST, Oper1, Ind1)
 
                 Else 'caso con =*= o >*< o uguale per tutti gli operatori diversi da uguale
-                    If (Not Regex.IsMatch(opinter1, comm)) Then
+                    If (Not Regex.IsMatch(opinter1, patternConfronto)) Then
                         If (DEST = "") Then 'solo calcolo senza assegnamento
                             stringa = Funzione(row, Oper1, Ind1, opinter1, Oper2, Ind2)
                         Else 'caso standard con assegnamento calcolo
@@ -261,9 +261,9 @@ Module db2txt
                 End If
 
             End If
-            stringa = stringa & salto(row, oper3)
+            stringa = stringa & salto(row, istrSalto)
 
-            If (Ind3 <> "") Then stringa = stringa & " '" & Ind3
+            If (commento <> "") Then stringa = stringa & " '" & commento
 
             Return stringa
         Catch ex As Exception
