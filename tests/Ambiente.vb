@@ -35,7 +35,7 @@ Module Ambiente
                 Threading.Thread.Sleep(100)
             End Try
         Next
-        ' Enlist=false: SqlClient di Mono chiude male le TransactionScope (../shared/notes/host.md).
+        ' Enlist=false: SqlClient di Mono chiude male le TransactionScope (vedi README).
         Server = "127.0.0.1," & porta & ";Enlist=false"
         SaveSetting("ALAPAGPLUS", "Settings", "Server", Server)
         SistemaElaborazioneStart.GlobU.IDUtente = 1
@@ -131,11 +131,11 @@ Module Ambiente
         AddHandler timer.Tick, Sub()
                                    For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
                                        ' Sotto Mono la MsgBox è un Form che tiene il suo testo in msgbox_text.
-                                       Dim testo = m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                       If testo Is Nothing Then
+                                       Dim campoTesto = m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       If campoTesto Is Nothing Then
                                            titoli.Add(m.Text)
                                        Else
-                                           titoli.Add(testo.GetValue(m))
+                                           titoli.Add(campoTesto.GetValue(m))
                                            If chiudi Then m.Close()
                                        End If
                                    Next

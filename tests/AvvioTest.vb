@@ -12,9 +12,9 @@ Public Class AvvioTest
     End Function
 
     Private Function Cerca(nome As String) As String
-        Dim x = Process.Start(New ProcessStartInfo("timeout", "30 xdotool search --sync --name """ & nome & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim finestra = x.StandardOutput.ReadLine()
-        x.WaitForExit()
+        Dim ricerca = Process.Start(New ProcessStartInfo("timeout", "30 xdotool search --sync --name """ & nome & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim finestra = ricerca.StandardOutput.ReadLine()
+        ricerca.WaitForExit()
         Return finestra
     End Function
 

@@ -20,17 +20,17 @@ Public Class CheckerTest
     End Sub
 
     ''' <summary>
-    ''' Controlla la riga come posizione 4 e confronta l'esito con l'unica voce registrata, che deve
-    ''' finire con fine; fine vuoto vuol dire nessuna voce.
+    ''' Controlla la riga come posizione 4 e confronta l'esito con l'unica segnalazione registrata, che deve
+    ''' finire con fine; fine vuoto vuol dire nessuna segnalazione.
     ''' </summary>
-    Private Sub Verifica(riga As String, covo As Integer, esito As Boolean, voce As String, fine As String)
+    Private Sub Verifica(riga As String, covo As Integer, esito As Boolean, tipoErrore As String, fine As String)
         Dim risultato As Boolean
         Assert.Empty(MessaggiDurante(Sub() risultato = Checker.check(4, riga, covo), chiudi:=True))
         Assert.Equal(esito, risultato)
         If fine = "" Then
             Assert.Empty(descrizioneErrori)
         Else
-            Assert.Equal(voce, Assert.Single(Error_Warning))
+            Assert.Equal(tipoErrore, Assert.Single(Error_Warning))
             Assert.Equal(4, CInt(Assert.Single(posizioneErrori)))
             Assert.EndsWith(fine, CStr(Assert.Single(descrizioneErrori)))
         End If

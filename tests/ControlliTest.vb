@@ -1,7 +1,7 @@
 Imports FastColoredTextBoxNS
 
 ''' <summary>
-''' I controlli sul codice (lavori 11, 12 e 13): trova e sostituisci e lo zoom dell'editor, l'elenco
+''' I controlli sul codice: trova e sostituisci e lo zoom dell'editor, l'elenco
 ''' degli errori di tutte le voci, il confronto di due voci. Tutto parte dai pulsanti del nastro.
 ''' </summary>
 Public Class ControlliTest

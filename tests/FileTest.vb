@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.IO
 
 ''' <summary>
-''' Esportazione, importazione e codice su file di testo (lavori 8, 9 e 10) dal nastro di Gestione
+''' Esportazione, importazione e codice su file di testo dal nastro di Gestione
 ''' Formule. I nomi dei file si scrivono nei dialoghi del programma come fa l'utente (ScegliFile);
 ''' legge le voci 1 e 2 dell'erogante 001 e scrive soltanto le voci 300-399.
 ''' </summary>
@@ -27,7 +27,7 @@ Public Class FileTest
         Return String.Join(";", valori)
     End Function
 
-    Private Function Leggi(sql As String, covo As Integer) As Object
+    Private Function Esegui(sql As String, covo As Integer) As Object
         Using cn As New SqlConnection(GlobConnString), cmd As New SqlCommand(sql, cn)
             cn.Open()
             cmd.Parameters.AddWithValue("@covo", covo)
@@ -36,7 +36,7 @@ Public Class FileTest
     End Function
 
     Private Function Testata(covo As Integer) As String
-        Return Leggi("SELECT Devo FROM Z_SCaTe WHERE CodErogante = 1 AND CoVo = @covo", covo)
+        Return Esegui("SELECT Devo FROM Z_SCaTe WHERE CodErogante = 1 AND CoVo = @covo", covo)
     End Function
 
     ''' <summary>
@@ -141,8 +141,8 @@ Public Class FileTest
                             End Sub, chiudi:=True)
             ' Le voci importate non restano per gli altri test, che cercano nelle voci d'esempio.
             For Each covo In {301, 302, 303}
-                Leggi("DELETE FROM Z_SCaRi WHERE CodErogante = 1 AND CoVo = @covo", covo)
-                Leggi("DELETE FROM Z_SCaTe WHERE CodErogante = 1 AND CoVo = @covo", covo)
+                Esegui("DELETE FROM Z_SCaRi WHERE CodErogante = 1 AND CoVo = @covo", covo)
+                Esegui("DELETE FROM Z_SCaTe WHERE CodErogante = 1 AND CoVo = @covo", covo)
             Next
         End Try
     End Sub

@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 Imports FastColoredTextBoxNS
 
 ''' <summary>
-''' Finestre e aspetto, guida in linea e uscita (lavori 16, 17 e 18). Le prove che chiudono il
+''' Finestre e aspetto, guida in linea e uscita. Le prove che chiudono il
 ''' programma lo avviano in un processo suo, con una HOME sua, e lo comandano con xdotool: la
 ''' finestra principale condivisa dagli altri test resta aperta.
 ''' </summary>

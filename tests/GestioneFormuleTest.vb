@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports FastColoredTextBoxNS
 
 ''' <summary>
-''' Gestione Formule (lavori 2, 3 e 4) come la usa l'utente: si apre dal nastro, la voce si sceglie
+''' Gestione Formule come la usa l'utente: si apre dal nastro, la voce si sceglie
 ''' nel selettore, nel codice si scrive e ci si muove con i tasti, "Salva" è quello del nastro.
 ''' Salva soltanto la voce 3; le altre voci si cambiano solo nell'editor.
 ''' </summary>

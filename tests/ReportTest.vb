@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' I report (lavoro 15) aperti dal nastro come li apre l'utente, con la risposta alla richiesta
+''' I report aperti dal nastro come li apre l'utente, con la risposta alla richiesta
 ''' "Selezione testate"; la finestra VisualizzaReport ne mostra l'elenco (voce, riga, testo). Legge
 ''' soltanto le voci 1-6 dell'erogante 001.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Ricerca parametri (lavoro 14) come la usa l'utente: la finestra si apre dal nastro, cerca una
+''' Ricerca parametri come la usa l'utente: la finestra si apre dal nastro, cerca una
 ''' porzione di codice nelle voci dell'erogante 001, il filtro di RicercaSuTestate la restringe e
 ''' "Lista Testate" stampa le voci trovate. Legge soltanto le voci 1-6.
 ''' </summary>

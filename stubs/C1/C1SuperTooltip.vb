@@ -41,7 +41,7 @@ Namespace C1.Win.C1SuperTooltip
             ' La cella che segue un'altra sulla stessa riga resta separata da uno spazio
             testo = Regex.Replace(testo, "<td\b[^>]*>", " ", RegexOptions.IgnoreCase)
             testo = System.Net.WebUtility.HtmlDecode(Regex.Replace(testo, "<[^>]*>", ""))
-            Dim righe = testo.Split(ChrW(10)).Select(Function(r) r.Trim()).Where(Function(r) r <> "")
+            Dim righe = testo.Split(ControlChars.Lf).Select(Function(r) r.Trim()).Where(Function(r) r <> "")
             Return String.Join(vbCrLf, righe)
         End Function
     End Class

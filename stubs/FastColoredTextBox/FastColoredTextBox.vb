@@ -37,8 +37,8 @@ Namespace FastColoredTextBoxNS
         Public Event LineInserted As EventHandler(Of LineInsertedEventArgs)
         Public Event LineRemoved As EventHandler(Of LineRemovedEventArgs)
         ''' <summary>
-        ''' Prima che un carattere battuto vada nel testo: Invio è vbCr, Backspace ChrW(8), Canc
-        ''' ChrW(255). Handled lo annulla.
+        ''' Prima che un carattere battuto vada nel testo: Invio è vbCr, Backspace
+        ''' ControlChars.Back, Canc ChrW(255). Handled lo annulla.
         ''' </summary>
         Public Event KeyPressing As KeyPressEventHandler
         Public Shadows Event Click As MouseEventHandler
@@ -193,7 +193,7 @@ Namespace FastColoredTextBoxNS
         Private Function Sostituisci(da As Place, a As Place, testo As String, cursore As Integer) As Place
             da = Limita(da)
             a = Limita(a)
-            Dim pezzi() As String = testo.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(ChrW(10))
+            Dim pezzi() As String = testo.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(ControlChars.Lf)
             Dim prima As String = righe(da.iLine).Substring(0, da.iChar)
             Dim dopo As String = righe(a.iLine).Substring(a.iChar)
             Dim stiliPrima As List(Of Integer) = stiliRighe(da.iLine).GetRange(0, da.iChar)
@@ -580,7 +580,7 @@ Namespace FastColoredTextBoxNS
                     e.Handled = True
                     Return
                 Case Keys.Back
-                    Digita(ChrW(8))
+                    Digita(ControlChars.Back)
                     e.Handled = True
                     Return
                 Case Keys.Delete
@@ -627,7 +627,7 @@ Namespace FastColoredTextBoxNS
             Dim vuota As Boolean = da.iLine = a.iLine AndAlso da.iChar = a.iChar
             Dim testo As String = c
             Select Case c
-                Case ChrW(8)
+                Case ControlChars.Back
                     testo = ""
                     If vuota Then
                         If da.iChar > 0 Then

@@ -46,7 +46,7 @@ Namespace FastColoredTextBoxNS
         End Property
 
         ''' <summary>
-        ''' Per il controllo: sposta il solo cursore, lasciando fermo l'altro capo.
+        ''' Per il controllo: imposta cursore e altro capo senza avvisare il controllo.
         ''' </summary>
         Friend Sub Imposta(cursore As Place, capo As Place)
             inizio = cursore

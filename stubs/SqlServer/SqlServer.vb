@@ -293,7 +293,8 @@ Public Class Connessione
 
     ''' <summary>
     ''' Runs the statements of a batch, each closed by a TK_DONE of the given kind with more to follow.
-    ''' On the first error it writes the ERROR token, a TK_DONE with the error bit, and returns False.
+    ''' On the first error it writes the ERROR token and, in a plain batch, a TK_DONE with the error
+    ''' bit, and returns False.
     ''' </summary>
     Private Function EseguiBatch(sql As String, parametri As Dictionary(Of String, Object), tipoDone As Byte) As Boolean
         Try
